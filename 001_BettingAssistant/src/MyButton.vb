@@ -1,0 +1,158 @@
+Imports System.Windows.Forms
+Imports System.Drawing
+
+Public Class MyButton
+    Inherits Button
+
+    ' This class overrides the standard windows button 
+    ' change the painting of the button to allow two colours on each button
+    ' change the behaviour of the button so that it doesn't receive focus (and
+    '  hence it is not possible to activate it with the space bar)
+
+    Public Property twoTone As Boolean
+        Get
+            Return twoTone_
+        End Get
+        Set(ByVal value As Boolean)
+            twoTone_ = value
+            Refresh()
+        End Set
+    End Property
+    Public Property highlighted As Boolean
+        Get
+            Return highlighted_
+        End Get
+        Set(ByVal value As Boolean)
+            highlighted_ = value
+            Refresh()
+        End Set
+
+    End Property
+
+    Private twoTone_ As Boolean
+    Private highlighted_ As Boolean
+    Private mouseIsOver As Boolean
+
+    Private Const WM_RBUTTONDOWN As Integer = &H204
+
+    Public Sub New()
+        ' Without the Selectable style the button never takes focus, so Tab and the space bar
+        ' cannot reach it. UpdateStyles applies the change at once.
+        MyBase.SetStyle(ControlStyles.Selectable, False)
+        MyBase.UpdateStyles()
+    End Sub
+
+    Private Sub MyButton_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseEnter
+        mouseIsOver = True
+    End Sub
+
+    Private Sub MyButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
+        mouseIsOver = False
+    End Sub
+
+    ''' <summary>
+    ''' Draws over the standard painting. With twoTone off, the normal button look stays.
+    ''' </summary>
+    Private Sub MyButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+        If twoTone_ Then
+
+            Dim r1 As Rectangle = ClientRectangle
+            ' One pixel smaller so the right and bottom edges of DrawRectangle stay inside the
+            ' client area. For a 75x23 button the outline spans pixels 0 to 74.
+            Dim r As New Rectangle(r1.X, r1.Y, r1.Width - 1, r1.Height - 1)
+            ' Inset by 2 pixels: 75x23 gives (2,2,71,19).
+            Dim pr As New Rectangle(r.X + 2, r.Y + 2, r.Width - 3, r.Height - 3)
+            Dim sf As New StringFormat
+            Dim borderColor As Color
+
+            If mouseIsOver Then
+                borderColor = Color.Orange
+            Else
+                borderColor = Color.DarkGray
+            End If
+
+            ' Draw a new border
+
+            Dim text_array() As String = Split(Text, vbLf)
+
+            '----- SET STRING ALIGNMENT
+            sf.Alignment = StringAlignment.Center
+            sf.LineAlignment = StringAlignment.Center
+
+            ' Draw background
+            If Not highlighted_ Then
+                ' Needs a Parent. Its colour fills outside the border.
+                e.Graphics.FillRectangle(New SolidBrush(Parent.BackColor), r1)
+            Else
+                e.Graphics.FillRectangle(New SolidBrush(darkenColor(Parent.BackColor)), r1)
+            End If
+
+            ' Draw inner rectangles
+            Dim r3 As Rectangle
+            Dim brush As SolidBrush
+
+            If Not highlighted_ Then
+                brush = New SolidBrush(Windows.Forms.ControlPaint.Light(BackColor))
+            Else
+                brush = New SolidBrush(darkenColor(Windows.Forms.ControlPaint.Light(BackColor)))
+            End If
+
+            ' VB's / gives a Double that rounds half to even: 19 / 2 = 9.5 becomes 10, so the
+            ' halves cover rows 2-11 and 12-21.
+            r3 = New Rectangle(pr.X, pr.Y, pr.Width, pr.Height / 2)
+            e.Graphics.FillRectangle(brush, r3)
+
+            r3 = New Rectangle(pr.X, pr.Y + pr.Height / 2, pr.Width, pr.Height / 2)
+
+            If Not highlighted_ Then
+                e.Graphics.FillRectangle(New SolidBrush(BackColor), r3)
+            Else
+                e.Graphics.FillRectangle(New SolidBrush(darkenColor(BackColor)), r3)
+            End If
+
+            e.Graphics.DrawRectangle(New Pen(borderColor), r)
+
+            ' Remove edges
+            e.Graphics.FillRectangle(New SolidBrush(Parent.BackColor), r.X, r.Y, 1, 1)
+            e.Graphics.FillRectangle(New SolidBrush(borderColor), r.X + 1, r.Y + 1, 1, 1)
+
+            e.Graphics.FillRectangle(New SolidBrush(Parent.BackColor), r.Right, r.Y, 1, 1)
+            e.Graphics.FillRectangle(New SolidBrush(borderColor), r.Right - 1, r.Y + 1, 1, 1)
+
+            e.Graphics.FillRectangle(New SolidBrush(Parent.BackColor), r.Right, r.Bottom, 1, 1)
+            e.Graphics.FillRectangle(New SolidBrush(borderColor), r.Right - 1, r.Bottom - 1, 1, 1)
+
+            e.Graphics.FillRectangle(New SolidBrush(Parent.BackColor), r.X, r.Bottom, 1, 1)
+            e.Graphics.FillRectangle(New SolidBrush(borderColor), r.X + 1, r.Bottom - 1, 1, 1)
+
+            ' Draw either one or two lines 
+            If text_array.Length = 1 Then
+                e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), r1, sf)
+            Else
+                ' A line feed splits the text. Only the first two lines are drawn in two halves
+                ' under a 2-pixel margin.
+                Dim r2 As New Rectangle(r1.X, r1.Y + 2, r1.Width, (r1.Height - 4) / 2)
+                Dim r4 As New Rectangle(r1.X, r2.Bottom, r1.Width, (r1.Height - 4) / 2)
+                e.Graphics.DrawString(text_array(0), Font, New SolidBrush(ForeColor), r2, sf)
+                e.Graphics.DrawString(text_array(1), Font, New SolidBrush(ForeColor), r4, sf)
+            End If
+
+        End If
+
+    End Sub
+
+    Private Function darkenColor(ByVal col As Color) As Color
+
+        Dim R As Byte = col.R
+        Dim G As Byte = col.G
+        Dim B As Byte = col.B
+
+        ' A channel drops by 50 only when that cannot go below zero. (120,30,200) gives
+        ' (70,30,150), and alpha is lost.
+        If R >= 50 Then R -= 50
+        If G >= 50 Then G -= 50
+        If B >= 50 Then B -= 50
+        Return Color.FromArgb(R, G, B)
+    End Function
+
+End Class

@@ -1,0 +1,10 @@
+''' <summary>
+''' Carries marketId, tabIndex and ausMarket together as one argument object.
+''' </summary>
+Public Class getMarketDepthParams
+
+    Public marketId As Integer
+    Public tabIndex As Integer
+    Public ausMarket As Boolean
+
+End Class
