@@ -11,7 +11,10 @@ status=0
 # The parts in the strict build: any error fails the run.
 for p in 002_IRemoteLib/src/IRemoteLib.vbproj \
          005_BettingAssistantBetdaqComApplica/src/BettingAssistantBetdaqComApplica.vbproj \
-         006_RegisterCom/src/RegisterCom.csproj; do
+         006_RegisterCom/src/RegisterCom.csproj \
+         003_BABetdaqUpdater/src/BABetdaqUpdater.vbproj \
+         004_BABetdaqLauncher/src/BABetdaqLauncher.vbproj \
+         stubs/VendorStub/VendorStub.vbproj; do
   echo "== build $p"
   dotnet build -nologo -clp:ErrorsOnly "$p" || status=1
 done

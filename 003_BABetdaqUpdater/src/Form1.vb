@@ -48,7 +48,7 @@ Public Class Form1
         Catch ex As Exception
 
         End Try
-        Application.Exit()
+        Me.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
     End Sub
 
     Private Shared Function IsUnderFolder(basePath As String, candidate As String) As Boolean
