@@ -46,7 +46,7 @@ Public Class BetfairAPI
             stopWatch.Start()
             'now we approach the api
 
-            reqCounter.getRequestDelay(requestType.getMarketPricesCompressed, My.Settings.throttleLimit, "")
+            reqCounter.getRequestDelay(RequestCounter.requestType.getMarketPricesCompressed, My.Settings.throttleLimit, "")
             Try
                 bfGetMarketResp = exchangeApi.getMarket(marketId, ausMarket, locale, timeout)
             Catch ex As Exception
@@ -75,7 +75,7 @@ Public Class BetfairAPI
             stopWatch.Start()
             'now we approach the api
 
-            reqCounter.getRequestDelay(requestType.getMarketPricesCompressed, My.Settings.throttleLimit, "")
+            reqCounter.getRequestDelay(RequestCounter.requestType.getMarketPricesCompressed, My.Settings.throttleLimit, "")
             Try
                 bfGetMarketResps = exchangeApi.getMarkets(marketId, ausMarket, locale, timeout)
             Catch ex As Exception
@@ -122,7 +122,7 @@ Public Class BetfairAPI
         Try
             ' Unlike getMarket, the throttle wait happens before the stopwatch starts, so
             ' responseTime excludes it.
-            reqCounter.getRequestDelay(requestType.getBet, My.Settings.throttleLimit, "")
+            reqCounter.getRequestDelay(RequestCounter.requestType.getBet, My.Settings.throttleLimit, "")
             stopWatch.Reset()
             stopWatch.Start()
             'now we approach the api
@@ -226,7 +226,7 @@ Public Class BetfairAPI
             For Each bet In bets
                 ' Stakes are rounded to two decimal places, e.g. 2.005 gives a value with two
                 ' decimals.
-                bet.size = Math.Round(bet.size, 2)
+                bet.size = Math.Round(CDbl(bet.size), 2)
             Next
 
 

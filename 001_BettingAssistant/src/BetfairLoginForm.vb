@@ -379,4 +379,11 @@ Public Class BetfairLoginForm
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A login page whose certificate fails is not loaded, as in BetfairPopupChart.
+    ''' </summary>
+    Private Sub WebView1_CertificateError(sender As Object, e As CertificateErrorEventArgs) Handles WebView1.CertificateError
+        e.Cancel()
+    End Sub
+
 End Class

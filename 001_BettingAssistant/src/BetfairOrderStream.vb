@@ -804,14 +804,14 @@ Public Class BetfairOrderStream
                             If Not settledSelecIds.ContainsKey(mubet.selectionId.ToString & "_" & mubet.handicap.ToString) Then
                                 marketIdX += 1
                                 ReDim Preserve getCurrentBets(marketIdX)
-                                getCurrentBets(marketIdX) = mubet.getClone
+                                getCurrentBets.SetValue(mubet.getClone, marketIdX)
                                 ' Each unmatched bet is followed directly by its matched part.
                                 ' Matched-only bets are appended in the loop below.
                                 If Not IsNothing(marketMatched) Then
                                     If marketMatched.ContainsKey(mubet.betId.ToString) Then
                                         marketIdX += 1
                                         ReDim Preserve getCurrentBets(marketIdX)
-                                        getCurrentBets(marketIdX) = marketMatched(mubet.betId.ToString).getClone
+                                        getCurrentBets.SetValue(marketMatched(mubet.betId.ToString).getClone, marketIdX)
                                     End If
                                 End If
                             End If
@@ -833,7 +833,7 @@ Public Class BetfairOrderStream
                                 If mubetMatched = False Then
                                     marketIdX += 1
                                     ReDim Preserve getCurrentBets(marketIdX)
-                                    getCurrentBets(marketIdX) = mubet.getClone
+                                    getCurrentBets.SetValue(mubet.getClone, marketIdX)
                                 End If
                             End If
                         Loop

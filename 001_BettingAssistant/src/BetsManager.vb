@@ -835,7 +835,7 @@ Public Class BetsManager
         Dim liab As Decimal = 0
 
         For Each bet As PlaceExchBets In exchAPI.pendingOrders
-            If bet.selectionId = selecId And bet.betType = IRemote.Enums.BetTypeEnum.L Then
+            If bet.selectionId = selecId And bet.betType = BetTypeEnum.L Then
                 liab += (bet.price - 1) * bet.size
             End If
         Next

@@ -2,7 +2,7 @@ Option Strict Off
 
 Partial Public Class Excel
 
-    Public Property tb As betfairTabPage
+    Public Delegate Sub betCancelledEventHandler(ByVal id As Long)
 
     Public Delegate Sub updateBetBeginEventHandler(ByVal ref As Long)
 

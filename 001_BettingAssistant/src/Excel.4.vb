@@ -6,8 +6,6 @@ Imports System.Runtime.InteropServices
 Imports System.IO
 
 Partial Public Class Excel
-    Public Property tb As betfairTabPage
-    Public Property xl As Object
 
     Public Sub addLogRef(ByVal ref As String, ByVal marketId As String, ByVal ausMarket As Boolean, ByVal selecName As String)
         Try

@@ -6,10 +6,7 @@ Imports System.Math
 
 Partial Public Class Excel
 
-    Public Property tb As betfairTabPage
-    Public Property xl As Object
 
-    Public Property xlWS As Object
 
     Private Sub getWorksheets()
 

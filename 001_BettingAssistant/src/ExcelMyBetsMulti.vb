@@ -100,7 +100,7 @@ Public Class ExcelMyBetsMulti
         End If
     End Function
 
-    Default Public ReadOnly Property Rows(ByVal r As Integer) As MUBet
+    Default Public ReadOnly Property allRows(ByVal r As Integer) As MUBet
         Get
             Try
                 ' marketRowCount is the last row of the markets before i. E.g. with 3 and 2 bets,

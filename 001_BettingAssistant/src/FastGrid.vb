@@ -52,10 +52,10 @@ Public Class FastGrid
                          ByVal headerText As String,
                          ByVal colWidth As Integer,
                          ByVal subRowCount As Integer,
-                         ByVal colType As columnType,
-                         ByVal colAlignment As columnAlignment,
-                         ByVal headerBackColor As Color,
-                         ByVal headerForeColor As Color,
+                         Optional ByVal colType As columnType = columnType.stringColumn,
+                         Optional ByVal colAlignment As columnAlignment = columnAlignment.alignLeft,
+                         Optional ByVal headerBackColor As Color = Nothing,
+                         Optional ByVal headerForeColor As Color = Nothing,
                          Optional ByVal defaultImage As Image = Nothing,
                          Optional ByVal numericUpDownMin As Decimal = 0,
                          Optional ByVal numericUpDownMax As Decimal = 0,
@@ -175,7 +175,7 @@ Public Class FastGrid
     Public Sub setRowSpan(ByVal row As FastGridRow, _
                           ByVal colName As String, _
                           ByVal spanRows As Boolean, _
-                          ByVal spanned As Boolean)
+                          Optional ByVal spanned As Boolean = False)
         Dim cell As FastGridCell = row.cells(colName)
         cell.spanRows = spanRows
         cell.spanned = spanned

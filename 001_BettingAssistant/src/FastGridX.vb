@@ -343,7 +343,7 @@ Public Class FastGridX
             Else
                 fillRect(HeadersPanel.Handle(), headerBounds.X(), headerBounds.Y() + 1, headerBounds.Width() - 2, headerBounds.Height() - 2, colBackColor.R, colBackColor.G, colBackColor.B, colBackColor.A)
             End If
-            drawString(HeadersPanel.Handle(), HeadersPanel.fontCentre(), columns(c).headerText(), headerBounds.X() + 1, headerBounds.Y() + 1, headerBounds.Width() - 1, headerBounds.Height() - 1, 0, 0, 0, 255)
+            drawString(HeadersPanel.Handle(), HeadersPanel.fontCentre, columns(c).headerText(), headerBounds.X() + 1, headerBounds.Y() + 1, headerBounds.Width() - 1, headerBounds.Height() - 1, 0, 0, 0, 255)
             If c < colCount Then
                 drawLine(HeadersPanel.Handle(), headerBounds.Right(), headerBounds.Top(), headerBounds.Right(), headerBounds.Bottom(), gridLinesColor_.R, gridLinesColor_.G, gridLinesColor_.B, gridLinesColor_.A)
             End If

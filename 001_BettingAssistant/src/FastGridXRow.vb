@@ -1,7 +1,8 @@
 Public Class FastGridXRow
     Public cells As New Collection
     Private rowHeight_ As Integer
-    Private fGrid As FastGridX
+    ' The FastGridX, or the older FastGrid whose FastGridRow builds on this class.
+    Private fGrid As Object
     Public Property rowHeight As Integer
         Get
             Return rowHeight_
@@ -18,13 +19,19 @@ Public Class FastGridXRow
 
         End Set
     End Property
-    Public Sub New(columns As Collection, fGrid_ As FastGridX)
+    Public Sub New(columns As Collection, fGrid_ As Object)
         fGrid = fGrid_
         ' The backing field is written directly, so building a row never triggers a redraw.
         rowHeight_ = fGrid.rowHeight
         For Each col As FastGridXColumn In columns
             ' Cells are keyed by colName. A duplicate column name makes Collection.Add throw.
-            cells.Add(New FastGridXCell(col.colType, col, Me, col.defaultImage, col.subRowCount, fGrid.defaultBackCol), col.colName)
+            cells.Add(newCell(col, fGrid.defaultBackCol), col.colName)
         Next
     End Sub
+    ''' <summary>
+    ''' The cell made for each column. FastGridRow makes the older grid's FastGridCell.
+    ''' </summary>
+    Protected Overridable Function newCell(col As FastGridXColumn, defaultBackColor As Color) As FastGridXCell
+        Return New FastGridXCell(col.colType, col, Me, col.defaultImage, col.subRowCount, defaultBackColor)
+    End Function
 End Class

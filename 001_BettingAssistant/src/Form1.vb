@@ -19,14 +19,10 @@ Partial Public Class betfairTabPage
     Public BetsData As DataTable
     Public horseRacing As Boolean
     Private rightPanel As Panel
-    Public WithEvents quickPickList As MyListBox
     Public WithEvents fullStreamCheckBox As CheckBox
     Public WithEvents keepInPlayCheckbox As CheckBox
     Public WithEvents spInPlayCheckBox As CheckBox
     Public WithEvents refreshRate As NumericUpDown
-    Public WithEvents selectMarketBottomPanel2 As Panel
-    Private WithEvents betsSplitter As Splitter
-    Public WithEvents gridInterface As StandardGridPanel
 
     Public numberOfWinners As Byte
     Public parentTabPage As betfairTabPage
@@ -42,21 +38,17 @@ Partial Public Class betfairTabPage
     Public WithEvents keepTickOffsetInPlayCB As CheckBox
     Public WithEvents keepTickOffsetSPCB As CheckBox
     Public isCrossMatched As Boolean
-    Private WithEvents ladderXMButton As MyButton
     Private WithEvents throttleUpDown As NumericUpDown
     Private abortFieldBetPlacement As Boolean
     Private fieldBetPlacementInProgress As Boolean
     Private prevMarketInPlay As Boolean
     Private WithEvents filterUnmatchedBetsManager As CheckBox
-    Private WithEvents fullStreamRefreshTimer As System.Windows.Forms.Timer
     Private mainTopPanelHeightSaved As Integer
     Private beingCreated As Boolean
     Public soundNotificationsEnabled As Boolean
     Public fullStreamingEnabled As Boolean
     Public WithEvents mainFillPanel As CollapsibleGroupBox
     Public WithEvents BetsManData As DataTable
-    Public WithEvents pricesPanel As ToolStripContainer
-    Public Property marketInPlay As Boolean
 
     Private Sub popupLadderButton_Click(sender As Object, e As EventArgs) Handles popupLadderButton.Click
         Dim lfrm As New LadderPopup(Me)

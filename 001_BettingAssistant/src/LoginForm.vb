@@ -66,7 +66,7 @@ Public Class LoginForm
                 Prof = Mid(fileStr, x1, x2 - x1)
                 recordCount += 1
                 ReDim Preserve getProfileNames(recordCount)
-                getProfileNames(recordCount) = Prof
+                getProfileNames.SetValue(Prof, recordCount) ' getProfileNames(recordCount) would call this function again
             End If
         Next
 

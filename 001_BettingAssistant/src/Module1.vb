@@ -141,6 +141,34 @@ Module Module1
     Friend streamConnectionsAvailable As Integer = 10
     Friend fastestRefreshRate As Integer = 200
 
+    'which build this is, for the code shared with the Betfair and Valrenia builds; all follow compileExchange
+    Friend programType As enumProgramType = CType(compileExchange, enumProgramType)
+    Friend bettingExchange As bettingExchanges = CType(compileExchange, bettingExchanges)
+    Friend Const bettingPlatform As Integer = compileExchange
+    Friend Const gotBetfair As Boolean = (compileExchange = 1)
+    Friend Const gotBetdaq As Boolean = (compileExchange = 2)
+    Friend Const gotMatchbook As Boolean = (compileExchange = 3)
+    Friend Const exchBetfair As String = "Betfair"
+    Friend Const exchBetdaq As String = "Betdaq"
+    Friend Const exchMatchbook As String = "Matchbook"
+    Friend exchName As String = If(gotBetfair, exchBetfair, If(gotBetdaq, exchBetdaq, exchMatchbook))
+
+    'keeps the Betfair https connection open between requests (exchAPI.doPostData); off, as nothing turns it on
+    Friend betsHttpTimeoutsOnly As Boolean = False
+
+    'field and record separators of the Betdaq streaming protocol (betdaqStream)
+    Friend Const vbSoh As String = ChrW(1)
+    Friend Const vbStx As String = ChrW(2)
+
+    ''' <summary>
+    ''' The main window's icon, which Main keeps once it has loaded, for the other forms.
+    ''' </summary>
+    Friend ReadOnly Property appIcon As Icon
+        Get
+            Return Main.appIcon
+        End Get
+    End Property
+
     Public Function getUniqueId() As String
         ' The first call returns "1", since uniqueId starts at 0.
         uniqueId = uniqueId + 1
@@ -413,7 +441,7 @@ Module Module1
         End If
     End Sub
 
-    Public Sub logDiagnostic(tb As betfairTabPage, msg As String, Optional obj As Object = Nothing)
+    Public Sub logDiagnostic(Optional tb As Object = Nothing, Optional msg As String = "", Optional obj As Object = Nothing)
         'takes message to be logged and object (usually structure) to print object and value of all of its members
         Try
             Dim sw As New Stopwatch 'stopwatch used to supplement diagnostic in case of slow log output

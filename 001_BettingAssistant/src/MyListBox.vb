@@ -191,7 +191,7 @@ Public Class MyListBox : Inherits ListBox
     Private WithEvents checkStartTimesTimer As Threading.Timer
     Private Shared checkStartTimesSync = New Object
     Private exAPI As exchAPI = New exchAPI
-    Private Sub checkStartTimesTimerCallBack()
+    Private Sub checkStartTimesTimerCallBack(ByVal state As Object)
         Try
             If My.Settings.autoCheckStartTimes Then
                 Dim marketsToCheck As New Hashtable

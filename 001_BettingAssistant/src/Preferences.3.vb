@@ -6,9 +6,6 @@ Partial Public Class Preferences
     Inherits System.Windows.Forms.Form
 
     Private Const SND_FILENAME As Integer = &H20000
-    Private Declare Auto Function PlaySound Lib "winmm.dll" ( _
-                          ByVal lpszSoundName As String, ByVal hModule As Integer, _
-                          ByVal dwFlags As Integer) As Integer
 
     Public Function PlayWav(ByVal fileFullPath As String) As Boolean
         Dim plsnd As Integer = 0

@@ -360,7 +360,7 @@ Partial Public Class PricesStream
     ''' Rates are fetched against GBP and accepted only if they include sessionCurrency. Otherwise
     ''' the fetch retries every second through a one-shot timer.
     ''' </summary>
-    Private Sub getCurrencies()
+    Private Sub getCurrencies(Optional ByVal state As Object = Nothing)
         Try
             Dim rates As Hashtable = bfExch.listCurrencyRatesBetfair("GBP")
             If rates.ContainsKey(sessionCurrency) Then

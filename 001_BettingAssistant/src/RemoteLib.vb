@@ -1,5 +1,4 @@
 Imports System.Math
-Imports IRemoteLib.IRemoteLib
 Imports System.Threading
 Imports System.ComponentModel
 
@@ -49,8 +48,8 @@ Partial Public Class RemoteLib
     End Function
 
     ' Delegate functions
-    Public WriteOnly Property pricesUpdatedCallBack() As pricesUpdatedDeleg Implements IRemoteLib.IRemoteLib.pricesUpdatedCallBack
-        Set(ByVal value As pricesUpdatedDeleg)
+    Public WriteOnly Property pricesUpdatedCallBack() As IRemoteLib.IRemoteLib.pricesUpdatedDeleg Implements IRemoteLib.IRemoteLib.pricesUpdatedCallBack
+        Set(ByVal value As IRemoteLib.IRemoteLib.pricesUpdatedDeleg)
             ' The Contains check keeps one delegate from being registered twice and called twice
             ' per update.
             If Not pricesUpdatedCallBack_.Contains(value) Then
@@ -68,8 +67,8 @@ Partial Public Class RemoteLib
         End Set
     End Property
 
-    Public WriteOnly Property removePricesUpdatedCallBack() As pricesUpdatedDeleg Implements IRemoteLib.IRemoteLib.removePricesUpdatedCallBack
-        Set(ByVal value As pricesUpdatedDeleg)
+    Public WriteOnly Property removePricesUpdatedCallBack() As IRemoteLib.IRemoteLib.pricesUpdatedDeleg Implements IRemoteLib.IRemoteLib.removePricesUpdatedCallBack
+        Set(ByVal value As IRemoteLib.IRemoteLib.pricesUpdatedDeleg)
             If pricesUpdatedCallBack_.Contains(value) Then
                 pricesUpdatedCallBack_.Remove(value)
                 ' Streaming to this interface stops only when the last price callback has been
@@ -86,63 +85,63 @@ Partial Public Class RemoteLib
         End Set
     End Property
 
-    Public WriteOnly Property betPlacedCallBack() As betPlacedDeleg Implements IRemoteLib.IRemoteLib.betPlacedCallBack
-        Set(ByVal value As betPlacedDeleg)
+    Public WriteOnly Property betPlacedCallBack() As IRemoteLib.IRemoteLib.betPlacedDeleg Implements IRemoteLib.IRemoteLib.betPlacedCallBack
+        Set(ByVal value As IRemoteLib.IRemoteLib.betPlacedDeleg)
             If Not betPlacedCallBack_.Contains(value) Then
                 betPlacedCallBack_.Add(value)
             End If
         End Set
     End Property
 
-    Public WriteOnly Property removeBetPlacedCallBack() As betPlacedDeleg Implements IRemoteLib.IRemoteLib.removeBetPlacedCallBack
-        Set(ByVal value As betPlacedDeleg)
+    Public WriteOnly Property removeBetPlacedCallBack() As IRemoteLib.IRemoteLib.betPlacedDeleg Implements IRemoteLib.IRemoteLib.removeBetPlacedCallBack
+        Set(ByVal value As IRemoteLib.IRemoteLib.betPlacedDeleg)
             If betPlacedCallBack_.Contains(value) Then
                 betPlacedCallBack_.Remove(value)
             End If
         End Set
     End Property
 
-    Public WriteOnly Property getMarketDepthCompleteCallBack() As getMarketDepthCompleteDeleg Implements IRemoteLib.IRemoteLib.getMarketDepthCompleteCallBack
-        Set(ByVal value As getMarketDepthCompleteDeleg)
+    Public WriteOnly Property getMarketDepthCompleteCallBack() As IRemoteLib.IRemoteLib.getMarketDepthCompleteDeleg Implements IRemoteLib.IRemoteLib.getMarketDepthCompleteCallBack
+        Set(ByVal value As IRemoteLib.IRemoteLib.getMarketDepthCompleteDeleg)
             If Not getMarketDepthCompleteCallBack_.Contains(value) Then
                 getMarketDepthCompleteCallBack_.Add(value)
             End If
         End Set
     End Property
 
-    Public WriteOnly Property removeGetMarketDepthCompleteCallBack() As getMarketDepthCompleteDeleg Implements IRemoteLib.IRemoteLib.removeGetMarketDepthCompleteCallBack
-        Set(ByVal value As getMarketDepthCompleteDeleg)
+    Public WriteOnly Property removeGetMarketDepthCompleteCallBack() As IRemoteLib.IRemoteLib.getMarketDepthCompleteDeleg Implements IRemoteLib.IRemoteLib.removeGetMarketDepthCompleteCallBack
+        Set(ByVal value As IRemoteLib.IRemoteLib.getMarketDepthCompleteDeleg)
             If getMarketDepthCompleteCallBack_.Contains(value) Then
                 getMarketDepthCompleteCallBack_.Remove(value)
             End If
         End Set
     End Property
-    Public WriteOnly Property getAllTradedVolumeCompleteCallBack() As getAllTradedVolumeCompleteDeleg Implements IRemoteLib.IRemoteLib.getAllTradedVolumeCompleteCallBack
-        Set(ByVal value As getAllTradedVolumeCompleteDeleg)
+    Public WriteOnly Property getAllTradedVolumeCompleteCallBack() As IRemoteLib.IRemoteLib.getAllTradedVolumeCompleteDeleg Implements IRemoteLib.IRemoteLib.getAllTradedVolumeCompleteCallBack
+        Set(ByVal value As IRemoteLib.IRemoteLib.getAllTradedVolumeCompleteDeleg)
             If Not getAllTradedVolumeCompleteCallBack_.Contains(value) Then
                 getAllTradedVolumeCompleteCallBack_.Add(value)
             End If
         End Set
     End Property
 
-    Public WriteOnly Property removeGetAllTradedVolumeCompleteCallBack() As getAllTradedVolumeCompleteDeleg Implements IRemoteLib.IRemoteLib.removeGetAllTradedVolumeCompleteCallBack
-        Set(ByVal value As getAllTradedVolumeCompleteDeleg)
+    Public WriteOnly Property removeGetAllTradedVolumeCompleteCallBack() As IRemoteLib.IRemoteLib.getAllTradedVolumeCompleteDeleg Implements IRemoteLib.IRemoteLib.removeGetAllTradedVolumeCompleteCallBack
+        Set(ByVal value As IRemoteLib.IRemoteLib.getAllTradedVolumeCompleteDeleg)
             If getAllTradedVolumeCompleteCallBack_.Contains(value) Then
                 getAllTradedVolumeCompleteCallBack_.Remove(value)
             End If
         End Set
     End Property
 
-    Public WriteOnly Property soccerScoresUpdatedCallBack() As soccerScoresUpdatedDeleg Implements IRemoteLib.IRemoteLib.soccerScoresUpdatedCallBack
-        Set(ByVal value As soccerScoresUpdatedDeleg)
+    Public WriteOnly Property soccerScoresUpdatedCallBack() As IRemoteLib.IRemoteLib.soccerScoresUpdatedDeleg Implements IRemoteLib.IRemoteLib.soccerScoresUpdatedCallBack
+        Set(ByVal value As IRemoteLib.IRemoteLib.soccerScoresUpdatedDeleg)
             If Not soccerScoresUpdatedCallBack_.Contains(value) Then
                 soccerScoresUpdatedCallBack_.Add(value)
             End If
         End Set
     End Property
 
-    Public WriteOnly Property removeSoccerScoresUpdatedCallBack() As soccerScoresUpdatedDeleg Implements IRemoteLib.IRemoteLib.removeSoccerScoresUpdatedCallBack
-        Set(ByVal value As soccerScoresUpdatedDeleg)
+    Public WriteOnly Property removeSoccerScoresUpdatedCallBack() As IRemoteLib.IRemoteLib.soccerScoresUpdatedDeleg Implements IRemoteLib.IRemoteLib.removeSoccerScoresUpdatedCallBack
+        Set(ByVal value As IRemoteLib.IRemoteLib.soccerScoresUpdatedDeleg)
             If soccerScoresUpdatedCallBack_.Contains(value) Then
                 soccerScoresUpdatedCallBack_.Remove(value)
             End If
@@ -597,7 +596,7 @@ Partial Public Class RemoteLib
         Return ret
     End Function
 
-    Sub invokePricesUpdated(ByVal tabIndex As Integer)
+    Sub invokePricesUpdated(ByVal tabIndex As Integer) Implements IRemoteLib.IRemoteLib.invokePricesUpdated
 
         Try
             If IsNothing(pricesUpdatedCallBack_) Then Exit Sub
@@ -615,7 +614,7 @@ Partial Public Class RemoteLib
         End Try
     End Sub
 
-    Sub invokeSoccerScoresUpdated(ByVal marketId As Integer, ByVal score As String, ByVal scorer As String, ByVal scorePeriod As Integer, ByVal scoreTime As Integer)
+    Sub invokeSoccerScoresUpdated(ByVal marketId As Integer, ByVal score As String, ByVal scorer As String, ByVal scorePeriod As Integer, ByVal scoreTime As Integer) Implements IRemoteLib.IRemoteLib.invokeSoccerScoresUpdated
 
         Try
             If IsNothing(soccerScoresUpdatedCallBack_) Then Exit Sub
@@ -722,7 +721,7 @@ Partial Public Class RemoteLib
         End If
     End Sub
 
-    Function getKeepBetType(ByVal tabIndex As Integer) As Integer
+    Function getKeepBetType(ByVal tabIndex As Integer) As Integer Implements IRemoteLib.IRemoteLib.getKeepBetType
 
         SyncLock MainForm.server
             Dim d As getKeepBetTypeDeleg = AddressOf getKeepBetType1
@@ -1472,7 +1471,7 @@ Partial Public Class RemoteLib
                 tp.waitUntilAfterActualOff = waitUntilAfteractualOff
                 ' The menu items are set from the tab named by tabIndex, even if another tab is
                 ' showing.
-                MainForm.MenuItem29.Checked = tp.waitUntilAfterActualOff
+                MainForm.MenuItem59.Checked = tp.waitUntilAfterActualOff
                 ' A timeBeforeOff of -1 turns auto-select off. Any other value, including 0, turns
                 ' it on with that offset.
                 If timeBeforeOff <> -1 Then

@@ -8,9 +8,7 @@ Partial Public Class betfairTabPage
 
 
 
-    Const WM_SETREDRAW As Integer = &HB
 
-    Public Property marketClosed As Boolean
 
     ''' <summary>
     ''' Does nothing unless more than one market tab exists, so the last tab is never closed. Any
@@ -32,7 +30,7 @@ Partial Public Class betfairTabPage
                 Dim stopAllType As Integer = 2
                 Select Case stopAllType
                     Case 1
-                        bfStream.unsubscribeMarket(currentMarketId, True, -1)
+                        exchAPI.bfStream.unsubscribeMarket(currentMarketId, True, -1)
 
                     Case 2 '** Leave open
                 End Select
@@ -74,7 +72,7 @@ Partial Public Class betfairTabPage
                 MainForm.resetMarketTree()
 
                 If bError And My.Settings.streamPrices Then
-                    bqStream.subscribeAllMarkets()
+                    exchAPI.bqStream.subscribeAllMarkets()
                 End If
             End If
         Catch ex As Exception

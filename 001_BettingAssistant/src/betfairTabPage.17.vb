@@ -202,7 +202,7 @@ Partial Public Class betfairTabPage
                 End If
 
                 'lookups are slowing down market load, so only perform for the event types below
-                Select Case exchAPI
+                Select Case compileExchange
                     Case 1
                         horseRacing = (marketDetails.eventTypeId = 7)
                         greyhoundRacing = (marketDetails.eventTypeId = 4339)
@@ -551,7 +551,7 @@ Partial Public Class betfairTabPage
     ''' Loads saved notes for the current sport and exchange into horseNotesFlag and horseNotesText,
     ''' indexed by runner position. The arrays must already be sized for the market. If more than
     ''' one sport flag is set, golf wins over greyhound and greyhound over horse racing. With no
-    ''' flag set, or exchAPI outside 1 to 3, the path stays "" and no file is read, so the notes are
+    ''' flag set, or compileExchange outside 1 to 3, the path stays "" and no file is read, so the notes are
     ''' only cleared.
     ''' </summary>
     Public Sub lookupHorseNotes()
@@ -561,7 +561,7 @@ Partial Public Class betfairTabPage
             Dim fn As String = ""
 
             If horseRacing Then
-                Select Case exchAPI
+                Select Case compileExchange
                     Case 1
                         fn = My.Settings.horseNotesFolder + "\BA_Horse_Notes.xml"
                     Case 2
@@ -572,7 +572,7 @@ Partial Public Class betfairTabPage
             End If
 
             If greyhoundRacing Then
-                Select Case exchAPI
+                Select Case compileExchange
                     Case 1
                         fn = My.Settings.horseNotesFolder + "\BA_Greyhound_Notes.xml"
                     Case 2
@@ -583,7 +583,7 @@ Partial Public Class betfairTabPage
             End If
 
             If golf Then
-                Select Case exchAPI
+                Select Case compileExchange
                     Case 1
                         fn = My.Settings.horseNotesFolder + "\BA_Golf_Notes.xml"
                     Case 2

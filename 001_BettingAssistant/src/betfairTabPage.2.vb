@@ -20,11 +20,7 @@ Partial Class betfairTabPage
     Public WithEvents overrideOddsCheckBox As CheckBox
     Public WithEvents overrideLayOddsCheckbox As CheckBox
     Public WithEvents cancelAfterMatchCheckBox As CheckBox
-    Public WithEvents masterTopPanel As CollapsibleGroupBox
-    Public WithEvents masterTopLeftPanel As Panel
-    Public WithEvents masterTopRightPanel As TabControl
     Public WithEvents ctxMenu As ContextMenu
-    Public WithEvents closeMenuItem As MyMenuItem
     Private WithEvents stakeInput As TextBox
     Private WithEvents oddsInput As TextBox
     Private WithEvents backOddsInput As TextBox
@@ -36,12 +32,6 @@ Partial Class betfairTabPage
     Public WithEvents refreshTimer As Timer
     Private WithEvents refreshSilksTimer As Timer
     Private WithEvents selectMarketTimer As Timer
-    Public WithEvents totalMatchedLabel As Label
     Public WithEvents refreshBetsObj As RefreshBets
-    Public WithEvents pricesHeaderPanel As Panel
-    Public WithEvents toolStrp As ToolStrip
-    Public WithEvents myBetsToolStripButton As ToolStripButton
-    Public WithEvents myBetsOptionsToolStripButton As ToolStripButton
     Public WithEvents leftPanel As CollapsibleGroupBox
-    Private WithEvents selectMarketClose As Label
 End Class

@@ -9,7 +9,6 @@ Imports System.Data.OleDb
 Partial Public Class betfairTabPage
     Inherits TabPage
 
-    Public Property commissionRate As Decimal
 
     ''' <summary>
     ''' Works out back dutch stakes, either to reach a profit target or to spread a total stake. It

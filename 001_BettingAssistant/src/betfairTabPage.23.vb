@@ -8,7 +8,6 @@ Imports System.Text.Encoding
 Partial Public Class betfairTabPage
     Inherits TabPage
 
-    Public Property showPlaceMarketSelected As Boolean
 
     'backs the selected field, placing the same odds and stake on each runner. The code doesn't account for reduced bet sizes due to partial matching.
     Public Sub backField(runInBackground As Boolean, verifyBetsChecked As Boolean, Optional odds1 As Decimal = 0, Optional stake1 As Decimal = 0, Optional comFunction As Boolean = False)

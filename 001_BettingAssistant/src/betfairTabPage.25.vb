@@ -218,7 +218,7 @@ Partial Public Class betfairTabPage
     ''' Applies one saved link to this tab. Link fields come from excelConn and all column and batch
     ''' options from My.Settings. Any exception is swallowed, leaving the tab partly configured.
     ''' </summary>
-    Private Sub connectExcel(ByVal excelConn As excelConnectionInfo)
+    Friend Sub connectExcel(ByVal excelConn As excelConnectionInfo)
         Try
 
             logDiagnostic(Nothing, "Excel logging activated.", Nothing)

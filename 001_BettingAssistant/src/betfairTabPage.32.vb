@@ -56,6 +56,81 @@ Partial Public Class betfairTabPage
         RedirectMessageFilter.RemoveMessageFilter()
     End Sub
 
+    ''' <summary>
+    ''' A click on the "X" column of an unmatched bet cancels that bet. The row is read through the
+    ''' grid, so a sorted or filtered view still gives the bet under the pointer.
+    ''' </summary>
+    Private Sub betsManGrid_MouseDown(sender As Object, e As MouseEventArgs) Handles betsManGrid.MouseDown
+        Try
+            Dim hti As DataGrid.HitTestInfo = betsManGrid.HitTest(e.X, e.Y)
+            ' Column 0 is "Delete" (header "X") and column 2 is "Ref", as the designer adds them.
+            If hti.Type = DataGrid.HitTestType.Cell And hti.Column = 0 Then
+                If betsManGrid(hti.Row, 0).ToString = "X" Then
+                    cancelBetByRef(betsManGrid(hti.Row, 2).ToString, "Bets manager", True)
+                End If
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Private Sub cancelBetsButton_Click(sender As Object, e As EventArgs) Handles cancelBetsButton.Click
+        Try
+            cancelUnmatched(False, "", "", True)
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Every timer interval (5 minutes) a market with silks has its race card fetched again, so late
+    ''' changes such as jockeys reach the grid and ladders. RefreshSilks calls getSilks on this
+    ''' page's thread when the fetch ends; a fetch still running is left alone.
+    ''' </summary>
+    Private Sub refreshSilksTimer_Tick(sender As Object, e As EventArgs) Handles refreshSilksTimer.Tick
+        Try
+            If Not hasSilks Or IsNothing(marketDetails) Then Exit Sub
+            If IsNothing(refreshSilksObj) Then
+                refreshSilksObj = New RefreshSilks(Me, AddressOf getSilks)
+                refreshSilksObj.tb = Me
+            End If
+            If refreshSilksObj.silksUpdating Then Exit Sub
+            refreshSilksObj.currentMarketId = currentMarketId
+            refreshSilksObj.ausMarket = ausMarket
+            refreshSilksObj.selecCount = marketDetails.runners.Length
+            refreshSilksObj.requestRefresh()
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Closes the markets panel to its bar; expandLeftPanel opens it again.
+    ''' </summary>
+    Private Sub selectMarketClose_Click(sender As Object, e As EventArgs) Handles selectMarketClose.Click
+        leftPanel.collapsed = True
+    End Sub
+
+    ''' <summary>
+    ''' The total matched figure sits beside the manual refresh icon in both header layouts, and a
+    ''' double click on it refreshes the same way.
+    ''' </summary>
+    Private Sub totalMatchedLabel_DoubleClick(sender As Object, e As EventArgs) Handles totalMatchedLabel.DoubleClick
+        manualRefreshIcon_Click(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' stopAll disposes the other timers. The full-stream timer ticks every 20 ms while full
+    ''' streaming is on, and would go on calling into the closed page.
+    ''' </summary>
+    Private Sub betfairTabPage_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        Try
+            fullStreamRefreshTimer.Dispose()
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
     Private Sub stopLossSubmitButton_Click(sender As Object, e As EventArgs) Handles stopLossSubmitButton.Click
         Try
             Dim selectionId As Integer

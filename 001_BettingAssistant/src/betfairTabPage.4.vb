@@ -21,19 +21,13 @@ Partial Public Class betfairTabPage
     Public WithEvents centreAllLaddersButton As MyButton
     Public WithEvents centreAllLaddersAtButton As MyButton
 
-    Private WithEvents popupLadderButton As MyButton
 
     Public WithEvents fieldBetEnableTickOffset As System.Windows.Forms.CheckBox
     Public WithEvents fieldBetEnableStopLoss As System.Windows.Forms.CheckBox
     Public WithEvents fieldBetEnableFillOrKill As System.Windows.Forms.CheckBox
     Public WithEvents fieldBetApplyToAllMarkets As System.Windows.Forms.CheckBox
 
-    Private WithEvents marketSearchButton As MyButton
-    Private WithEvents marketFavsButton As MyButton
 
-    Public WithEvents closeAllButton As MyButton
-    Public WithEvents altCloseAllButton As MyButton
-    Public WithEvents autoCloseCancelButton As System.Windows.Forms.PictureBox
     Private WithEvents manualRefreshIcon As System.Windows.Forms.PictureBox
 
 

@@ -11,15 +11,9 @@ Imports System.Web
 Partial Class betfairTabPage
     Inherits TabPage
 
-    Private WithEvents webView1 As WebView
 
     Private Const WM_SETREDRAW As Integer = 11
 
-    <DllImport("user32.dll", CharSet:=CharSet.Auto, SetLastError:=True)>
-    Private Shared Function SendMessage(
-hWnd As IntPtr, wMsg As Integer, wParam As Boolean, lParam As Integer) As Integer
-
-    End Function
 
     Public Sub SuspendDrawing(parent As Control)
         ' Stops this control repainting. Each call must be paired with ResumeDrawing.

@@ -15,8 +15,6 @@ Partial Class betfairTabPage
 
 #End Region
 
-    Public Property marketInPlay As Boolean
-    Public Property showPlaceMarketSelected As Boolean
 
 
     ''' <summary>

@@ -1,13 +1,13 @@
 Partial Public Class betfairTabPage
     Inherits System.Windows.Forms.TabPage
 
-    Friend quickPickList As New MyListBox()
+    Public WithEvents quickPickList As New MyListBox()
     Friend label3 As New Label()
     Friend betsManagerMasterPanel As New Panel()
     Friend masterBottomPanel As New Panel()
-    Friend masterTopPanel As New CollapsibleGroupBox()
-    Friend masterTopLeftPanel As New Panel()
-    Friend masterTopRightPanel As New TabControl()
+    Public WithEvents masterTopPanel As New CollapsibleGroupBox()
+    Public WithEvents masterTopLeftPanel As New Panel()
+    Public WithEvents masterTopRightPanel As New TabControl()
     Friend fieldBetOptionsPanel As New Panel()
     Friend tickOffsetOptionsPanel As New Panel()
     Friend stopLossPanel As New Panel()
@@ -17,10 +17,10 @@ Partial Public Class betfairTabPage
     Friend dutchOptionsPanel As New Panel()
     Friend stopLossOptionsPanel As New StopLossOptionsPanel()
     Friend mnuItems(0) As MenuItem
-    Friend closeMenuItem As New MyMenuItem("Close")
+    Public WithEvents closeMenuItem As New MyMenuItem("Close")
     Friend autoSelectQueue As New ArrayList()
     Friend actualRefreshStopWatch As New Stopwatch()
-    Friend totalMatchedLabel As New Label()
+    Public WithEvents totalMatchedLabel As New Label()
     Friend layAt1000Enabled As Boolean = False
     Friend xlLinkActive As Boolean = False
     Friend xlLinkActive1 As Boolean = False
@@ -38,38 +38,38 @@ Partial Public Class betfairTabPage
     Friend repaintSelection As Boolean = True
     Friend areSilks As Boolean = False
     Friend betsDataKey(1) As DataColumn
-    Friend pricesHeaderPanel As New Panel()
+    Public WithEvents pricesHeaderPanel As New Panel()
     Friend quickPickPanel As New GroupBox()
     Friend pricesHeaderRightPanel As New Panel()
-    Friend pricesPanel As New ToolStripContainer()
-    Friend toolStrp As New ToolStrip()
-    Friend myBetsToolStripButton As New ToolStripButton()
-    Friend myBetsOptionsToolStripButton As New ToolStripButton()
+    Public WithEvents pricesPanel As New ToolStripContainer()
+    Public WithEvents toolStrp As New ToolStrip()
+    Public WithEvents myBetsToolStripButton As New ToolStripButton()
+    Public WithEvents myBetsOptionsToolStripButton As New ToolStripButton()
     Friend mirrorSessionToken(5) As String
-    Friend selectMarketClose As New Label()
+    Private WithEvents selectMarketClose As New Label()
     Friend selectMarketBottomPanel As New Panel()
     Friend selectMarketBottomPanel1 As New Panel()
     Friend selectMarketBottomPanel3 As New Panel()
-    Friend selectMarketBottomPanel2 As New Panel()
+    Public WithEvents selectMarketBottomPanel2 As New Panel()
     Friend waitUntilAfterScheduledOff As Boolean = False
     Friend waitUntilAfterActualOff As Boolean = False
     Friend custom1Active As Boolean = False
     Friend betfairInterfaceType As Integer = 0
-    Friend fillKillCheckBox As New CheckBox()
-    Friend fillKillDelay As New NumericUpDown()
+    Public WithEvents fillKillCheckBox As New CheckBox()
+    Public WithEvents fillKillDelay As New NumericUpDown()
     Friend activityLog As New Collection()
     Friend hilitedLabels As New Collection()
     Friend savedTickOffset As Integer = 1
     Friend stdPresetBackStake(5) As MyButton
     Friend stdPresetLayStake(5) As MyButton
-    Friend pricesPanelTableLayoutPanel As New GridPanel(Me)
+    Public WithEvents pricesPanelTableLayoutPanel As New GridPanel(Me)
     Friend betsManagerPanel As New BetsManager(Me)
     Friend silksDesc(0) As String
     Friend horseForm(0) As String
     Friend marketOptionsSaved(0) As marketOptions
-    Friend betsSplitter As New Splitter()
-    Friend marketsSplitter As New Splitter()
-    Friend quickPickSplitter As New Splitter()
+    Private WithEvents betsSplitter As New Splitter()
+    Private WithEvents marketsSplitter As New Splitter()
+    Private WithEvents quickPickSplitter As New Splitter()
     Friend laddersContainer As New MySplitContainer()
     Friend sortedOdds As New ArrayList()
     Friend sortedDividends As New ArrayList()
@@ -82,7 +82,7 @@ Partial Public Class betfairTabPage
     Friend layFavSystemLayed As Boolean = False
     Friend layFavSystemRandom As Boolean = False
     Friend randomClass As New Random()
-    Friend gridInterface As New StandardGridPanel(Me)
+    Public WithEvents gridInterface As New StandardGridPanel(Me)
     Friend priceColX(50) As Integer
     Friend priceColName(50) As String
     Friend priceColY(0) As Integer
@@ -104,17 +104,17 @@ Partial Public Class betfairTabPage
     Friend dutchHedge(0) As Boolean
     Friend excelTriggerMarketNr As Integer = -1
     Friend excelTriggerMarketId As Integer = 0
-    Friend marketsRefreshButton As New MyButton()
-    Friend autoRefreshTickBox As New CheckBox()
-    Friend overrideBackOddsTB As New TextBox()
-    Friend overrideLayOddsTB As New TextBox()
+    Private WithEvents marketsRefreshButton As New MyButton()
+    Private WithEvents autoRefreshTickBox As New CheckBox()
+    Public WithEvents overrideBackOddsTB As New TextBox()
+    Public WithEvents overrideLayOddsTB As New TextBox()
     Friend stopLossSelection As New ComboBox()
-    Friend stopLossComp As New ComboBox()
+    Private WithEvents stopLossComp As New ComboBox()
     Friend stopLossPrice As New ComboBox()
     Friend stopLossBetTypeLabel As New Label()
     Friend stopLossStake As New TextBox()
-    Friend stopLossOffset As New OffsetNumericUpDown()
-    Friend stopLossSubmitButton As New Button()
+    Private WithEvents stopLossOffset As New OffsetNumericUpDown()
+    Private WithEvents stopLossSubmitButton As New Button()
     Friend stopLBets As New StopLossBets()
     Friend betsManagerDisplayed As Boolean = False
     Friend priceHistory(0) As ChartArrayList
@@ -125,31 +125,31 @@ Partial Public Class betfairTabPage
     Friend excelSync As Object = New Object()
     Friend overrideLayLabel As New Label()
     Friend overrideBackLabel As New Label()
-    Friend tickOffsetDelay As New NumericUpDown()
-    Friend gridSortOrder As New MyComboBox()
+    Public WithEvents tickOffsetDelay As New NumericUpDown()
+    Public WithEvents gridSortOrder As New MyComboBox()
     Friend sortOrderLabel As New Label()
-    Friend backOffsetUpDown As New OffsetNumericUpDown()
-    Friend layOffsetUpDown As New OffsetNumericUpDown()
+    Public WithEvents backOffsetUpDown As New OffsetNumericUpDown()
+    Public WithEvents layOffsetUpDown As New OffsetNumericUpDown()
     Friend greyHoundSystem As New GreyhoundSystemStruc()
     Friend layFieldWhenLayMatchedStake(4) As Decimal
     Friend layFieldWhenLayMatchedOdds(4) As Decimal
     Friend laySelecWhenBackMatchedStake(4) As Decimal
     Friend laySelecWhenBackMatchedOdds(4) As Decimal
     Friend excelLogTable As New DataTable()
-    Friend popupLadderButton As New MyButton()
-    Friend ladderXMButton As New MyButton()
+    Private WithEvents popupLadderButton As New MyButton()
+    Private WithEvents ladderXMButton As New MyButton()
     Friend bfWeb As New BetfairWeb()
-    Friend marketSearchButton As New MyButton()
-    Friend marketFavsButton As New MyButton()
+    Private WithEvents marketSearchButton As New MyButton()
+    Private WithEvents marketFavsButton As New MyButton()
     Friend stopWatch As New Stopwatch()
     Friend marketLoadedFlag As New Threading.AutoResetEvent(False)
     Friend unmatchedOdds As New Hashtable()
     Friend bf As New BetfairAPI(True)
     Friend bf1 As New BetfairAPI(True)
-    Friend closeAllButton As New MyButton()
-    Friend altCloseAllButton As New MyButton()
+    Public WithEvents closeAllButton As New MyButton()
+    Public WithEvents altCloseAllButton As New MyButton()
     Friend autoCloseCountDown As New Label()
-    Friend autoCloseCancelButton As New PictureBox()
+    Public WithEvents autoCloseCancelButton As New PictureBox()
     Friend closeAllToolTip As New ToolTip()
     Friend endAutoBetsProcessing As Boolean = False
     Friend refreshLog As New ArrayList()
@@ -166,10 +166,10 @@ Partial Public Class betfairTabPage
     Friend customColGreenUpBets As New Hashtable()
     Friend testExport As Boolean = False
     Friend webBrowser As New EO.WinForm.WebControl()
-    Friend webView1 As New EO.WebBrowser.WebView()
+    Private WithEvents webView1 As New EO.WebBrowser.WebView()
     Friend TabControl2 As New TabControl()
     Friend closeTbsExcelLinks As New ArrayList()
-    Friend fullStreamRefreshTimer As New Timer()
+    Private WithEvents fullStreamRefreshTimer As New Timer()
 
     Public Sub New(firstTab As Boolean, parentTabPage_ As betfairTabPage, layoutRow_ As Integer, Optional pricesWidth As Integer = 0)
         Try

@@ -42,8 +42,8 @@ Partial Public Class exchAPI
             ' never walks the order cache while it is being merged or rebuilt.
             SyncLock betsRefreshSync
                 Dim requestWatch As Stopwatch = New Stopwatch()
-                Dim valreniaListOrdersReq As New Betting_Assistant.valrenia.ListOrdersChangedSinceRequest
-                Dim valreniaListOrdersResp As Betting_Assistant.valrenia.ListOrdersChangedSinceResponse
+                Dim valreniaListOrdersReq As New valrenia.ListOrdersChangedSinceRequest
+                Dim valreniaListOrdersResp As valrenia.ListOrdersChangedSinceResponse
                 Dim startTime As DateTime = Now
                 valreniaExchSecure.Timeout = My.Settings.betsTimeout
                 reqCounter.getRequestDelay(RequestCounter.requestType.getCurrentBets, 0, "")

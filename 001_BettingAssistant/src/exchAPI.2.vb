@@ -22,9 +22,9 @@ Partial Public Class exchAPI
             ' ".com2" selects the B2B host. Any other value is appended to the domain, so ".com"
             ' gives gbextrader.betdaq.com.
             If My.Settings.betdaqServer <> ".com2" Then
-                betdaqExchSecure.Url = "https://gbextrader.betdaq" & My.Settings.betdaqServer & "/v2.0/Secure/SecureService.asmx"
+                betdaqExchSecure.Url = My.Settings.betdaqExchUrl & My.Settings.betdaqServer & "/v2.0/Secure/SecureService.asmx"
             Else
-                betdaqExchSecure.Url = "https://api.betdaqb2b.com/v2.0/Secure/SecureService.asmx"
+                betdaqExchSecure.Url = My.Settings.betdaqB2BUrl & "/v2.0/Secure/SecureService.asmx"
             End If
             betdaqExchSecure.EnableDecompression = True
             Dim blResp As betdaq.GetAccountBalancesResponse = betdaqExchSecure.GetAccountBalances(blReq)
@@ -51,9 +51,9 @@ Partial Public Class exchAPI
                 betdaqExch.ExternalApiHeaderValue.languageCode = "en"
                 betdaqExch.EnableDecompression = True
                 If My.Settings.betdaqServer <> ".com2" Then
-                    betdaqExch.Url = "https://gbextrader.betdaq" & My.Settings.betdaqServer & "/v2.0/ReadOnlyService.asmx"
+                    betdaqExch.Url = My.Settings.betdaqExchUrl & My.Settings.betdaqServer & "/v2.0/ReadOnlyService.asmx"
                 Else
-                    betdaqExch.Url = "https://api.betdaqb2b.com/v2.0/Secure/ReadOnlyService.asmx"
+                    betdaqExch.Url = My.Settings.betdaqB2BUrl & "/v2.0/Secure/ReadOnlyService.asmx"
                 End If
                 ' The stored sequence number is sent and then replaced by the response maximum, so
                 ' the next call carries on from there.

@@ -1,6 +1,6 @@
 Imports System.Security.Cryptography.X509Certificates
 
-Imports JSON.JSON
+Imports Betting_Assistant.JSON.JSON
 
 Imports System.Threading
 Imports System.Web

@@ -19,8 +19,8 @@ Partial Public Class exchAPI
         Dim i As Integer
         Dim eType As EventType
         Dim retHash As DictionaryEntry
-        Dim req As New Betting_Assistant.valrenia.ListTopLevelEventsRequest
-        Dim resp As Betting_Assistant.valrenia.ListTopLevelEventsResponse
+        Dim req As New valrenia.ListTopLevelEventsRequest
+        Dim resp As valrenia.ListTopLevelEventsResponse
 
         Try
             req.WantPlayMarkets = False

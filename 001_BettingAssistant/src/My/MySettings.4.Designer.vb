@@ -6,7 +6,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property showSilksOnLadder() As Boolean
             Get
                 Return CType(Me("showSilksOnLadder"),Boolean)
@@ -19,7 +19,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("2"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property centreLadderAtOdds() As Decimal
             Get
                 Return CType(Me("centreLadderAtOdds"),Decimal)
@@ -32,7 +32,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property centreLadderAtOddsByDefault() As Boolean
             Get
                 Return CType(Me("centreLadderAtOddsByDefault"),Boolean)
@@ -45,7 +45,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property showBelowMinOnLadder() As Boolean
             Get
                 Return CType(Me("showBelowMinOnLadder"),Boolean)
@@ -58,7 +58,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property showGreyhoundInfo() As Boolean
             Get
                 Return CType(Me("showGreyhoundInfo"),Boolean)
@@ -71,7 +71,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property oc_x() As Integer
             Get
                 Return CType(Me("oc_x"),Integer)
@@ -84,7 +84,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property oc_y() As String
             Get
                 Return CType(Me("oc_y"),String)
@@ -97,7 +97,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("500"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property oc_w() As String
             Get
                 Return CType(Me("oc_w"),String)
@@ -110,7 +110,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("500"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property oc_h() As String
             Get
                 Return CType(Me("oc_h"),String)
@@ -123,7 +123,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("510"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property rp_x() As String
             Get
                 Return CType(Me("rp_x"),String)
@@ -136,7 +136,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property rp_y() As String
             Get
                 Return CType(Me("rp_y"),String)
@@ -149,7 +149,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("500"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property rp_w() As String
             Get
                 Return CType(Me("rp_w"),String)
@@ -162,7 +162,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("500"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property rp_h() As String
             Get
                 Return CType(Me("rp_h"),String)
@@ -177,7 +177,7 @@ Namespace My
          Global.System.Configuration.DefaultSettingValueAttribute("<?xml version=""1.0"" encoding=""utf-16""?>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"<ArrayOfString xmlns:xsi=""http://www.w"& _
             "3.org/2001/XMLSchema-instance"" xmlns:xsd=""http://www.w3.org/2001/XMLSchema"">"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"  <string>A"& _
             "ll UK Win (Horse Racing)</string>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)&"</ArrayOfString>"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property autoLoadMarketsList() As Global.System.Collections.Specialized.StringCollection
             Get
                 Return CType(Me("autoLoadMarketsList"),Global.System.Collections.Specialized.StringCollection)
@@ -190,7 +190,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("uk.site.sports.betfair.com"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property betfairWebServer() As String
             Get
                 Return CType(Me("betfairWebServer"),String)
@@ -203,7 +203,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property upgraded() As Boolean
             Get
                 Return CType(Me("upgraded"),Boolean)
@@ -216,7 +216,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property loadWinAndPlaceInPairs() As Boolean
             Get
                 Return CType(Me("loadWinAndPlaceInPairs"),Boolean)
@@ -229,7 +229,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includeBelowMinInMarketDepth() As Boolean
             Get
                 Return CType(Me("includeBelowMinInMarketDepth"),Boolean)
@@ -242,7 +242,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property ladderRowHeight() As Integer
             Get
                 Return CType(Me("ladderRowHeight"),Integer)
@@ -255,7 +255,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Courier"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property ladderFont() As String
             Get
                 Return CType(Me("ladderFont"),String)
@@ -268,7 +268,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("6.5"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property laddderFontSize() As Double
             Get
                 Return CType(Me("laddderFontSize"),Double)
@@ -281,7 +281,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("8000"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property comPort() As String
             Get
                 Return CType(Me("comPort"),String)
@@ -294,7 +294,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property updateTriggerAppendsN() As Boolean
             Get
                 Return CType(Me("updateTriggerAppendsN"),Boolean)
@@ -307,7 +307,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property fieldBetEnableTickOffset() As Boolean
             Get
                 Return CType(Me("fieldBetEnableTickOffset"),Boolean)
@@ -320,7 +320,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property fieldBetEnableStopLoss() As Boolean
             Get
                 Return CType(Me("fieldBetEnableStopLoss"),Boolean)
@@ -333,7 +333,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property fieldBetEnableFillOrKill() As Boolean
             Get
                 Return CType(Me("fieldBetEnableFillOrKill"),Boolean)
@@ -346,7 +346,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includeSPInExcel() As Boolean
             Get
                 Return CType(Me("includeSPInExcel"),Boolean)
@@ -359,7 +359,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includeRaceCardNrInExcel() As Boolean
             Get
                 Return CType(Me("includeRaceCardNrInExcel"),Boolean)
@@ -372,7 +372,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includeFormInExcel() As Boolean
             Get
                 Return CType(Me("includeFormInExcel"),Boolean)
@@ -385,7 +385,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includeDaysSinceLastRunInExcel() As Boolean
             Get
                 Return CType(Me("includeDaysSinceLastRunInExcel"),Boolean)
@@ -398,7 +398,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includeJockeyInExcel() As Boolean
             Get
                 Return CType(Me("includeJockeyInExcel"),Boolean)
@@ -411,7 +411,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includeTrainerInExcel() As Boolean
             Get
                 Return CType(Me("includeTrainerInExcel"),Boolean)
@@ -424,7 +424,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includeAgeWeightInExcel() As Boolean
             Get
                 Return CType(Me("includeAgeWeightInExcel"),Boolean)
@@ -437,7 +437,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includeJockeyClaimInExcel() As Boolean
             Get
                 Return CType(Me("includeJockeyClaimInExcel"),Boolean)
@@ -450,7 +450,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includeWearingInExcel() As Boolean
             Get
                 Return CType(Me("includeWearingInExcel"),Boolean)
@@ -463,7 +463,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includeStallDrawInExcel() As Boolean
             Get
                 Return CType(Me("includeStallDrawInExcel"),Boolean)
@@ -476,7 +476,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("1 minute"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property chartScale() As String
             Get
                 Return CType(Me("chartScale"),String)
@@ -489,7 +489,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property showMovingAverageOnChart() As Boolean
             Get
                 Return CType(Me("showMovingAverageOnChart"),Boolean)
@@ -502,7 +502,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property chartVolumeBarsVisible() As Boolean
             Get
                 Return CType(Me("chartVolumeBarsVisible"),Boolean)
@@ -515,7 +515,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Lime"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property shortMovingAvgColourPopup() As Global.System.Drawing.Color
             Get
                 Return CType(Me("shortMovingAvgColourPopup"),Global.System.Drawing.Color)
@@ -528,7 +528,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Yellow"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property mediumMovingAvgColourPopup() As Global.System.Drawing.Color
             Get
                 Return CType(Me("mediumMovingAvgColourPopup"),Global.System.Drawing.Color)
@@ -541,7 +541,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Magenta"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property longMovingAvgColourPopup() As Global.System.Drawing.Color
             Get
                 Return CType(Me("longMovingAvgColourPopup"),Global.System.Drawing.Color)
@@ -554,7 +554,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Lime"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property shortMovingAvgColourLadder() As Global.System.Drawing.Color
             Get
                 Return CType(Me("shortMovingAvgColourLadder"),Global.System.Drawing.Color)
@@ -567,7 +567,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("DarkOrange"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property mediumMovingAvgColourLadder() As Global.System.Drawing.Color
             Get
                 Return CType(Me("mediumMovingAvgColourLadder"),Global.System.Drawing.Color)
@@ -580,7 +580,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Magenta"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property longMovingAvgColourLadder() As Global.System.Drawing.Color
             Get
                 Return CType(Me("longMovingAvgColourLadder"),Global.System.Drawing.Color)
@@ -593,7 +593,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property ladderAutoSelectFirstPresetStake() As Boolean
             Get
                 Return CType(Me("ladderAutoSelectFirstPresetStake"),Boolean)
@@ -606,7 +606,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property ladderSelectedStake() As Integer
             Get
                 Return CType(Me("ladderSelectedStake"),Integer)
@@ -619,7 +619,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("6"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property ladderSelectedStake2() As Integer
             Get
                 Return CType(Me("ladderSelectedStake2"),Integer)
@@ -632,7 +632,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("12"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property ladderSelectedStake3() As Integer
             Get
                 Return CType(Me("ladderSelectedStake3"),Integer)
@@ -645,7 +645,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property unmatchedBetsInLiab() As Boolean
             Get
                 Return CType(Me("unmatchedBetsInLiab"),Boolean)
@@ -658,7 +658,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property playSuspendedSound() As Boolean
             Get
                 Return CType(Me("playSuspendedSound"),Boolean)
@@ -671,7 +671,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property play30SecondSound() As Boolean
             Get
                 Return CType(Me("play30SecondSound"),Boolean)
@@ -684,7 +684,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property includePreSettledInfoInExcelBetResults() As Boolean
             Get
                 Return CType(Me("includePreSettledInfoInExcelBetResults"),Boolean)
@@ -697,7 +697,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property customColOffsetOdds1() As Decimal
             Get
                 Return CType(Me("customColOffsetOdds1"),Decimal)
@@ -710,7 +710,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property customColOffsetOdds2() As Decimal
             Get
                 Return CType(Me("customColOffsetOdds2"),Decimal)
@@ -723,7 +723,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property customColOffsetOdds3() As Decimal
             Get
                 Return CType(Me("customColOffsetOdds3"),Decimal)
@@ -736,7 +736,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property customColOffsetOdds4() As Decimal
             Get
                 Return CType(Me("customColOffsetOdds4"),Decimal)
@@ -749,7 +749,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property customColOffsetOdds5() As Decimal
             Get
                 Return CType(Me("customColOffsetOdds5"),Decimal)
@@ -762,7 +762,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property customColOffsetOdds6() As Decimal
             Get
                 Return CType(Me("customColOffsetOdds6"),Decimal)
@@ -775,7 +775,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property customColOffsetOdds7() As Decimal
             Get
                 Return CType(Me("customColOffsetOdds7"),Decimal)
@@ -788,7 +788,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0"),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property customColOffsetOdds8() As Decimal
             Get
                 Return CType(Me("customColOffsetOdds8"),Decimal)

@@ -9,7 +9,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds1() As Decimal
             Get
@@ -22,7 +22,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds2() As Decimal
             Get
@@ -35,7 +35,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds3() As Decimal
             Get
@@ -48,7 +48,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds4() As Decimal
             Get
@@ -61,7 +61,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds5() As Decimal
             Get
@@ -74,7 +74,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds6() As Decimal
             Get
@@ -87,7 +87,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds7() As Decimal
             Get
@@ -100,7 +100,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds8() As Decimal
             Get
@@ -113,7 +113,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds9() As Decimal
             Get
@@ -126,7 +126,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds10() As Decimal
             Get
@@ -139,7 +139,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds11() As Decimal
             Get
@@ -152,7 +152,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds12() As Decimal
             Get
@@ -165,7 +165,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds13() As Decimal
             Get
@@ -178,7 +178,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds14() As Decimal
             Get
@@ -191,7 +191,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds15() As Decimal
             Get
@@ -204,7 +204,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds16() As Decimal
             Get
@@ -217,7 +217,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds17() As Decimal
             Get
@@ -230,7 +230,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds18() As Decimal
             Get
@@ -243,7 +243,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds19() As Decimal
             Get
@@ -256,7 +256,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds20() As Decimal
             Get
@@ -269,7 +269,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds21() As Decimal
             Get
@@ -282,7 +282,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds22() As Decimal
             Get
@@ -295,7 +295,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds23() As Decimal
             Get
@@ -308,7 +308,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property customColLayFieldOdds24() As Decimal
             Get
@@ -321,7 +321,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property includeDogMFInExcel() As Boolean
             Get
@@ -334,7 +334,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property F3CancelsUnmatched() As Boolean
             Get
@@ -347,7 +347,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property F11TogglesTickOffset() As Boolean
             Get
@@ -360,7 +360,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property F12TogglesStopLoss() As Boolean
             Get
@@ -373,7 +373,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property ladderTakeLevelProfitHotKeyEnabled() As Boolean
             Get
@@ -386,7 +386,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property ladderCancelBackBetsHotKeyEnabled() As Boolean
             Get
@@ -399,7 +399,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property ladderCancelLayBetsHotKeyEnabled() As Boolean
             Get
@@ -412,7 +412,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property ladderInterfaceLadderWidth() As Integer
             Get
@@ -425,7 +425,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property ladderPopUp_X() As Integer
             Get
@@ -438,7 +438,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property ladderPopUp_Y() As Integer
             Get
@@ -451,7 +451,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property tickOffsetWaitFullMatch() As Boolean
             Get
@@ -464,7 +464,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property mouseWheelScrollsGrid() As Boolean
             Get
@@ -477,7 +477,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property mouseOverHilitesQuickPick() As Boolean
             Get
@@ -490,7 +490,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property allowWebLogin() As Boolean
             Get
@@ -503,7 +503,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property gridDisplayIndexes() As Global.System.Collections.Specialized.StringCollection
             Get
                 Return CType(Me("gridDisplayIndexes"),Global.System.Collections.Specialized.StringCollection)
@@ -515,7 +515,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider))>  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider))>  _
         Public Property gridDisplayWidths() As Global.System.Collections.Specialized.StringCollection
             Get
                 Return CType(Me("gridDisplayWidths"),Global.System.Collections.Specialized.StringCollection)
@@ -527,7 +527,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property myBetsSelectionNameClickPlacesBet() As Boolean
             Get
@@ -540,7 +540,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property avgMatchedPriceColVisible() As Boolean
             Get
@@ -553,7 +553,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("5")>  _
         Public Property formToolTipDelay() As Integer
             Get
@@ -566,7 +566,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property stretchSilksImage() As Boolean
             Get
@@ -579,7 +579,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property retainQuickPickList() As Boolean
             Get
@@ -592,7 +592,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("A1")>  _
         Public Property excelOriginCell() As String
             Get
@@ -605,7 +605,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property ladderPopupShowTransCounter() As Boolean
             Get
@@ -618,7 +618,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
         Public Property balanceRefreshRate() As Integer
             Get
@@ -631,7 +631,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property includeSelecIDInExcel() As Boolean
             Get
@@ -644,7 +644,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("1")>  _
         Public Property stopLossChaseDelay() As Decimal
             Get
@@ -657,7 +657,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property includeSilksURLInExcel() As Boolean
             Get
@@ -670,7 +670,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("White")>  _
         Public Property chartBGColour() As Global.System.Drawing.Color
             Get
@@ -688,7 +688,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Black")>  _
         Public Property chartAxisColour() As Global.System.Drawing.Color
             Get
@@ -706,7 +706,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property chartHorizGridLines() As Boolean
             Get
@@ -719,7 +719,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property chartVertGridLines() As Boolean
             Get
@@ -732,7 +732,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property chartShowSelectionDropDown() As Boolean
             Get
@@ -745,7 +745,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property chartShowTimeScrollBar() As Boolean
             Get
@@ -758,7 +758,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Cyan")>  _
         Public Property chartBollingerBandsColour() As Global.System.Drawing.Color
             Get
@@ -776,7 +776,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property chartCandleShowMovingAverage() As Boolean
             Get
@@ -789,7 +789,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property lastPriceBollinger() As Boolean
             Get
@@ -802,7 +802,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.PortableSettingsProvider)),  _
+         Global.System.Configuration.SettingsProviderAttribute(GetType(Global.Betting_Assistant.PortableSettingsProvider)),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property candleBollinger() As Boolean
             Get

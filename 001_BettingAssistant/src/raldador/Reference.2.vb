@@ -20,7 +20,7 @@ Namespace raldador
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.9032.0"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
-    Public Class getGrussMessageCompletedEventArgs
+    Public Class getRaldadorMessageCompletedEventArgs
         Inherits System.ComponentModel.AsyncCompletedEventArgs
         
         ''' <summary>

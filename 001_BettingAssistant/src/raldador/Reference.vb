@@ -124,7 +124,7 @@ Namespace raldador
             MyBase.New
             ' This goes through the shadowing Url setter below, not straight to the base property.
             ' Setting the address before the local test is needed, because the test reads Me.Url.
-            Me.Url = "https://www.raldador-software.co.uk/SilksService.asmx"
+            Me.Url = My.MySettings.Default.Betting_Assistant_raldador_Service1
             ' The default address uses https with no port, so its port is 443, which is below
             ' 1024. This test is therefore False, and the Else branch runs for that address.
             If (Me.IsLocalFileSystemWebService(Me.Url) = true) Then
