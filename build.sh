@@ -14,7 +14,8 @@ for p in 002_IRemoteLib/src/IRemoteLib.vbproj \
          006_RegisterCom/src/RegisterCom.csproj \
          003_BABetdaqUpdater/src/BABetdaqUpdater.vbproj \
          004_BABetdaqLauncher/src/BABetdaqLauncher.vbproj \
-         stubs/VendorStub/VendorStub.vbproj; do
+         stubs/VendorStub/VendorStub.vbproj \
+         stubs/BetdaqStub/BetdaqStub.vbproj; do
   echo "== build $p"
   dotnet build -nologo -clp:ErrorsOnly "$p" || status=1
 done

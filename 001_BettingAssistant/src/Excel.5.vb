@@ -14,7 +14,6 @@ Partial Public Class Excel
                 Dim ss As String
                 ss = ""
                 Dim i As Integer
-                Dim xltype As Type = Type.GetTypeFromProgID("Excel.Application")
                 ' r and c are filled from tb.excelCell; the control cell is read relative to them.
                 excelRefToRowCol(tb.excelCell, r, c)
                 'read active market index from spreadsheet

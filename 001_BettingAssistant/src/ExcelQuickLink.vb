@@ -110,11 +110,11 @@ Public Class ExcelQuickLink
         End Try
     End Sub
     ''' <summary>
-    ''' Returns the text after the last backslash, for example "C:\Bets\Race.xlsx" gives
+    ''' Returns the text after the last backslash or slash, for example "C:\Bets\Race.xlsx" gives
     ''' "Race.xlsx". An empty path gives "".
     ''' </summary>
     Private Function extractWorkbookName(ByVal wb As String) As String
-        Dim words As String() = Split(wb, "\")
+        Dim words As String() = Split(Replace(wb, "/", "\"), "\")
         If words.Length <> 0 Then
             Return words(words.Length - 1)
         Else

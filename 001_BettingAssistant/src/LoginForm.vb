@@ -197,8 +197,12 @@ Public Class LoginForm
     End Sub
 
     Private Sub LoginForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
-        SetActiveWindow(Me.Handle)
-        SetForegroundWindow(Me.Handle)
+        Try
+            SetActiveWindow(Me.Handle)
+            SetForegroundWindow(Me.Handle)
+        Catch ex As EntryPointNotFoundException
+            'user32 has no such entry under Mono; the dialog still takes the focus below
+        End Try
         Me.Select()
         If userId.TabIndex = 1 Then
             userId.Focus()

@@ -72,6 +72,7 @@ Public Class Main
         reqCounter = New RequestCounter(True, "", reqCounterSync)
         listSelecTradesReqCounter = New RequestCounter(False, "", listSelecTradesCounterSync)
         server = New RemoteLib
+        server.startServer()
         bfWeb = New BetfairWeb
 
         Me.Text = appName & " (" & programVersion & ") - " & userName & IIf(currentProfile <> "Default", " [" & currentProfile & "]", "")
@@ -99,6 +100,8 @@ Public Class Main
         TabControl1.TabPages.Add(firstTab)
         TabControl1.SelectTab(firstTab)
         setBettingOptionsBackColor()
+        'shown over the first tab once the window itself is shown
+        selectMarketTreeFrm.Visible = False
     End Sub
 
     Private Sub Main_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
@@ -199,6 +202,8 @@ Public Class Main
                     msg = "Login refused by the exchange (" & resp.errorCode.ToString & ")."
             End Select
             logDiagnostic(Nothing, "Login failed: " & resp.errorCode.ToString)
+            'the next try offers the profile again
+            releaseProfile()
             If MsgBox(msg, MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation, "Login") = MsgBoxResult.Cancel Then
                 Return False
             End If
@@ -216,10 +221,7 @@ Public Class Main
             m.Close()
             Return False
         End If
-        If Not IsNothing(profileMutex) Then
-            profileMutex.ReleaseMutex()
-            profileMutex.Close()
-        End If
+        releaseProfile()
         profileMutex = m
         currentProfile = profile
         Dim key As String = IIf(profile = "Default", "", profile)
@@ -230,6 +232,17 @@ Public Class Main
         End If
         Return True
     End Function
+
+    Private Sub releaseProfile()
+        If Not IsNothing(profileMutex) Then
+            Try
+                profileMutex.ReleaseMutex()
+                profileMutex.Close()
+            Catch ex As Exception
+            End Try
+            profileMutex = Nothing
+        End If
+    End Sub
 
     Private Sub applyProxy()
         If My.Settings.useProxyServer And Trim(My.Settings.proxyServer) <> "" Then
@@ -272,14 +285,7 @@ Public Class Main
     End Sub
 
     Private Sub Main_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        If Not IsNothing(profileMutex) Then
-            Try
-                profileMutex.ReleaseMutex()
-                profileMutex.Close()
-            Catch ex As Exception
-            End Try
-            profileMutex = Nothing
-        End If
+        releaseProfile()
     End Sub
 
     Private Sub exitMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles exitMenuItem.Click

@@ -218,7 +218,7 @@ Partial Public Class exchAPI
         Dim streamPricesString As String
 
         'could force deciaml point to be fullstop when converting doubles to string here
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
         ' The culture is switched so that CStr writes numbers into the request JSON with "."
         ' decimals.
         System.Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.NumberDecimalSeparator = "."

@@ -1,0 +1,175 @@
+Imports System.IO
+Imports System.Threading
+Imports OfficeOpenXml
+Imports Xunit
+Imports Betting_Assistant
+
+' 001's Excel link (the Excel class) on the Excel stand-in (stubs/ExcelStub): a tab linked to a sheet of a
+' workbook file writes its prices into the sheet, and a trigger typed into the sheet places a bet at the
+' exchange stand-in (stubs/BetdaqStub), whose ref comes back into the sheet. The workbook is read back
+' from the saved file, and the trigger is written into the file as a person editing it would.
+' Needs Xvfb (DISPLAY) and MONO_IOMAP=all, as the start command does.
+Public Class ExcelTests
+
+    ' The win market at Ascot of the stand-in's data file, and its first two runners.
+    Private Const marketId As String = "3000101"
+    Private Shared ReadOnly runners As String()() = {
+        New String() {"40001001", "Silver Arrow", "2.5", "2.52"},
+        New String() {"40001002", "Northern Comet", "4", "4.1"}}
+
+    ' Prices of the linked tab appear in the sheet from its origin cell A1: names from row 5 in column A,
+    ' best back odds and money in F and G, best lay odds in H.
+    <Fact>
+    Public Sub PricesOfTheLinkedTabAreWrittenIntoTheSheet()
+        Dim book = newWorkbook()
+        Dim tb = linkedTab(book, False)
+        ' The first update after the market changed only resets; the second writes.
+        refresh(tb)
+        refresh(tb)
+        Using p As New ExcelPackage(New FileInfo(book))
+            Dim ws = p.Workbook.Worksheets("Prices")
+            Assert.Equal("Ascot test market", ws.Cells("A1").Value)
+            Assert.Equal("Selection name", ws.Cells("A4").Value)
+            Assert.Equal("Silver Arrow", ws.Cells("A5").Value)
+            Assert.Equal(2.5, ws.Cells("F5").Value)
+            Assert.Equal(120.0, ws.Cells("G5").Value)
+            Assert.Equal(2.52, ws.Cells("H5").Value)
+            Assert.Equal("Northern Comet", ws.Cells("A6").Value)
+            Assert.Equal(4.0, ws.Cells("F6").Value)
+        End Using
+    End Sub
+
+    ' BACK in the trigger column (Q), odds in R and stake in S of Silver Arrow's row: the next update places
+    ' the bet at the exchange and writes its ref into the bet ref column (T).
+    <Fact>
+    Public Sub TriggerInTheSheetPlacesABetAndWritesItsRef()
+        Dim exchPort = freePort()
+        Dim exchThread As New Thread(Sub() BetdaqStub.Program.Main({exchPort.ToString(), "--data", stubData()}))
+        exchThread.IsBackground = True
+        exchThread.Start()
+        Dim s = Betting_Assistant.My.MySettings.Default
+        s.betdaqExchUrl = "http://127.0.0.1:" & exchPort & "/stand-in"
+        s.betdaqServer = ".com"
+        s.excelBetsAsync = False
+        Dim login As LoginResp = Nothing
+        For attempt = 1 To 50
+            login = New exchAPI().loginBetdaq("stubuser", "stubpass")
+            If login.errorCode = LoginErrorEnum.OK Then Exit For
+            Thread.Sleep(100)
+        Next
+        Assert.Equal(LoginErrorEnum.OK, login.errorCode)
+
+        Dim book = newWorkbook()
+        Dim tb = linkedTab(book, True)
+        refresh(tb)
+        refresh(tb)
+        Using p As New ExcelPackage(New FileInfo(book))
+            Dim ws = p.Workbook.Worksheets("Prices")
+            Assert.Equal("Trigger", ws.Cells("Q4").Value)
+            ws.Cells("Q5").Value = "BACK"
+            ws.Cells("R5").Value = 2.5
+            ws.Cells("S5").Value = 2.0
+            p.Save()
+        End Using
+        refresh(tb)
+
+        Dim ref As Object
+        Using p As New ExcelPackage(New FileInfo(book))
+            ref = p.Workbook.Worksheets("Prices").Cells("T5").Value
+        End Using
+        Assert.True(Val(Convert.ToString(ref, Globalization.CultureInfo.InvariantCulture)) > 0, "no bet ref in T5: " & Convert.ToString(ref))
+        Dim placed = New exchAPI().getBets({CLng(Val(Convert.ToString(ref, Globalization.CultureInfo.InvariantCulture))).ToString}, False)
+        Assert.Equal(40001001, placed(0).bet.selectionId)
+        Assert.Equal(BetTypeEnum.B, placed(0).bet.betType)
+    End Sub
+
+    ' A workbook file with an empty sheet "Prices", as a person would make it before linking it.
+    Private Shared Function newWorkbook() As String
+        Dim dir = Path.Combine(Path.GetTempPath(), "excel-tests-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim book = Path.Combine(dir, "Link.xlsx")
+        Using p As New ExcelPackage(New FileInfo(book))
+            p.Workbook.Worksheets.Add("Prices")
+            p.Save()
+        End Using
+        Return book
+    End Function
+
+    ' A tab showing the test market, linked to the sheet "Prices" of the workbook at A1 as Quick Link
+    ' leaves it (ExcelQuickLink.logMarketsThread).
+    Private Shared Function linkedTab(book As String, triggeredBetting As Boolean) As betfairTabPage
+        ' Main makes the request counter at start.
+        If Module1.reqCounter Is Nothing Then Module1.reqCounter = New RequestCounter(True, "", Module1.reqCounterSync)
+        Dim tb As New betfairTabPage(False, Nothing, 0)
+        tb.currentMarketId = marketId
+        tb.lastMarketIdRefreshed = marketId
+        tb.currentMarket = "Ascot test market"
+        tb.marketDetails = New Market With {.marketId = CInt(marketId), .name = tb.currentMarket}
+        Dim rs As New List(Of Runner)
+        tb.refreshPricesObj = New RefreshPrices(tb)
+        tb.refreshBetsObj = New RefreshBets(tb)
+        For Each r In runners
+            rs.Add(New Runner With {.selectionId = CInt(r(0)), .name = r(1), .handicap = 0})
+            Dim prices As New SelectionPrices With {.selectionId = CInt(r(0)), .selectionName = r(1)}
+            For level = 0 To 2
+                prices.backOdds.Add(CDec(Val(r(2)))) : prices.backAmounts.Add(120D)
+                prices.layOdds.Add(CDec(Val(r(3)))) : prices.layAmounts.Add(80D)
+            Next
+            tb.refreshPricesObj.marketPricesDecomp.runnerTable(r(0) & "_0") = prices
+            Dim row = tb.BetsData.NewRow()
+            row("Selection") = r(1)
+            row("SelectionId") = r(0)
+            row("MarketId") = marketId
+            row("SubMarket") = "0"
+            row("Back Odds 3") = "" : row("Back Odds 2") = ""
+            row("Back Odds 1") = New NumericString(r(2) & vbLf & "£120")
+            row("Lay Odds 1") = New NumericString(r(3) & vbLf & "£80")
+            row("Lay Odds 2") = "" : row("Lay Odds 3") = ""
+            row("reductionFactor") = "0" : row("lastMatched") = r(2) : row("totalMatched") = New NumericString("500")
+            tb.BetsData.Rows.Add(row)
+        Next
+        tb.marketDetails.runners = rs.ToArray()
+        tb.excelFileName = book
+        tb.excelWorkBook = Path.GetFileName(book)
+        tb.excelSheet = "Prices"
+        tb.excelCell = "A1"
+        tb.enableTriggeredBetting = triggeredBetting
+        tb.xl = New Excel
+        tb.xl.tb = tb
+        tb.xlLinkActive = True
+        Return tb
+    End Function
+
+    ' One update of the sheet by the tab's Excel link, waited for.
+    Private Shared Sub refresh(tb As betfairTabPage)
+        Dim before = tb.xl.lastExcelUpdateTime
+        tb.xl.requestRefresh()
+        Dim deadline = Date.Now.AddSeconds(60)
+        While tb.xl.lastExcelUpdateTime = before AndAlso Date.Now < deadline
+            Thread.Sleep(50)
+        End While
+        Assert.NotEqual(before, tb.xl.lastExcelUpdateTime)
+    End Sub
+
+    Private Shared Function freePort() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Return port
+    End Function
+
+    ' The exchange stand-in's data file: beside the test assembly, else in the checkout's stubs folder.
+    Private Shared Function stubData() As String
+        Dim beside = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "betdaq-data.txt")
+        If File.Exists(beside) Then Return beside
+        Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While d IsNot Nothing
+            Dim f = Path.Combine(d.FullName, "stubs", "BetdaqStub", "betdaq-data.txt")
+            If File.Exists(f) Then Return f
+            d = d.Parent
+        End While
+        Return beside
+    End Function
+
+End Class
