@@ -15,13 +15,11 @@ for p in 002_IRemoteLib/src/IRemoteLib.vbproj \
          003_BABetdaqUpdater/src/BABetdaqUpdater.vbproj \
          004_BABetdaqLauncher/src/BABetdaqLauncher.vbproj \
          stubs/VendorStub/VendorStub.vbproj \
-         stubs/BetdaqStub/BetdaqStub.vbproj; do
+         stubs/BetdaqStub/BetdaqStub.vbproj \
+         001_BettingAssistant/src/BettingAssistant.vbproj; do
   echo "== build $p"
   dotnet build -nologo -clp:ErrorsOnly "$p" || status=1
 done
-# 001 does not compile yet: it is built apart and only its error count is printed.
-n=$(dotnet build -nologo -clp:ErrorsOnly 001_BettingAssistant/src/BettingAssistant.vbproj 2>&1 | grep -E "error [A-Z]+[0-9]+" | sort -u | wc -l)
-echo "001: $n errors"
 passed=0; failed=0
 if [ $status -eq 0 ]; then
   out=$(xvfb-run -a dotnet test -nologo tests/Tests.vbproj 2>&1); rc=$?

@@ -389,7 +389,7 @@ Public Class Dashboard
                     market = Val(cell.relatedObject) ' The reference ID to the marketsData HashTable
                     marketName = cell.row.cells.Item("market").stringValue(0) ' The market name stored in column "market"
                     If MsgBox("Are you sure you want to cash in market " & marketName, MsgBoxStyle.YesNo, "Cash in portfolio") = MsgBoxResult.Yes Then
-                        Me.PortfolioSummary1.greenUpIndividualMarket(market)
+                        Me.PortfolioSummary1.greenUpIndividualMarket(market, 0)
                     End If
                 Case "market" ' A market was clicked.
                     market = Val(cell.relatedObject) ' The reference ID to the marketsData HashTable
@@ -461,12 +461,12 @@ Public Class Dashboard
         Try
             Dim removeCancelledBetD As removeCancelledBetDeleg
 
-            Me.bf.cancelBets(bets, bets(0).marketId, False, , ausWallet)
+            Me.bf.cancelBets(bets, bets(0).marketId, False, 0, ausWallet, 30000)
 
             ' The bet is read back after the cancel. Its row is removed at once only when nothing
             ' was matched. A partly matched bet stays until a refresh no longer lists it as
             ' unmatched.
-            If Me.bf.getBet(bets(0).betId, ausWallet, False).bet.matchedSize = 0 Then
+            If Me.bf.getBet(bets(0).betId, ausWallet, False, 30000, False).bet.matchedSize = 0 Then
                 ' If didn't get matched at all, lets remove it from the dashboard
                 removeCancelledBetD = AddressOf removeCancelledBet
                 ' Invoke blocks this thread until the UI thread has run removeCancelledBet.

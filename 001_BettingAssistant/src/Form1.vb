@@ -399,8 +399,8 @@ Partial Public Class betfairTabPage
             ' The market tree form belongs to top-level pages only, and it is left alone while the
             ' page is being built.
             If IsNothing(parentTabPage) And Not beingCreated Then
-                ' Owner is cleared while the form is shown and moved, then set back to MainForm.
-                MainForm.selectMarketTreeFrm.Owner = Nothing
+                ' The form stays owned by MainForm while it is shown and moved: under Mono, clearing
+                ' the Owner of a shown form hides its window for good.
                 If Not MainForm.selectMarketTreeFrm.Visible Then
                     MainForm.selectMarketTreeFrm.Visible = True
                 End If

@@ -22,7 +22,16 @@ Partial Public Class Main
     Private Sub preferencesMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles preferencesMenuItem.Click
         Dim frm As New Preferences
         frm.tb = selectedTab()
-        frm.ShowDialog(Me)
+        If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        'what the dialog leaves to its caller: a changed proxy, and price streaming switched on or off
+        If frm.proxyServerChanged Then applyProxy()
+        If frm.streamPricesChanged And Not IsNothing(exchAPI.bqStream) Then
+            If My.Settings.streamPrices Then
+                exchAPI.bqStream.subscribeAllMarkets()
+            Else
+                exchAPI.bqStream.stopStreaming()
+            End If
+        End If
     End Sub
 
     ''' <summary>
@@ -184,39 +193,48 @@ Partial Public Class Main
 
     ''' <summary>
     ''' Quick pick auto select, as the selected tab's selectMarketTimer reads it: 29 moves on at the
-    ''' scheduled off, 59 at the actual off (in play, suspended or closed), 30 a set time before
-    ''' the off. Clicking the ticked item turns auto select off.
+    ''' scheduled off and 59 at the actual off (in play, or suspended or closed after the start);
+    ''' the two exclude each other. 30 moves on a set number of minutes before the off, alone or
+    ''' ahead of one of the waits ("Auto n min wait SO"). Clicking a ticked item turns it off.
     ''' </summary>
     Private Sub MenuItem29_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem29.Click
-        setAutoSelect(0, Not MenuItem29.Checked)
+        Dim tb As betfairTabPage = selectedTab()
+        If IsNothing(tb) Then Exit Sub
+        tb.waitUntilAfterScheduledOff = Not tb.waitUntilAfterScheduledOff
+        If tb.waitUntilAfterScheduledOff Then tb.waitUntilAfterActualOff = False
+        autoSelectChanged(tb)
     End Sub
 
     Private Sub MenuItem59_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem59.Click
-        setAutoSelect(1, Not MenuItem59.Checked)
+        Dim tb As betfairTabPage = selectedTab()
+        If IsNothing(tb) Then Exit Sub
+        tb.waitUntilAfterActualOff = Not tb.waitUntilAfterActualOff
+        If tb.waitUntilAfterActualOff Then tb.waitUntilAfterScheduledOff = False
+        autoSelectChanged(tb)
     End Sub
 
     Private Sub MenuItem30_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem30.Click
-        setAutoSelect(2, Not MenuItem30.Checked)
-    End Sub
-
-    Private Sub setAutoSelect(ByVal selectType As Integer, ByVal turnOn As Boolean)
         Dim tb As betfairTabPage = selectedTab()
         If IsNothing(tb) Then Exit Sub
-        If turnOn And selectType = 2 Then
-            Dim answer As String = InputBox("Seconds before the off to select the next market", "Time before off", CStr(tb.selectMarketOffset))
+        If tb.autoSelectMarkets Then
+            tb.autoSelectMarkets = False
+        Else
+            Dim answer As String = InputBox("Minutes before the off to select the next market", "Time before off", CStr(tb.selectMarketOffset))
             If Trim(answer) = "" Then Exit Sub
             tb.selectMarketOffset = getVal(answer)
+            tb.autoSelectMarkets = True
         End If
-        tb.waitUntilAfterScheduledOff = turnOn And selectType = 0
-        tb.waitUntilAfterActualOff = turnOn And selectType = 1
-        tb.autoSelectMarkets = turnOn And selectType = 2
+        autoSelectChanged(tb)
+    End Sub
+
+    Private Sub autoSelectChanged(ByVal tb As betfairTabPage)
         showAutoSelect(tb)
         tb.updateQuickPickIndicators()
     End Sub
 
     Private Sub showAutoSelect(ByVal tb As betfairTabPage)
-        MenuItem29.Checked = tb.waitUntilAfterScheduledOff And Not tb.autoSelectMarkets
-        MenuItem59.Checked = tb.waitUntilAfterActualOff And Not tb.autoSelectMarkets
+        MenuItem29.Checked = tb.waitUntilAfterScheduledOff
+        MenuItem59.Checked = tb.waitUntilAfterActualOff
         MenuItem30.Checked = tb.autoSelectMarkets
     End Sub
 
@@ -246,6 +264,20 @@ Partial Public Class Main
         End If
     End Sub
 
+    ''' <summary>
+    ''' Activates custom system 1 on the selected tab: after a lay of the field is matched, the tab
+    ''' cancels the remaining lays and backs the matched runner at these odds and stake.
+    ''' </summary>
+    Private Sub custom1MenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles custom1MenuItem.Click
+        Dim tb As betfairTabPage = selectedTab()
+        If IsNothing(tb) Then Exit Sub
+        Dim frm As New Custom1
+        If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        tb.custom1BackStake = getVal(frm.BackStake.Text)
+        tb.custom1BackOdds = getVal(frm.BackOdds.Text)
+        tb.custom1Active = True
+    End Sub
+
     'the dialogs below set values that no engine in the program reads; they open as they are
     Private Sub layFavSysMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles layFavSysMenuItem.Click
         Dim frm As New LayFavSysForm
@@ -254,11 +286,6 @@ Partial Public Class Main
 
     Private Sub greyhoundSystemMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles greyhoundSystemMenuItem.Click
         Dim frm As New GreyhoundSystem
-        frm.ShowDialog(Me)
-    End Sub
-
-    Private Sub custom1MenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles custom1MenuItem.Click
-        Dim frm As New Custom1
         frm.ShowDialog(Me)
     End Sub
 
@@ -274,8 +301,28 @@ Partial Public Class Main
 
     Private Sub mirrorBetsMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mirrorBetsMenuItem.Click
         Dim frm As New MirrorBets
-        frm.ShowDialog(Me)
+        'six accounts; bet placement reads them from mirrorUserName, mirrorBackPerc and mirrorLayPerc
+        For i As Integer = 0 To 5
+            If mirrorUserName(i) <> "" Then
+                mirrorControl(frm, "UserId", i).Text = mirrorUserName(i)
+                mirrorControl(frm, "Password", i).Text = mirrorPassword(i)
+                CType(mirrorControl(frm, "BackPercentage", i), NumericUpDown).Value = mirrorBackPerc(i)
+                CType(mirrorControl(frm, "LayPercentage", i), NumericUpDown).Value = mirrorLayPerc(i)
+            End If
+        Next
+        If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        For i As Integer = 0 To 5
+            mirrorUserName(i) = Trim(mirrorControl(frm, "UserId", i).Text)
+            mirrorPassword(i) = mirrorControl(frm, "Password", i).Text
+            mirrorBackPerc(i) = CType(mirrorControl(frm, "BackPercentage", i), NumericUpDown).Value
+            mirrorLayPerc(i) = CType(mirrorControl(frm, "LayPercentage", i), NumericUpDown).Value
+        Next
     End Sub
+
+    'the dialog's controls of account i (0 to 5) are named UserId1, Password1, ... UserId6
+    Private Function mirrorControl(ByVal frm As MirrorBets, ByVal name As String, ByVal i As Integer) As Control
+        Return frm.Controls.Find(name & (i + 1).ToString, True)(0)
+    End Function
 
 #End Region
 

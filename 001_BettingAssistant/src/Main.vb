@@ -89,23 +89,23 @@ Public Class Main
 
         keyboardEvents = New ApplicationLevelKeyboardEvents
         AddHandler Preferences.preferencesChanged, AddressOf preferences_preferencesChanged
-
-        'the market tree window has to be loaded before the first tab, which lists the markets into it
-        selectMarketTreeFrm = New SelectMarketTreeForm
-        selectMarketTreeFrm.Show(Me)
-        selectMarketTreeFrm.Visible = False
-
-        Dim firstTab As New betfairTabPage(True, Nothing, 0)
-        firstTab.isFirstTab = True
-        TabControl1.TabPages.Add(firstTab)
-        TabControl1.SelectTab(firstTab)
-        setBettingOptionsBackColor()
-        'shown over the first tab once the window itself is shown
-        selectMarketTreeFrm.Visible = False
     End Sub
 
+    ''' <summary>
+    ''' The market tree and the first tab are built once the window's handle stands: the tree is
+    ''' listed on a worker thread that hands its result over through MainForm.Invoke.
+    ''' </summary>
     Private Sub Main_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         If loggedIn Then
+            'the market tree window has to be loaded before the first tab, which lists the markets into it
+            selectMarketTreeFrm = New SelectMarketTreeForm
+            selectMarketTreeFrm.Show(Me)
+
+            Dim firstTab As New betfairTabPage(True, Nothing, 0)
+            firstTab.isFirstTab = True
+            TabControl1.TabPages.Add(firstTab)
+            TabControl1.SelectTab(firstTab)
+            setBettingOptionsBackColor()
             resetMarketTree()
             If showReadMeOnOpen Then
                 Dim frm As New Read_me

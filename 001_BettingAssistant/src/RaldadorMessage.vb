@@ -11,6 +11,17 @@ Public Class RaldadorMessage
     Dim message As String
     Dim subject As String
 
+    ''' <summary>
+    ''' Polling starts with the item: a first poll after 10 s, every 30 minutes after it (see
+    ''' updateTimer_Elapsed).
+    ''' </summary>
+    Public Sub New()
+        MyBase.New()
+        updateTimer.Interval = 10000
+        updateTimer.AutoReset = True
+        updateTimer.Start()
+    End Sub
+
     ' https://stackoverflow.com/questions/943813/cross-thread-vb-net-calling-form-method-from-separate-threads-using-invoke-sub?rq=1
     ' use Invoke to get org thread to execute the requierd sub
     Private Delegate Sub setMessageDeleg()

@@ -63,11 +63,11 @@ Partial Public Class exchAPI
             ' If listMarketBook returned no markets, only slot 0 is filled with a CLOSED market,
             ' and the other slots stay Nothing.
             If marketDetail.Count >= 1 Then
-                For Each mId As String In marketId
+                For Each mktId As String In marketId
                     ' A market missing from either response yields Nothing here. Indexing into it
                     ' throws, and the catch reports API_ERROR.
-                    mDetail = marketDetailDict("1." & mId)
-                    mCat = marketCatalogueDict("1." & mId)
+                    mDetail = marketDetailDict("1." & mktId)
+                    mCat = marketCatalogueDict("1." & mktId)
                     rArr = {}
                     rrArr = {}
                     r = r + 1

@@ -318,6 +318,7 @@ Partial Public Class exchAPI
                         If v.maxTradeId > item.fromTradeId Then item.fromTradeId = v.maxTradeId
                     Next
                 End If
+                item.fromTradeIdSpecified = item.fromTradeId > 0
                 items.Add(item)
             Next
             req.selectionRequests = items.ToArray
@@ -352,8 +353,9 @@ Partial Public Class exchAPI
                             v.totalMatchedAmount += Math.Round(tr.backersStake, 2)
                         Next
                     End If
+                    ' The next request asks only for trades after the last one counted here.
                     For Each v As myVolumeInfo In vols
-                        If st.maxTradeId > v.maxTradeId Then v.maxTradeId = st.maxTradeId
+                        If st.maxTradeIdReturned > v.maxTradeId Then v.maxTradeId = st.maxTradeIdReturned
                     Next
                     vols.Sort()
                     Dim amount As Decimal = 0, amountP As Decimal = 0
@@ -371,6 +373,130 @@ Partial Public Class exchAPI
             logDiagnostic(Nothing, "Error getting Betdaq traded volume: " & ex.ToString, Nothing)
         End Try
     End Sub
+
+#End Region
+
+#Region "Twins of the other exchanges' branches"
+
+    ''' <summary>
+    ''' One market from the Betfair catalogue (the dispatcher's Betfair branch).
+    ''' </summary>
+    Private Function getMarketBetfair(ByVal marketId As String, ByVal ausMarket As Boolean, ByVal locale As String, ByVal timeout As Integer) As GetMarketResp
+        Dim resps() As GetMarketResp = getMarketsBetfair(New String() {marketId}, ausMarket, locale, timeout)
+        If IsNothing(resps) OrElse resps.Length = 0 Then Return Nothing
+        Return resps(0)
+    End Function
+
+    ''' <summary>
+    ''' Moves Betfair bets to their new prices with replaceOrders. Each bet's replacement gets a
+    ''' new bet id, which is reported as newBetId.
+    ''' </summary>
+    Private Function updateOrdersBetfair(ByVal marketId As String, ByVal ausMarket As Boolean, ByVal orders() As UpdateBets, ByVal timeOut As Integer) As UpdateBetsResp
+        Dim currentCI As System.Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
+        Dim resp As New UpdateBetsResp
+        Try
+            Dim sURL As String = apiURL
+            Dim marketIdPrefix As Byte = 1
+            If ausMarket Then
+                sURL = apiAusURL
+                marketIdPrefix = 2
+            End If
+            Dim postData As String = "{""marketId"":""" & marketIdPrefix & "." & marketId & """,""instructions"":["
+            For n As Integer = 0 To orders.Length - 1
+                If n > 0 Then postData &= ","
+                postData &= "{""betId"":""" & orders(n).betId & """,""newPrice"":" & orders(n).newPrice.GetValueOrDefault & "}"
+            Next
+            postData &= "]}"
+            stopWatch.Reset()
+            stopWatch.Start()
+            Dim result As String = doPostData(sURL & "replaceOrders/", postData, timeOut, True, False, Nothing, "")
+            stopWatch.Stop()
+            responseTime = stopWatch.ElapsedMilliseconds
+            Dim jResp As Object = JSON.JSON.JsonDecode(result)
+            If jResp("status") = "SUCCESS" Or jResp("status") = "PROCESSED_WITH_ERRORS" Then
+                resp.errorCode = UpdateBetsErrorEnum.OK
+                ReDim resp.betResults(orders.Length - 1)
+                For n As Integer = 0 To orders.Length - 1
+                    resp.betResults(n) = New UpdateBetsResult
+                    resp.betResults(n).betId = orders(n).betId
+                    Dim report As Object = jResp("instructionReports")(n)
+                    If report("status").ToString = "SUCCESS" Then
+                        resp.betResults(n).success = True
+                        resp.betResults(n).resultCode = UpdateBetsResultEnum.OK
+                        resp.betResults(n).newBetId = CLng(report("placeInstructionReport")("betId"))
+                        resp.betResults(n).newPrice = orders(n).newPrice
+                        resp.betResults(n).newSize = orders(n).newSize
+                    Else
+                        resp.betResults(n).success = False
+                        resp.betResults(n).resultCode = UpdateBetsResultEnum.BET_TAKEN_OR_LAPSED
+                    End If
+                Next
+            Else
+                logDiagnostic(Nothing, "replaceOrders error json:" & result, Nothing)
+                resp.errorCode = UpdateBetsErrorEnum.API_ERROR
+            End If
+        Catch ex As Exception
+            logDiagnostic(Nothing, ex.ToString, Nothing)
+            resp.errorCode = UpdateBetsErrorEnum.API_ERROR
+        Finally
+            Thread.CurrentThread.CurrentCulture = currentCI
+        End Try
+        Return resp
+    End Function
+
+    ''' <summary>
+    ''' Prices of a Valrenia market from GetPrices, compressed like the Betdaq ones (the Valrenia
+    ''' twin of getPricesBetdaq; Valrenia has no price stream and no traded volume here).
+    ''' </summary>
+    Private Function getPricesValrenia(marketId As Integer, ausMarket As Boolean, includeFullDepth As Boolean, includeTradedVol As Boolean, tb As betfairTabPage,
+                                       timeout As Integer, ByRef resultCode As String, ladderDepth As Integer, waitForTradedVolume As Boolean) As String
+        Try
+            Dim startTime As Date = Now
+            Dim getPricesReq As New valrenia.GetPricesRequest
+            getPricesReq.MarketIds = New Long() {CLng(marketId)}
+            getPricesReq.NumberAgainstPricesRequired = ladderDepth
+            getPricesReq.NumberForPricesRequired = ladderDepth
+            If includeFullDepth Then
+                getPricesReq.NumberAgainstPricesRequired = -1
+                getPricesReq.NumberForPricesRequired = -1
+            End If
+            getPricesReq.ThresholdAmount = 0
+            getPricesReq.WantMarketMatchedAmount = True
+            getPricesReq.WantMarketMatchedAmountSpecified = True
+            getPricesReq.WantSelectionMatchedDetails = True
+            getPricesReq.WantSelectionMatchedDetailsSpecified = True
+            getPricesReq.WantSelectionsMatchedAmounts = True
+            getPricesReq.WantSelectionsMatchedAmountsSpecified = True
+            If Not IsNothing(tb) Then
+                reqCounter.getRequestDelay(RequestCounter.requestType.getMarketPricesCompressed, My.Settings.throttleLimit, tb.currentMarket)
+            Else
+                reqCounter.getRequestDelay(RequestCounter.requestType.getMarketPricesCompressed, My.Settings.throttleLimit, "")
+            End If
+            valreniaExch.Timeout = timeout
+            stopWatch.Reset()
+            stopWatch.Start()
+            Dim getPricesResp As valrenia.GetPricesResponse
+            Try
+                getPricesResp = valreniaExch.GetPrices(getPricesReq)
+            Catch ex As Exception
+                Throw New Exception("GetPrices timeout")
+            Finally
+                SyncLock respCounter
+                    respCounter.updateExcessCount(Now)
+                End SyncLock
+                valreniaExch.Timeout = 30000
+            End Try
+            stopWatch.Stop()
+            responseTime = stopWatch.ElapsedMilliseconds
+            pricesResponseTimes.addResponseTime(startTime, CInt(responseTime), timeout, ResponseTimesData.reqType.prices, -1, -1, Date.MinValue, Date.MinValue, -1, "", 0)
+            If includeFullDepth Or ladderDepth > 3 Then compressMarketDepthValrenia(getPricesResp.MarketPrices(0), tb)
+            Return compressValreniaPrices(getPricesResp, includeTradedVol, tb)
+        Catch ex As Exception
+            resultCode = "API_ERROR"
+        End Try
+        Return ""
+    End Function
 
 #End Region
 

@@ -379,7 +379,8 @@ jmp:
     ''' <summary>
     ''' Records are separated by "|" and end with a trailing separator, so the last split element is
     ''' skipped. Each record needs at least 27 "~" fields. Field 21 is "0" for runners and "1" for
-    ''' non-runners, and non-runners are kept only when includeNonRunners is set.
+    ''' non-runners, and non-runners are kept only when includeNonRunners is set. Each runner keeps
+    ''' its record's index (the row placeBet's selecId names); a skipped non-runner leaves Nothing there.
     ''' </summary>
     Public Function getPrices() As Object()
         Init()
@@ -394,7 +395,7 @@ jmp:
                     res = Split(r(n), "~")
                     If res(21) = "0" Or (res(21) = "1" And inclNonRunners) Then
                         c += 1
-                        ReDim Preserve prices(c)
+                        ReDim Preserve prices(n)
                         prices(n) = New Price
                         prices(n).selection = res(0)
                         prices(n).backOdds3 = getVal(res(1))
@@ -681,7 +682,7 @@ jmp:
             Return result
         Catch ex As Exception
             Dim result As Object = New UpdateBetResult
-            result.returnCode = "UNKNOWN ERROR"
+            result.resultCode = "UNKNOWN ERROR"
             Return result
         End Try
     End Function

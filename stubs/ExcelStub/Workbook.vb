@@ -64,7 +64,18 @@ Namespace ExcelStub
         Friend Function Current() As ExcelPackage
             If closed Then Throw New InvalidOperationException("The workbook " & Name & " is closed.")
             Dim info As New FileInfo(path_)
-            If info.Exists AndAlso (info.LastWriteTimeUtc <> stampTime OrElse info.Length <> stampLength) Then load()
+            If info.Exists AndAlso (info.LastWriteTimeUtc <> stampTime OrElse info.Length <> stampLength) Then
+                ' A file that another program is still writing cannot be read yet: a few tries, then the
+                ' contents read last are used and the file is tried again at the next call.
+                For attempt = 1 To 5
+                    Try
+                        load()
+                        Exit For
+                    Catch ex As Exception
+                        Threading.Thread.Sleep(50)
+                    End Try
+                Next
+            End If
             Return package
         End Function
 
@@ -88,8 +99,11 @@ Namespace ExcelStub
         End Sub
 
         Private Sub load()
+            Dim fresh As New ExcelPackage(New FileInfo(path_))
+            ' Reading the workbook part makes a broken file fail here, before the old contents are let go.
+            fresh.Workbook.Worksheets.Count.ToString()
             If package IsNot Nothing Then package.Dispose()
-            package = New ExcelPackage(New FileInfo(path_))
+            package = fresh
             stamp()
         End Sub
 

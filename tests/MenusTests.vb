@@ -1,0 +1,459 @@
+Imports System.IO
+Imports System.Runtime.InteropServices
+Imports System.Threading
+Imports System.Windows.Forms
+Imports Xunit
+Imports Betting_Assistant
+
+' The main window's menus and the screens only they open (Main.Menus.vb). One main window runs for
+' the whole class (MainWindowFixture): it logs in to the exchange stand-in (stubs/BetdaqStub), loads
+' the market tree, and each test works it through its menu items and the screens they open, on the
+' window's own thread. The vendor service is the stand-in of stubs/VendorStub. Needs Xvfb (DISPLAY)
+' and MONO_IOMAP=all, as the start command does.
+<Collection("Main window")>
+Public Class MenusTests
+    Implements IClassFixture(Of MainWindowFixture)
+
+    Private ReadOnly w As MainWindowFixture
+
+    Public Sub New(ByVal fixture As MainWindowFixture)
+        w = fixture
+    End Sub
+
+#Region "File menu"
+
+    ' OK in the preferences saves the settings (read back from the profile's file) and the main
+    ' window raises preferencesChanged, which the ladders listen to.
+    <Fact>
+    Public Sub PreferencesOkSavesTheSettingAndRaisesPreferencesChanged()
+        Dim raised As Integer = 0
+        Dim handler As New Main.preferencesChangedEventHandler(Sub() raised += 1)
+        w.OnUi(Sub() AddHandler w.Window.preferencesChanged, handler)
+        Dim newValue As Integer = If(Betting_Assistant.My.MySettings.Default.secondsFromEventStartAlert = 42, 43, 42)
+
+        Dim frm = w.ClickForDialog(Of Preferences)(w.Window.preferencesMenuItem)
+        w.OnUi(Sub()
+                   frm.SecondsFromEventStartUD.Value = newValue
+                   frm.Button2.PerformClick()
+               End Sub)
+        w.WaitUntil(Function() w.OnUi(Function() Not frm.Visible))
+        w.OnUi(Sub() RemoveHandler w.Window.preferencesChanged, handler)
+
+        Assert.Equal(1, raised)
+        Betting_Assistant.My.MySettings.Default.secondsFromEventStartAlert = 0
+        Betting_Assistant.My.MySettings.Default.Reload()
+        Assert.Equal(newValue, CInt(Betting_Assistant.My.MySettings.Default.secondsFromEventStartAlert))
+    End Sub
+
+    ' The colour preferences' defaults button colours the options panel of every tab.
+    <Fact>
+    Public Sub ColourPrefsDefaultsColourTheTabsOptionsPanels()
+        Dim frm = w.ClickForDialog(Of ColorPrefs)(w.Window.colourPrefsMenuItem)
+        w.OnUi(Sub()
+                   frm.Button2.PerformClick()
+                   frm.Button1.PerformClick()
+               End Sub)
+        Dim expected = Drawing.Color.FromArgb(231, 150, 250)
+        Assert.Equal(expected.ToArgb(), w.OnUi(Function() w.FirstTab.masterTopPanel.BackColor.ToArgb()))
+    End Sub
+
+#End Region
+
+#Region "View menu"
+
+    ' The grid and ladder items switch the selected tab's interface and tick the one shown.
+    <Fact>
+    Public Sub InterfaceItemsSwitchTheTabBetweenLadderAndGrid()
+        Dim tb = w.OpenMarket(3000101)
+        w.OnUi(Sub() w.Window.MenuItem42.PerformClick())
+        Assert.Equal(1, w.OnUi(Function() tb.betfairInterfaceType))
+        Assert.True(w.OnUi(Function() w.Window.MenuItem42.Checked))
+        w.OnUi(Sub() w.Window.MenuItem41.PerformClick())
+        Assert.Equal(0, w.OnUi(Function() tb.betfairInterfaceType))
+        Assert.True(w.OnUi(Function() w.Window.MenuItem41.Checked))
+    End Sub
+
+    ' The sound notifications item turns the selected tab's sound alerts on and off and shows it.
+    <Fact>
+    Public Sub SoundNotificationsItemTogglesTheTabsSoundAlerts()
+        Dim tb = w.OpenMarket(3000101)
+        Dim was = w.OnUi(Function() tb.soundNotificationsEnabled)
+        w.OnUi(Sub() w.Window.soundNotificationsMenuItem.PerformClick())
+        Assert.Equal(Not was, w.OnUi(Function() tb.soundNotificationsEnabled))
+        Assert.Equal(Not was, w.OnUi(Function() w.Window.soundNotificationsMenuItem.Checked))
+    End Sub
+
+    ' The bookmaking screen lists the runners of the market shown, each with its book share.
+    <Fact>
+    Public Sub BookmakingListsTheRunnersOfTheMarketShown()
+        w.OpenMarket(3000101)
+        w.WaitUntil(Function() w.OnUi(Function() w.Window.TabControl1.SelectedTab IsNot Nothing AndAlso
+                                          CType(w.Window.TabControl1.SelectedTab, betfairTabPage).getOdds(CType(w.Window.TabControl1.SelectedTab, betfairTabPage).BetsData.Rows(0)("Back Odds 1").ToString) > 0))
+        w.OnUi(Sub() w.Window.bookmakingMenuItem.PerformClick())
+        Dim frm = w.WaitForForm(Of Bookmaking)()
+        Dim rows = w.OnUi(Function() frm.BookGrid.Rows.Count)
+        Dim first = w.OnUi(Function() CStr(frm.BookGrid.Rows(0).Cells("Selection").Value))
+        w.OnUi(Sub() frm.Close())
+        Assert.Equal(7, rows)
+        Assert.Equal("Silver Arrow", first)
+    End Sub
+
+    ' The transaction log shows the program's transaction log (transCounter.transLog).
+    <Fact>
+    Public Sub TransactionLogShowsTheLoggedTransactions()
+        w.OnUi(Sub() transCounter.addTransLog(1, Now, "9001", "Back Silver Arrow @ 2.5", "OK", 120, "", "", "2.5", "2.52", "", ""))
+        w.OnUi(Sub() w.Window.transactionLogMenuItem.PerformClick())
+        Dim frm = w.WaitForForm(Of TransactionLog)()
+        Dim shown = w.OnUi(Function() frm.logGrid.Rows.Count)
+        w.OnUi(Sub() frm.Close())
+        Assert.True(shown >= 1, "the transaction log is empty")
+    End Sub
+
+    ' The refresh log shows the selected tab's refresh log.
+    <Fact>
+    Public Sub RefreshLogShowsTheTabsLog()
+        Dim tb = w.OpenMarket(3000101)
+        w.OnUi(Sub()
+                   SyncLock tb.refreshLog.SyncRoot
+                       tb.refreshLog.Add("refresh test line")
+                   End SyncLock
+               End Sub)
+        w.OnUi(Sub() w.Window.refreshLogMenuItem.PerformClick())
+        Dim frm = w.WaitForForm(Of RefreshLog)()
+        Dim text = w.OnUi(Function() frm.LogText.Text)
+        w.OnUi(Sub() frm.Close())
+        Assert.Contains("refresh test line", text)
+    End Sub
+
+    ' The performance screen sets the price refresh timeout and opens the response-time chart.
+    <Fact>
+    Public Sub PerformanceSetsTheTimeoutAndOpensItsChart()
+        w.OnUi(Sub() w.Window.performanceMenuItem.PerformClick())
+        Dim frm = w.WaitForForm(Of Performance)()
+        Dim v = w.OnUi(Function() Math.Min(frm.UKPricesTimeout.Maximum, frm.UKPricesTimeout.Minimum + 500))
+        w.OnUi(Sub()
+                   frm.UKPricesTimeout.Value = v
+                   frm.Button2.PerformClick()
+               End Sub)
+        Dim chart = w.WaitForForm(Of ResponseTimesChart)()
+        w.OnUi(Sub()
+                   chart.Close()
+                   frm.Close()
+               End Sub)
+        Assert.Equal(v, CInt(Betting_Assistant.My.MySettings.Default.pricesTimeout))
+    End Sub
+
+#End Region
+
+#Region "Markets menu"
+
+    ' The quick pick auto-select items set the flags the selected tab's selectMarketTimer reads:
+    ' 29 = wait until the scheduled off, 59 = wait until the actual off; the two exclude each other.
+    <Fact>
+    Public Sub AutoSelectItemsSetTheTabsWaitFlags()
+        Dim tb = w.OpenMarket(3000101)
+        w.OnUi(Sub() w.Window.MenuItem29.PerformClick())
+        Assert.True(w.OnUi(Function() tb.waitUntilAfterScheduledOff))
+        Assert.True(w.OnUi(Function() w.Window.MenuItem29.Checked))
+        Assert.Contains("Wait SO", w.OnUi(Function() tb.quickPickPanel.Text))
+        w.OnUi(Sub() w.Window.MenuItem59.PerformClick())
+        Assert.False(w.OnUi(Function() tb.waitUntilAfterScheduledOff))
+        Assert.True(w.OnUi(Function() tb.waitUntilAfterActualOff))
+        Assert.False(w.OnUi(Function() w.Window.MenuItem29.Checked))
+        Assert.True(w.OnUi(Function() w.Window.MenuItem59.Checked))
+        w.OnUi(Sub() w.Window.MenuItem59.PerformClick())
+        Assert.False(w.OnUi(Function() tb.waitUntilAfterActualOff))
+    End Sub
+
+    ' Find and add markets: the ticked markets of the search open together in the selected tab.
+    <Fact>
+    Public Sub SearchAddMarketsOpensTheTickedMarketsInTheTab()
+        Dim tb = w.NewEmptyTab()
+        Dim frm = w.ClickForDialog(Of SearchAddMarkets)(w.Window.searchAddMarketsMenuItem)
+        Dim found = w.OnUi(Function()
+                               frm.FromTime.Value = Now.Date
+                               frm.ToTime.Value = Now.Date.AddDays(2).AddSeconds(-1)
+                               frm.SearchKey.Text = "Over/Under"
+                               frm.Button1.PerformClick()
+                               Return frm.SearchResults.Items.Count
+                           End Function)
+        w.OnUi(Sub() frm.OKButton.PerformClick())
+        Assert.Equal(2, found)
+        w.WaitUntil(Function() w.OnUi(Function() tb.TabControl2.TabCount = 1 AndAlso Not tb.couponIsLoading))
+        Dim ids = w.OnUi(Function() {tb.currentMarketId, CType(tb.TabControl2.TabPages(0), betfairTabPage).currentMarketId})
+        Assert.Contains("3000113", ids)
+        Assert.Contains("3000115", ids)
+    End Sub
+
+    ' The over/under coupon opens every soccer over/under 2.5 market of the exchange in the tab.
+    <Fact>
+    Public Sub OverUnderCouponOpensTheExchangesMarkets()
+        Dim tb = w.NewEmptyTab()
+        w.OnUi(Sub() w.Window.soccerOverUnderCouponMenuItem.PerformClick())
+        w.WaitUntil(Function() w.OnUi(Function() tb.TabControl2.TabCount = 1 AndAlso Not tb.couponIsLoading))
+        Dim ids = w.OnUi(Function() {tb.currentMarketId, CType(tb.TabControl2.TabPages(0), betfairTabPage).currentMarketId})
+        Assert.Contains("3000113", ids)
+        Assert.Contains("3000115", ids)
+    End Sub
+
+#End Region
+
+#Region "Tools menu"
+
+    ' The mirror bets dialog's accounts are kept for bet placement (mirrorUserName, mirrorBackPerc,
+    ' mirrorLayPerc) and shown again when it reopens.
+    <Fact>
+    Public Sub MirrorBetsKeepsTheAccountsForBetPlacement()
+        Dim frm = w.ClickForDialog(Of MirrorBets)(w.Window.mirrorBetsMenuItem)
+        w.OnUi(Sub()
+                   frm.UserId2.Text = "mirror2"
+                   frm.Password2.Text = "pw2"
+                   frm.BackPercentage2.Value = 50
+                   frm.LayPercentage2.Value = 25
+                   frm.OKButton.PerformClick()
+               End Sub)
+        w.WaitUntil(Function() w.OnUi(Function() Not frm.Visible))
+        Assert.Equal("mirror2", Module1.mirrorUserName(1))
+        Assert.Equal(50, Module1.mirrorBackPerc(1))
+        Assert.Equal(25, Module1.mirrorLayPerc(1))
+
+        Dim again = w.ClickForDialog(Of MirrorBets)(w.Window.mirrorBetsMenuItem)
+        Dim shown = w.OnUi(Function() again.UserId2.Text)
+        w.OnUi(Sub() again.CancelBtn.PerformClick())
+        Assert.Equal("mirror2", shown)
+        Module1.mirrorUserName(1) = ""
+    End Sub
+
+    ' Custom system 1 is activated on the selected tab with the back odds and stake given.
+    <Fact>
+    Public Sub Custom1ActivatesTheSystemOnTheTab()
+        Dim tb = w.OpenMarket(3000101)
+        Dim frm = w.ClickForDialog(Of Custom1)(w.Window.custom1MenuItem)
+        w.OnUi(Sub()
+                   frm.BackStake.Text = "4"
+                   frm.BackOdds.Text = "3.5"
+                   frm.Button1.PerformClick()
+               End Sub)
+        w.WaitUntil(Function() w.OnUi(Function() tb.custom1Active))
+        Assert.Equal(4D, w.OnUi(Function() tb.custom1BackStake))
+        Assert.Equal(3.5D, w.OnUi(Function() tb.custom1BackOdds))
+        w.OnUi(Sub() tb.custom1Active = False)
+    End Sub
+
+#End Region
+
+#Region "Excel menu"
+
+    ' The link activity screen shows the selected tab's Excel activity log.
+    <Fact>
+    Public Sub ExcelLinkActivityShowsTheTabsLog()
+        Dim tb = w.OpenMarket(3000101)
+        w.OnUi(Sub() tb.excelActivityLogAdd("excel test line"))
+        w.OnUi(Sub() w.Window.excelLinkActivityMenuItem.PerformClick())
+        Dim frm = w.WaitForForm(Of ExcelLinkActivity)()
+        Dim text = w.OnUi(Function() frm.TextBox1.Text)
+        w.OnUi(Sub() frm.Close())
+        Assert.Contains("excel test line", text)
+    End Sub
+
+#End Region
+
+#Region "Help and vendor messages"
+
+    ' The vendor's current message appears as a menu bar item; closing it with "remove" stores its
+    ' id so that it is not shown again.
+    <Fact>
+    Public Sub VendorMessageShowsOnTheMenuAndIsRemembered()
+        Dim item As RaldadorMessage = Nothing
+        w.WaitUntil(Function() w.OnUi(Function()
+                                          item = w.Window.MainMenu1.MenuItems.OfType(Of RaldadorMessage)().FirstOrDefault()
+                                          Return item IsNot Nothing AndAlso item.Visible
+                                      End Function), 60)
+        Assert.Equal("Message from the vendor stand-in", w.OnUi(Function() item.Text))
+        w.OnUi(Sub() w.Window.BeginInvoke(New Action(Sub() item.PerformClick())))
+        Dim box = w.WaitForForm(Of RaldadorMessageBox)()
+        w.OnUi(Sub() box.DialogResult = DialogResult.Cancel)
+        w.WaitUntil(Function() w.OnUi(Function() Not item.Visible))
+        Assert.Equal(1L, CLng(Betting_Assistant.My.MySettings.Default.lastRaldadorMessageId))
+    End Sub
+
+    ' The licence check behind the subscription screen: the vendor service refuses, so the user is
+    ' neither registered nor within a subscription.
+    <Fact>
+    Public Sub SubscriptionCheckLeavesTheUserUnregisteredWhenTheServiceRefuses()
+        w.OnUi(Sub() w.Window.checkRegistration("stubuser", False))
+        Assert.False(Module1.registered)
+        Assert.True(Module1.subexpired)
+    End Sub
+
+#End Region
+
+End Class
+
+<CollectionDefinition("Main window", DisableParallelization:=True)>
+Public Class MainWindowCollection
+End Class
+
+''' <summary>
+''' One main window for a test class: the exchange and vendor stand-ins on free ports, the settings
+''' pointed at them, the window run on its own STA thread and logged in as the stand-in's user.
+''' </summary>
+Public Class MainWindowFixture
+    Implements IDisposable
+
+    Public Window As Main
+    Private ReadOnly ui As Thread
+    Private ReadOnly vendor As VendorStub.VendorServer
+    Private failure As Exception
+
+    ' The program loads its pictures from the resources of Application.ExecutablePath, which Mono
+    ' takes from the process's first argument: in the test host that is the host's exe. The
+    ' argument is pointed at the program's exe beside the tests, as when the program runs itself.
+    <DllImport("__Internal", EntryPoint:="mono_runtime_set_main_args")>
+    Private Shared Function setMainArgs(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
+
+    Public Sub New()
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            setMainArgs(1, {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Betting Assistant Betdaq.exe")})
+        End If
+        Dim exchPort = freePort()
+        Dim exchThread As New Thread(Sub() BetdaqStub.Program.Main({exchPort.ToString(), "--data", checkoutFile("stubs", "BetdaqStub", "betdaq-data.txt")}))
+        exchThread.IsBackground = True
+        exchThread.Start()
+        vendor = New VendorStub.VendorServer(New VendorStub.VendorOptions With {
+            .Port = freePort(), .MessagesFile = checkoutFile("stubs", "VendorStub", "data", "messages.txt")})
+        vendor.Start()
+        Dim s = Betting_Assistant.My.MySettings.Default
+        s.betdaqExchUrl = "http://127.0.0.1:" & exchPort & "/stand-in"
+        s.betdaqServer = ".com"
+        s("Betting_Assistant_raldador_Service1") = vendor.Url
+        s.lastRaldadorMessageId = 0
+        s.enableCOM = True ' the window publishes its COM server at start (ComTests)
+
+        Dim ready As Boolean = False
+        ui = New Thread(
+            Sub()
+                Try
+                    Dim watch As New System.Windows.Forms.Timer With {.Interval = 250}
+                    Dim mainForm As Main = Betting_Assistant.My.MyProject.Forms.Main
+                    Window = mainForm
+                    AddHandler watch.Tick,
+                        Sub()
+                            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                If TypeOf f Is LoginForm AndAlso f.Visible Then
+                                    Dim lf = CType(f, LoginForm)
+                                    lf.userId.Text = "stubuser"
+                                    lf.password.Text = "stubpass"
+                                    lf.Button1.PerformClick()
+                                End If
+                            Next
+                            If Not IsNothing(mainForm.selectMarketTreeFrm) AndAlso Not IsNothing(mainForm.selectMarketTreeFrm.selectMarketTree) AndAlso
+                               mainForm.selectMarketTreeFrm.selectMarketTree.Nodes.Count > 0 AndAlso
+                               mainForm.selectMarketTreeFrm.selectMarketTree.updateComplete Then
+                                watch.Stop()
+                                ready = True
+                            End If
+                        End Sub
+                    watch.Start()
+                    Application.Run(mainForm)
+                Catch ex As Exception
+                    failure = ex
+                End Try
+            End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
+        ui.Start()
+        WaitUntil(Function() ready Or failure IsNot Nothing Or Not ui.IsAlive, 120)
+        If failure IsNot Nothing Then Throw failure
+        If Not ready Then Throw New Exception("the main window did not start")
+    End Sub
+
+    Public Function OnUi(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(Window.Invoke(f), T)
+    End Function
+
+    Public Sub OnUi(ByVal a As Action)
+        Window.Invoke(a)
+    End Sub
+
+    ''' <summary>Waits (up to the seconds given) for the condition, polling it.</summary>
+    Public Sub WaitUntil(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 30)
+        Dim until = Date.Now.AddSeconds(seconds)
+        Do
+            If condition() Then Exit Sub
+            Thread.Sleep(100)
+        Loop While Date.Now < until
+        Assert.True(condition(), "timed out waiting")
+    End Sub
+
+    ''' <summary>The visible form of the type, once it shows.</summary>
+    Public Function WaitForForm(Of TForm As Form)() As TForm
+        Dim found As TForm = Nothing
+        WaitUntil(Function()
+                      found = OnUi(Function() Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(f) f.Visible))
+                      Return found IsNot Nothing
+                  End Function)
+        Return found
+    End Function
+
+    ''' <summary>Clicks a menu item whose handler shows a modal dialog, and returns the dialog.</summary>
+    Public Function ClickForDialog(Of TForm As Form)(ByVal item As MenuItem) As TForm
+        Window.BeginInvoke(New Action(Sub() item.PerformClick()))
+        Return WaitForForm(Of TForm)()
+    End Function
+
+    Public ReadOnly Property FirstTab As betfairTabPage
+        Get
+            Return CType(Window.TabControl1.TabPages(0), betfairTabPage)
+        End Get
+    End Property
+
+    ''' <summary>Opens the market in a tab of its own (or selects the tab that shows it) and waits for its runners.</summary>
+    Public Function OpenMarket(ByVal marketId As Integer) As betfairTabPage
+        OnUi(Sub() Window.openMarketInNewTab(Window.selectMarketTreeFrm.selectMarketTree.getNodeByMarketId(marketId, False)))
+        WaitUntil(Function() OnUi(Function() CType(Window.TabControl1.SelectedTab, betfairTabPage).currentMarketId = marketId.ToString AndAlso
+                                         CType(Window.TabControl1.SelectedTab, betfairTabPage).BetsData.Rows.Count > 0))
+        Return OnUi(Function() CType(Window.TabControl1.SelectedTab, betfairTabPage))
+    End Function
+
+    ''' <summary>A new empty tab, selected.</summary>
+    Public Function NewEmptyTab() As betfairTabPage
+        Return OnUi(Function()
+                        Dim tb = Window.newTabPage(True)
+                        Window.TabControl1.SelectTab(tb)
+                        Return tb
+                    End Function)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            If ui.IsAlive Then
+                Window.BeginInvoke(New Action(Sub() Window.Close()))
+                ui.Join(60000)
+            End If
+        Catch ex As Exception
+        End Try
+        vendor.Stop()
+    End Sub
+
+    Private Shared Function freePort() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Return port
+    End Function
+
+    ''' <summary>A file of the checkout, found from the test assembly's folder upwards.</summary>
+    Private Shared Function checkoutFile(ByVal ParamArray parts() As String) As String
+        Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While d IsNot Nothing
+            Dim f = Path.Combine({d.FullName}.Concat(parts).ToArray())
+            If File.Exists(f) Then Return f
+            d = d.Parent
+        End While
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, parts.Last())
+    End Function
+
+End Class
