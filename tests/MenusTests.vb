@@ -29,20 +29,22 @@ Public Class MenusTests
         Dim raised As Integer = 0
         Dim handler As New Main.preferencesChangedEventHandler(Sub() raised += 1)
         w.OnUi(Sub() AddHandler w.Window.preferencesChanged, handler)
-        Dim newValue As Integer = If(Betting_Assistant.My.MySettings.Default.secondsFromEventStartAlert = 42, 43, 42)
+        Dim newValue As Boolean = Not Betting_Assistant.My.MySettings.Default.quickPickOnlyToday
 
         Dim frm = w.ClickForDialog(Of Preferences)(w.Window.preferencesMenuItem)
+        Dim shownStake = w.OnUi(Function() frm.backStake.Text)
         w.OnUi(Sub()
-                   frm.SecondsFromEventStartUD.Value = newValue
+                   frm.OnlyToday.Checked = newValue
                    frm.Button2.PerformClick()
                End Sub)
         w.WaitUntil(Function() w.OnUi(Function() Not frm.Visible))
         w.OnUi(Sub() RemoveHandler w.Window.preferencesChanged, handler)
 
+        Assert.Equal(Module1.defaultBackStake, shownStake)
         Assert.Equal(1, raised)
-        Betting_Assistant.My.MySettings.Default.secondsFromEventStartAlert = 0
+        Betting_Assistant.My.MySettings.Default.quickPickOnlyToday = Not newValue
         Betting_Assistant.My.MySettings.Default.Reload()
-        Assert.Equal(newValue, CInt(Betting_Assistant.My.MySettings.Default.secondsFromEventStartAlert))
+        Assert.Equal(newValue, CBool(Betting_Assistant.My.MySettings.Default.quickPickOnlyToday))
     End Sub
 
     ' The colour preferences' defaults button colours the options panel of every tab.
@@ -87,8 +89,6 @@ Public Class MenusTests
     <Fact>
     Public Sub BookmakingListsTheRunnersOfTheMarketShown()
         w.OpenMarket(3000101)
-        w.WaitUntil(Function() w.OnUi(Function() w.Window.TabControl1.SelectedTab IsNot Nothing AndAlso
-                                          CType(w.Window.TabControl1.SelectedTab, betfairTabPage).getOdds(CType(w.Window.TabControl1.SelectedTab, betfairTabPage).BetsData.Rows(0)("Back Odds 1").ToString) > 0))
         w.OnUi(Sub() w.Window.bookmakingMenuItem.PerformClick())
         Dim frm = w.WaitForForm(Of Bookmaking)()
         Dim rows = w.OnUi(Function() frm.BookGrid.Rows.Count)
@@ -281,9 +281,13 @@ Public Class MenusTests
     ' neither registered nor within a subscription.
     <Fact>
     Public Sub SubscriptionCheckLeavesTheUserUnregisteredWhenTheServiceRefuses()
+        Module1.registered = True
+        Module1.subexpired = False
+        Module1.daysLeft = 30
         w.OnUi(Sub() w.Window.checkRegistration("stubuser", False))
         Assert.False(Module1.registered)
         Assert.True(Module1.subexpired)
+        Assert.Equal(0, CInt(Module1.daysLeft))
     End Sub
 
 #End Region

@@ -9,10 +9,20 @@ Imports Betting_Assistant
 ' stand-in of stubs/VendorStub. Needs Xvfb (DISPLAY) and MONO_IOMAP=all, as the start command does.
 Public Class StartTests
 
+    ' The program loads its pictures from the resources of Application.ExecutablePath, which Mono
+    ' takes from the process's first argument: in the test host that is the host's exe. The
+    ' argument is pointed at the program's exe beside the tests, as when the program runs itself.
+    <Runtime.InteropServices.DllImport("__Internal", EntryPoint:="mono_runtime_set_main_args")>
+    Private Shared Function setMainArgs(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
+
     ' A wrong password is refused with a message offering Retry; the right one logs in, the market
     ' tree fills from the exchange, the first tab stands in the window, and closing the window logs out.
     <Fact>
     Public Sub StartLogsInFillsMarketTreeAndLogsOutOnClose()
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            setMainArgs(1, {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Betting Assistant Betdaq.exe")})
+        End If
         Dim exchPort = freePort()
         Dim exchThread As New Thread(Sub() BetdaqStub.Program.Main({exchPort.ToString(), "--data", stubData()}))
         exchThread.IsBackground = True
@@ -30,6 +40,7 @@ Public Class StartTests
             Dim tokenWhileOpen As String = Nothing
             Dim failure As Exception = Nothing
             Dim shown As Main = Nothing
+            Dim stuck As String = Nothing
 
             Dim ui As New Thread(
                 Sub()
@@ -70,6 +81,10 @@ Public Class StartTests
                                 End If
                                 If (Date.Now - started).TotalSeconds > 120 Then
                                     watch.Stop()
+                                    stuck = String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & " '" & f.Text & "'"))
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                        If f IsNot mainForm Then f.Close()
+                                    Next
                                     mainForm.Close()
                                 End If
                             End Sub
@@ -83,6 +98,7 @@ Public Class StartTests
             ui.Start()
             Assert.True(ui.Join(180000), "the main window did not close")
             If failure IsNot Nothing Then Throw failure
+            Assert.True(stuck Is Nothing, "the start did not finish; open: " & stuck)
 
             Assert.Equal(2, logins)
             Assert.Equal(1, refusals)

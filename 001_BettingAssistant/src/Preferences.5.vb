@@ -27,6 +27,7 @@ Partial Public Class Preferences
 
             ' This is set before anything else, so it is already in force if a later step throws.
             ApplicationLevelKeyboardEvents.ignore = True
+            loadGeneralPrefs()
 
             '==================================================================================================================================
             '
