@@ -185,15 +185,16 @@ Public Class MenusTests
         Assert.Contains("3000115", ids)
     End Sub
 
-    ' The over/under coupon opens every soccer over/under 2.5 market of the exchange in the tab.
+    ' The over/under coupon opens the exchange's soccer "Total Goals (2.5)" markets of the day
+    ' together in the tab.
     <Fact>
     Public Sub OverUnderCouponOpensTheExchangesMarkets()
         Dim tb = w.NewEmptyTab()
         w.OnUi(Sub() w.Window.soccerOverUnderCouponMenuItem.PerformClick())
         w.WaitUntil(Function() w.OnUi(Function() tb.TabControl2.TabCount = 1 AndAlso Not tb.couponIsLoading))
         Dim ids = w.OnUi(Function() {tb.currentMarketId, CType(tb.TabControl2.TabPages(0), betfairTabPage).currentMarketId})
-        Assert.Contains("3000113", ids)
-        Assert.Contains("3000115", ids)
+        Assert.Contains("3000190", ids)
+        Assert.Contains("3000191", ids)
     End Sub
 
 #End Region
@@ -322,7 +323,18 @@ Public Class MainWindowFixture
             setMainArgs(1, {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Betting Assistant Betdaq.exe")})
         End If
         Dim exchPort = freePort()
-        Dim exchThread As New Thread(Sub() BetdaqStub.Program.Main({exchPort.ToString(), "--data", checkoutFile("stubs", "BetdaqStub", "betdaq-data.txt")}))
+        ' the stand-in's data, and two soccer markets named as the over/under coupon looks for them
+        Dim data = Path.Combine(Path.GetTempPath(), "menus_" & Guid.NewGuid().ToString("N") & ".txt")
+        File.WriteAllText(data, File.ReadAllText(checkoutFile("stubs", "BetdaqStub", "betdaq-data.txt")) & vbLf &
+            "EVENT|200190|200020|Leeds v Hull|30" & vbLf &
+            "MARKET|3000190|200190|Total Goals (2.5)|4||110|1|1|5||0" & vbLf &
+            "SEL|40001901|3000190|Over 2.5 Goals|1.9|||||||||||" & vbLf &
+            "SEL|40001902|3000190|Under 2.5 Goals|2.0|||||||||||" & vbLf &
+            "EVENT|200191|200020|Fulham v Wolves|45" & vbLf &
+            "MARKET|3000191|200191|Total Goals (2.5)|4||110|1|1|5||0" & vbLf &
+            "SEL|40001911|3000191|Over 2.5 Goals|2.1|||||||||||" & vbLf &
+            "SEL|40001912|3000191|Under 2.5 Goals|1.8|||||||||||" & vbLf)
+        Dim exchThread As New Thread(Sub() BetdaqStub.Program.Main({exchPort.ToString(), "--data", data}))
         exchThread.IsBackground = True
         exchThread.Start()
         vendor = New VendorStub.VendorServer(New VendorStub.VendorOptions With {
@@ -373,12 +385,19 @@ Public Class MainWindowFixture
         If Not ready Then Throw New Exception("the main window did not start")
     End Sub
 
+    ''' <summary>Runs the function on the window's thread. A message box left open there fails the
+    ''' test instead of hanging it.</summary>
     Public Function OnUi(Of T)(ByVal f As Func(Of T)) As T
-        Return CType(Window.Invoke(f), T)
+        Dim r = Window.BeginInvoke(f)
+        Assert.True(r.AsyncWaitHandle.WaitOne(60000), "the window's thread did not answer (a message box open?)")
+        Return CType(Window.EndInvoke(r), T)
     End Function
 
     Public Sub OnUi(ByVal a As Action)
-        Window.Invoke(a)
+        OnUi(Function()
+                 a()
+                 Return True
+             End Function)
     End Sub
 
     ''' <summary>Waits (up to the seconds given) for the condition, polling it.</summary>

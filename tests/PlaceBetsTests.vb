@@ -32,6 +32,9 @@ Public NotInheritable Class BetdaqStandIn
                 Thread.Sleep(100)
             End Try
         Next
+        ' the request counters the main window creates after login
+        Module1.reqCounter = New RequestCounter(True, "", Module1.reqCounterSync)
+        Module1.listSelecTradesReqCounter = New RequestCounter(False, "", Module1.listSelecTradesCounterSync)
         Dim s = Betting_Assistant.My.MySettings.Default
         s.betdaqExchUrl = "http://127.0.0.1:" & port & "/stand-in"
         s.betdaqServer = ".com"

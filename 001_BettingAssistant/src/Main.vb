@@ -3,8 +3,8 @@ Imports System.Net
 Imports System.Threading
 
 ''' <summary>
-''' The main window. The application framework creates it as the startup form (My.Forms.Main), and
-''' Load makes it Module1.MainForm, runs the login and builds the market tree and the first tab.
+''' The main window. The application framework creates it as the startup form (My.Forms.Main). Load
+''' makes it Module1.MainForm and runs the login; Shown builds the market tree and the first tab.
 ''' </summary>
 Public Class Main
 
@@ -63,8 +63,8 @@ Public Class Main
         createOddsLadder()
 
         If Not login() Then
+            'closed when shown: a form closed inside its own Load breaks its creation under Mono
             exitOK = True
-            Me.Close()
             Exit Sub
         End If
         loggedIn = True
@@ -111,6 +111,8 @@ Public Class Main
                 Dim frm As New Read_me
                 frm.Show(Me)
             End If
+        Else
+            Me.Close()
         End If
     End Sub
 

@@ -323,7 +323,7 @@ Partial Public Class exchAPI
             Next
             req.selectionRequests = items.ToArray
             req.currency = sessionCurrency
-            reqCounter.getRequestDelay(RequestCounter.requestType.listSelectionTrades, My.Settings.throttleLimit, "")
+            listSelecTradesReqCounter.getRequestDelay(RequestCounter.requestType.listSelectionTrades, My.Settings.throttleLimit, "")
             Dim resp As betdaq.ListSelectionTradesResponse
             Try
                 resp = betdaqExch.ListSelectionTrades(req)
