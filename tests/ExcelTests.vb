@@ -98,8 +98,11 @@ Public Class ExcelTests
     ' A tab showing the test market, linked to the sheet "Prices" of the workbook at A1 as Quick Link
     ' leaves it (ExcelQuickLink.logMarketsThread).
     Private Shared Function linkedTab(book As String, triggeredBetting As Boolean) As betfairTabPage
-        ' Main makes the request counter at start.
+        ' Main sets these at start.
+        If Module1.appNameSpace Is Nothing Then Module1.appNameSpace = GetType(Main).Namespace
         If Module1.reqCounter Is Nothing Then Module1.reqCounter = New RequestCounter(True, "", Module1.reqCounterSync)
+        ' The main window a tab lives in (not shown: the Excel link's calls onto the window thread fail and are skipped).
+        If Module1.MainForm Is Nothing Then Module1.MainForm = New Main()
         Dim tb As New betfairTabPage(False, Nothing, 0)
         tb.currentMarketId = marketId
         tb.lastMarketIdRefreshed = marketId
@@ -108,6 +111,8 @@ Public Class ExcelTests
         Dim rs As New List(Of Runner)
         tb.refreshPricesObj = New RefreshPrices(tb)
         tb.refreshBetsObj = New RefreshBets(tb)
+        ' A new tab shows one "No Market" row; a market's rows take its place.
+        tb.BetsData.Rows.Clear()
         For Each r In runners
             rs.Add(New Runner With {.selectionId = CInt(r(0)), .name = r(1), .handicap = 0})
             Dim prices As New SelectionPrices With {.selectionId = CInt(r(0)), .selectionName = r(1)}
@@ -121,6 +126,7 @@ Public Class ExcelTests
             row("SelectionId") = r(0)
             row("MarketId") = marketId
             row("SubMarket") = "0"
+            row("handicap") = "0"
             row("Back Odds 3") = "" : row("Back Odds 2") = ""
             row("Back Odds 1") = New NumericString(r(2) & vbLf & "£120")
             row("Lay Odds 1") = New NumericString(r(3) & vbLf & "£80")
@@ -129,6 +135,9 @@ Public Class ExcelTests
             tb.BetsData.Rows.Add(row)
         Next
         tb.marketDetails.runners = rs.ToArray()
+        ' A market load sizes the runners' profit and loss to the market.
+        tb.gridProfit = New Decimal(runners.Length - 1) {}
+        tb.gridLiability = New Decimal(runners.Length - 1) {}
         tb.excelFileName = book
         tb.excelWorkBook = Path.GetFileName(book)
         tb.excelSheet = "Prices"

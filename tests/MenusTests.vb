@@ -47,6 +47,36 @@ Public Class MenusTests
         Assert.Equal(newValue, CBool(Betting_Assistant.My.MySettings.Default.quickPickOnlyToday))
     End Sub
 
+    ' Adding a profile creates its settings file, which the login offers from then on.
+    <Fact>
+    Public Sub ProfilesAddCreatesTheProfilesSettingsFile()
+        Dim name = "menus" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim file = Path.Combine(New PortableSettingsProvider().GetAppSettingsPath(), "user_" & name & ".config")
+        Dim frm = w.ClickForDialog(Of Profiles)(w.Window.profilesMenuItem)
+        w.Window.BeginInvoke(New Action(Sub() frm.Button1.PerformClick()))
+        Dim box As Form = Nothing
+        w.WaitUntil(Function()
+                        box = w.OnUi(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Text = "Add profile"))
+                        Return box IsNot Nothing
+                    End Function)
+        w.OnUi(Sub()
+                   allControls(box).OfType(Of TextBox)().First().Text = name
+                   allControls(box).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+               End Sub)
+        w.WaitUntil(Function() w.OnUi(Function() frm.ListBox1.Items.Contains(name)))
+        w.OnUi(Sub() frm.Close())
+        Try
+            Assert.True(IO.File.Exists(file), "no settings file for the new profile")
+            Assert.Contains(name, LoginForm.getProfileNames())
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    Private Shared Function allControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(allControls(x)))
+    End Function
+
     ' The colour preferences' defaults button colours the options panel of every tab.
     <Fact>
     Public Sub ColourPrefsDefaultsColourTheTabsOptionsPanels()
@@ -83,6 +113,31 @@ Public Class MenusTests
         w.OnUi(Sub() w.Window.soundNotificationsMenuItem.PerformClick())
         Assert.Equal(Not was, w.OnUi(Function() tb.soundNotificationsEnabled))
         Assert.Equal(Not was, w.OnUi(Function() w.Window.soundNotificationsMenuItem.Checked))
+    End Sub
+
+    ' The My Bets item shows and hides the selected tab's bets panel.
+    <Fact>
+    Public Sub MyBetsItemShowsAndHidesTheTabsBetsPanel()
+        Dim tb = w.OpenMarket(3000101)
+        Dim shown = w.OnUi(Function() Not tb.mainFillPanel.collapsed)
+        w.OnUi(Sub() w.Window.displayBetsManagerMenuItem.PerformClick())
+        Assert.Equal(Not shown, w.OnUi(Function() Not tb.mainFillPanel.collapsed))
+        Assert.Equal(Not shown, w.OnUi(Function() w.Window.displayBetsManagerMenuItem.Checked))
+        w.OnUi(Sub() w.Window.displayBetsManagerMenuItem.PerformClick())
+        Assert.Equal(shown, w.OnUi(Function() Not tb.mainFillPanel.collapsed))
+    End Sub
+
+    ' The dashboard lists the markets holding the user's bets, from the exchange.
+    <Fact>
+    Public Sub DashboardListsTheMarketsWithBets()
+        Dim tb = w.OpenMarket(3000103)
+        Dim bf As New BetfairAPI(False)
+        Dim placed = bf.placeBets({New PlaceExchBets With {.betType = BetTypeEnum.B, .marketId = 3000103, .selectionId = 40001015, .price = 1000, .size = 2}}, False, 0, False, tb, 30000)
+        Assert.Equal(PlaceBetsErrorEnum.OK, placed.errorCode)
+        w.OnUi(Sub() w.Window.dashboardMenuItem.PerformClick())
+        Dim frm = w.WaitForForm(Of Dashboard)()
+        w.WaitUntil(Function() w.OnUi(Function() frm.PortfolioSummary1.marketInfo.ContainsKey("3000103") AndAlso frm.PortfolioMarkets.rowCount >= 1), 60)
+        w.OnUi(Sub() frm.Close())
     End Sub
 
     ' The bookmaking screen lists the runners of the market shown, each with its book share.
@@ -197,6 +252,15 @@ Public Class MenusTests
         Assert.Contains("3000191", ids)
     End Sub
 
+    ' The all in-play coupon opens the markets in play at the exchange, and no other.
+    <Fact>
+    Public Sub AllInPlayCouponOpensTheMarketsInPlay()
+        Dim tb = w.NewEmptyTab()
+        w.OnUi(Sub() w.Window.allInPlayCouponMenuItem.PerformClick())
+        w.WaitUntil(Function() w.OnUi(Function() tb.currentMarketId = "3000192" AndAlso Not tb.couponIsLoading))
+        Assert.Equal(0, w.OnUi(Function() tb.TabControl2.TabCount))
+    End Sub
+
 #End Region
 
 #Region "Tools menu"
@@ -278,6 +342,22 @@ Public Class MenusTests
         Assert.Equal(1L, CLng(Betting_Assistant.My.MySettings.Default.lastRaldadorMessageId))
     End Sub
 
+    ' The read-me opens from the Help menu; its box sets whether it opens at every start.
+    <Fact>
+    Public Sub ReadMeSetsWhetherItOpensAtStart()
+        Dim was = Module1.showReadMeOnOpen
+        w.OnUi(Sub() w.Window.readMeMenuItem.PerformClick())
+        Dim frm = w.WaitForForm(Of Read_me)()
+        ' as a click on the box does
+        w.OnUi(Sub() frm.CheckBox1.CheckState = If(was, CheckState.Unchecked, CheckState.Checked))
+        Dim after = Module1.showReadMeOnOpen
+        w.OnUi(Sub()
+                   frm.CheckBox1.CheckState = If(was, CheckState.Checked, CheckState.Unchecked)
+                   frm.Close()
+               End Sub)
+        Assert.Equal(Not was, after)
+    End Sub
+
     ' The licence check behind the subscription screen: the vendor service refuses, so the user is
     ' neither registered nor within a subscription.
     <Fact>
@@ -310,6 +390,8 @@ Public Class MainWindowFixture
     Private ReadOnly ui As Thread
     Private ReadOnly vendor As VendorStub.VendorServer
     Private failure As Exception
+    Private ReadOnly data As String
+    Private ReadOnly savedSettings() As String
 
     ' The program loads its pictures from the resources of Application.ExecutablePath, which Mono
     ' takes from the process's first argument: in the test host that is the host's exe. The
@@ -323,8 +405,9 @@ Public Class MainWindowFixture
             setMainArgs(1, {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Betting Assistant Betdaq.exe")})
         End If
         Dim exchPort = freePort()
-        ' the stand-in's data, and two soccer markets named as the over/under coupon looks for them
-        Dim data = Path.Combine(Path.GetTempPath(), "menus_" & Guid.NewGuid().ToString("N") & ".txt")
+        ' the stand-in's data, two soccer markets named as the over/under coupon looks for them and
+        ' a match that started 20 minutes ago (in play)
+        data = Path.Combine(Path.GetTempPath(), "menus_" & Guid.NewGuid().ToString("N") & ".txt")
         File.WriteAllText(data, File.ReadAllText(checkoutFile("stubs", "BetdaqStub", "betdaq-data.txt")) & vbLf &
             "EVENT|200190|200020|Leeds v Hull|30" & vbLf &
             "MARKET|3000190|200190|Total Goals (2.5)|4||110|1|1|5||0" & vbLf &
@@ -333,7 +416,12 @@ Public Class MainWindowFixture
             "EVENT|200191|200020|Fulham v Wolves|45" & vbLf &
             "MARKET|3000191|200191|Total Goals (2.5)|4||110|1|1|5||0" & vbLf &
             "SEL|40001911|3000191|Over 2.5 Goals|2.1|||||||||||" & vbLf &
-            "SEL|40001912|3000191|Under 2.5 Goals|1.8|||||||||||" & vbLf)
+            "SEL|40001912|3000191|Under 2.5 Goals|1.8|||||||||||" & vbLf &
+            "EVENT|200192|200020|Bristol v Derby|-20" & vbLf &
+            "MARKET|3000192|200192|Match Odds|3||110|1|1|5||0" & vbLf &
+            "SEL|40001921|3000192|Bristol|2.2|||||||||||" & vbLf &
+            "SEL|40001922|3000192|Derby|3.4|||||||||||" & vbLf &
+            "SEL|40001923|3000192|Draw|3.3|||||||||||" & vbLf)
         Dim exchThread As New Thread(Sub() BetdaqStub.Program.Main({exchPort.ToString(), "--data", data}))
         exchThread.IsBackground = True
         exchThread.Start()
@@ -341,6 +429,7 @@ Public Class MainWindowFixture
             .Port = freePort(), .MessagesFile = checkoutFile("stubs", "VendorStub", "data", "messages.txt")})
         vendor.Start()
         Dim s = Betting_Assistant.My.MySettings.Default
+        savedSettings = {s.betdaqExchUrl, s.betdaqServer, CStr(s("Betting_Assistant_raldador_Service1"))}
         s.betdaqExchUrl = "http://127.0.0.1:" & exchPort & "/stand-in"
         s.betdaqServer = ".com"
         s("Betting_Assistant_raldador_Service1") = vendor.Url
@@ -458,6 +547,12 @@ Public Class MainWindowFixture
         Catch ex As Exception
         End Try
         vendor.Stop()
+        'the addresses the other test classes set for themselves
+        Dim s = Betting_Assistant.My.MySettings.Default
+        s.betdaqExchUrl = savedSettings(0)
+        s.betdaqServer = savedSettings(1)
+        s("Betting_Assistant_raldador_Service1") = savedSettings(2)
+        File.Delete(data)
     End Sub
 
     Private Shared Function freePort() As Integer

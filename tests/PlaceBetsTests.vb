@@ -10,36 +10,37 @@ Public NotInheritable Class BetdaqStandIn
     Public Const MarketId As String = "3000101"           ' {time} Ascot, win market
     Public Const SelectionId As Integer = 40001001       ' Silver Arrow, best back price 2.5
 
-    Private Shared ReadOnly started As New Lazy(Of Boolean)(AddressOf start)
+    Private Shared ReadOnly port As New Lazy(Of Integer)(AddressOf start)
 
+    ' Logs in again each time: another test may have logged the program in elsewhere or out.
     Public Shared Sub EnsureLoggedIn()
-        Assert.True(started.Value, "login to the exchange stand-in failed")
+        ' the request counters the main window creates after login
+        Module1.reqCounter = New RequestCounter(True, "", Module1.reqCounterSync)
+        Module1.listSelecTradesReqCounter = New RequestCounter(False, "", Module1.listSelecTradesCounterSync)
+        Dim s = Betting_Assistant.My.MySettings.Default
+        s.betdaqExchUrl = "http://127.0.0.1:" & port.Value & "/stand-in"
+        s.betdaqServer = ".com"
+        s.streamPrices = False
+        Assert.Equal(LoginErrorEnum.OK, New exchAPI().loginBetdaq("stubuser", "stubpass").errorCode)
     End Sub
 
-    Private Shared Function start() As Boolean
+    Private Shared Function start() As Integer
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         l.Start()
-        Dim port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        Dim freePort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
         l.Stop()
-        Dim t As New Thread(Sub() BetdaqStub.Program.Main({port.ToString(), "--data", dataFile()})) With {.IsBackground = True}
+        Dim t As New Thread(Sub() BetdaqStub.Program.Main({freePort.ToString(), "--data", dataFile()})) With {.IsBackground = True}
         t.Start()
         For i = 1 To 100
             Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", freePort)
                 End Using
                 Exit For
             Catch ex As Exception
                 Thread.Sleep(100)
             End Try
         Next
-        ' the request counters the main window creates after login
-        Module1.reqCounter = New RequestCounter(True, "", Module1.reqCounterSync)
-        Module1.listSelecTradesReqCounter = New RequestCounter(False, "", Module1.listSelecTradesCounterSync)
-        Dim s = Betting_Assistant.My.MySettings.Default
-        s.betdaqExchUrl = "http://127.0.0.1:" & port & "/stand-in"
-        s.betdaqServer = ".com"
-        s.streamPrices = False
-        Return New exchAPI().loginBetdaq("stubuser", "stubpass").errorCode = LoginErrorEnum.OK
+        Return freePort
     End Function
 
     Private Shared Function dataFile() As String
@@ -91,6 +92,25 @@ Public Class PlaceBetsTests
         Assert.Equal(BetTypeEnum.L, lay.betType)
         Assert.Equal(BetStatusEnum.U, lay.betStatus)
         Assert.Equal(1.5, lay.price)
+    End Sub
+
+    ' A batch placed with multiBet (the COM and Excel multi-bets) comes back through
+    ' multiBetCallBack with each bet's key, selection and reference.
+    <Fact>
+    Public Sub MultiBetReportsTheBatch()
+        BetdaqStandIn.EnsureLoggedIn()
+        Dim got As MultiBetResults = Nothing
+        Dim p As New PlaceBets With {.marketId = BetdaqStandIn.MarketId, .silent = True,
+            .multiSelec = {"", "40001001", "40001002"}, .multiSelecName = {"", "Silver Arrow", "Northern Comet"},
+            .multiSubMarket = {"", "0", "0"}, .multiBetType = {"", "L", "B"}, .multiOdds = {"", "1.5", "1000"},
+            .multiStake = {"", "2", "2"}, .multiKeys = {"k1", "k2"}, .multiBetDescription = {"d1", "d2"}}
+        p.multiBetCallBack = Sub(r) got = r
+        p.multiBet()
+        Assert.NotNull(got)
+        Assert.Equal("", got.execError)
+        Assert.Equal({"k1", "k2"}, got.key)
+        Assert.Equal({40001001, 40001002}, got.selecId)
+        Assert.True(got.bets(0).betId > 0 And got.bets(1).betId > got.bets(0).betId)
     End Sub
 
 End Class

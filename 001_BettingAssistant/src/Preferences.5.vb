@@ -287,6 +287,7 @@ Partial Public Class Preferences
             LadderFontSize.Text = My.Settings.laddderFontSize.ToString
 
             comPort.Text = My.Settings.comPort
+            COMServerEnabledCB.Checked = My.Settings.enableCOM
 
 
 

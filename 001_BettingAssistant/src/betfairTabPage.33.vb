@@ -34,6 +34,14 @@ Partial Public Class betfairTabPage
         Try
             If currentMarketId = "" Then Return False
             If IsNothing(refreshPricesObj) Then refreshPricesObj = New RefreshPrices(Me)
+            ' the market the refresh object fetches is the tab's (as for the bets refresh)
+            refreshPricesObj.currentMarketId = currentMarketId
+            refreshPricesObj.asianMarket = asianMarket
+            refreshPricesObj.ausMarket = ausMarket
+            refreshPricesObj.showPlaceMarketSelected = showPlaceMarketSelected
+            refreshPricesObj.placeMarketId = placeMarketId
+            refreshPricesObj.betfairInterfaceType = betfairInterfaceType
+            refreshPricesObj.refreshRate = CInt(refreshRate.Value * 1000)
             Return refreshPricesObj.requestRefresh()
         Catch ex As Exception
             logDiagnostic(Me, "requestRefresh error: " & ex.ToString, Nothing)
@@ -138,10 +146,10 @@ Partial Public Class betfairTabPage
     ''' </summary>
     Private Sub displayTime()
         Try
-            If IsNothing(marketDetails) OrElse marketDetails.marketTime.Year < 2000 Then
+            If eventStart.Year < 2000 Then
                 timeFromStart = ""
             Else
-                Dim ts As TimeSpan = marketDetails.marketTime - Now
+                Dim ts As TimeSpan = eventStart - Now
                 Dim sign As String = ""
                 If ts.Ticks < 0 Then
                     sign = "-"
@@ -216,6 +224,7 @@ Partial Public Class betfairTabPage
                     Next
                 Next
             End If
+            calcGreenUpIndividual()
             If Not IsNothing(gridInterface) Then gridInterface.refreshCells()
             RaiseEvent pricesDisplayUpdated()
             If excelSheet <> "" And Not IsNothing(xl) Then xl.requestRefresh(False)
@@ -423,11 +432,15 @@ Partial Public Class betfairTabPage
     End Sub
 
     ''' <summary>
-    ''' Writes the bets to the linked workbook's MyBets sheet (background thread).
+    ''' Asks the linked workbook for a MyBets update (the next Excel refresh writes the sheet while
+    ''' a request is pending). Runs on a background thread.
     ''' </summary>
     Private Sub updateMyBetsExcel()
         Try
-            If excelSheet <> "" And Not IsNothing(xl) Then xl.requestRefresh(False)
+            If excelSheet <> "" And Not IsNothing(xl) And excelLogMyBets Then
+                Interlocked.Increment(xl.myBetsUpdateReqCount)
+                xl.requestRefresh(False)
+            End If
         Catch ex As Exception
         End Try
     End Sub

@@ -12,6 +12,21 @@ Partial Public Class betfairTabPage
     End Function
 
     ''' <summary>
+    ''' thisTabIndex is the tab's place among the main window's tabs: the index COM clients name it
+    ''' by (PlaceBets hands it to their betPlaced callbacks) and the order the price refreshes of
+    ''' tabs showing one market go by. Whenever a tab joins or leaves the main window's tabs, the
+    ''' tabs are numbered again.
+    ''' </summary>
+    Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+        MyBase.OnParentChanged(e)
+        If IsNothing(MainForm) OrElse IsNothing(MainForm.TabControl1) Then Exit Sub
+        For i As Integer = 0 To MainForm.TabControl1.TabPages.Count - 1
+            Dim tp As betfairTabPage = TryCast(MainForm.TabControl1.TabPages(i), betfairTabPage)
+            If Not IsNothing(tp) Then tp.thisTabIndex = i
+        Next
+    End Sub
+
+    ''' <summary>
     ''' After a price refresh has reached the grid (UI thread): hands the tab's prices and race-card
     ''' form to RemoteLib, which stamps lastPriceUpdateTime, then raises pricesUpdated for the COM
     ''' clients on a pool thread, so a client that calls back into the program from its event

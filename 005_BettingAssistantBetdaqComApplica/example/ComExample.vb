@@ -118,7 +118,7 @@ Module ComExample
 
     Private Sub baEvents_betPlaced(ByVal ref As String, ByVal selecId As Integer, ByVal avgPriceMatched As Double, ByVal sizeMatched As Double, ByVal resultCode As String, ByVal token As String) Handles baEvents.betPlaced
         If betSeen.WaitOne(0) Then Exit Sub
-        Console.WriteLine("event betPlaced: ref " & ref & ", selection row " & selecId & ", matched " & sizeMatched & " @ " & avgPriceMatched & ", result " & resultCode & ", token " & token)
+        Console.WriteLine("event betPlaced: ref " & ref & ", selection " & selecId & ", matched " & sizeMatched & " @ " & avgPriceMatched & ", result " & resultCode & ", token " & token)
         placedRef = ref
         betSeen.Set()
     End Sub
