@@ -9,10 +9,16 @@ Imports Betting_Assistant
 ' exchange stand-in (stubs/BetdaqStub), whose ref comes back into the sheet. The workbook is read back
 ' from the saved file, and the trigger is written into the file as a person editing it would.
 ' Needs Xvfb (DISPLAY) and MONO_IOMAP=all, as the start command does.
+<Collection("Betdaq stand-in")>
 Public Class ExcelTests
 
+    ' The program's pictures come from Application.ExecutablePath (see StartTests).
+    <Runtime.InteropServices.DllImport("__Internal", EntryPoint:="mono_runtime_set_main_args")>
+    Private Shared Function setMainArgs(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
+
     ' The win market at Ascot of the stand-in's data file, and its first two runners.
-    Private Const marketId As String = "3000101"
+    Private Const marketId As String = BetdaqStandIn.MarketId
     Private Shared ReadOnly runners As String()() = {
         New String() {"40001001", "Silver Arrow", "2.5", "2.52"},
         New String() {"40001002", "Northern Comet", "4", "4.1"}}
@@ -43,22 +49,9 @@ Public Class ExcelTests
     ' the bet at the exchange and writes its ref into the bet ref column (T).
     <Fact>
     Public Sub TriggerInTheSheetPlacesABetAndWritesItsRef()
-        Dim exchPort = freePort()
-        Dim exchThread As New Thread(Sub() BetdaqStub.Program.Main({exchPort.ToString(), "--data", stubData()}))
-        exchThread.IsBackground = True
-        exchThread.Start()
+        BetdaqStandIn.EnsureLoggedIn()
         Dim s = Betting_Assistant.My.MySettings.Default
-        s.betdaqExchUrl = "http://127.0.0.1:" & exchPort & "/stand-in"
-        s.betdaqServer = ".com"
         s.excelBetsAsync = False
-        Dim login As LoginResp = Nothing
-        For attempt = 1 To 50
-            login = New exchAPI().loginBetdaq("stubuser", "stubpass")
-            If login.errorCode = LoginErrorEnum.OK Then Exit For
-            Thread.Sleep(100)
-        Next
-        Assert.Equal(LoginErrorEnum.OK, login.errorCode)
-
         Dim book = newWorkbook()
         Dim tb = linkedTab(book, True)
         refresh(tb)
@@ -79,7 +72,7 @@ Public Class ExcelTests
         End Using
         Assert.True(Val(Convert.ToString(ref, Globalization.CultureInfo.InvariantCulture)) > 0, "no bet ref in T5: " & Convert.ToString(ref))
         Dim placed = New exchAPI().getBets({CLng(Val(Convert.ToString(ref, Globalization.CultureInfo.InvariantCulture))).ToString}, False)
-        Assert.Equal(40001001, placed(0).bet.selectionId)
+        Assert.Equal(BetdaqStandIn.SelectionId, placed(0).bet.selectionId)
         Assert.Equal(BetTypeEnum.B, placed(0).bet.betType)
     End Sub
 
@@ -98,6 +91,9 @@ Public Class ExcelTests
     ' A tab showing the test market, linked to the sheet "Prices" of the workbook at A1 as Quick Link
     ' leaves it (ExcelQuickLink.logMarketsThread).
     Private Shared Function linkedTab(book As String, triggeredBetting As Boolean) As betfairTabPage
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            setMainArgs(1, {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Betting Assistant Betdaq.exe")})
+        End If
         ' Main sets these at start.
         If Module1.appNameSpace Is Nothing Then Module1.appNameSpace = GetType(Main).Namespace
         If Module1.reqCounter Is Nothing Then Module1.reqCounter = New RequestCounter(True, "", Module1.reqCounterSync)
@@ -159,26 +155,5 @@ Public Class ExcelTests
         End While
         Assert.NotEqual(before, tb.xl.lastExcelUpdateTime)
     End Sub
-
-    Private Shared Function freePort() As Integer
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        Return port
-    End Function
-
-    ' The exchange stand-in's data file: beside the test assembly, else in the checkout's stubs folder.
-    Private Shared Function stubData() As String
-        Dim beside = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "betdaq-data.txt")
-        If File.Exists(beside) Then Return beside
-        Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While d IsNot Nothing
-            Dim f = Path.Combine(d.FullName, "stubs", "BetdaqStub", "betdaq-data.txt")
-            If File.Exists(f) Then Return f
-            d = d.Parent
-        End While
-        Return beside
-    End Function
 
 End Class

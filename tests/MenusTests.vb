@@ -127,6 +127,18 @@ Public Class MenusTests
         Assert.Equal(shown, w.OnUi(Function() Not tb.mainFillPanel.collapsed))
     End Sub
 
+    ' The betting options item shows and hides the selected tab's options panel.
+    <Fact>
+    Public Sub BettingOptionsItemShowsAndHidesTheTabsOptionsPanel()
+        Dim tb = w.OpenMarket(3000101)
+        Dim shown = w.OnUi(Function() Not tb.masterTopPanel.collapsed)
+        w.OnUi(Sub() w.Window.displayBettingOptionsMenuItem.PerformClick())
+        Assert.Equal(Not shown, w.OnUi(Function() Not tb.masterTopPanel.collapsed))
+        Assert.Equal(Not shown, w.OnUi(Function() w.Window.displayBettingOptionsMenuItem.Checked))
+        w.OnUi(Sub() w.Window.displayBettingOptionsMenuItem.PerformClick())
+        Assert.Equal(shown, w.OnUi(Function() Not tb.masterTopPanel.collapsed))
+    End Sub
+
     ' The dashboard lists the markets holding the user's bets, from the exchange.
     <Fact>
     Public Sub DashboardListsTheMarketsWithBets()
@@ -220,6 +232,19 @@ Public Class MenusTests
         Assert.False(w.OnUi(Function() tb.waitUntilAfterActualOff))
     End Sub
 
+    ' The countdowns the auto select waits on follow the scheduled start of the market shown:
+    ' "time before off" moves on selectMarketOffset minutes before it.
+    <Fact>
+    Public Sub AutoSelectCountdownsFollowTheMarketsStart()
+        Dim tb = w.OpenMarket(3000101)
+        w.WaitUntil(Function() w.OnUi(Function() tb.secondsUntilStart > 0))
+        Dim secs = w.OnUi(Function() tb.secondsUntilStart)
+        Dim offsetted = w.OnUi(Function() tb.secondsUntilStartOffsetted)
+        Dim offset = w.OnUi(Function() tb.selectMarketOffset)
+        Assert.InRange(secs, 60L, 21 * 60L)
+        Assert.InRange(secs - offsetted - CLng(offset * 60), -2L, 2L)
+    End Sub
+
     ' Find and add markets: the ticked markets of the search open together in the selected tab.
     <Fact>
     Public Sub SearchAddMarketsOpensTheTickedMarketsInTheTab()
@@ -228,7 +253,7 @@ Public Class MenusTests
         Dim found = w.OnUi(Function()
                                frm.FromTime.Value = Now.Date
                                frm.ToTime.Value = Now.Date.AddDays(2).AddSeconds(-1)
-                               frm.SearchKey.Text = "Over/Under"
+                               frm.SearchKey.Text = "Total Goals"
                                frm.Button1.PerformClick()
                                Return frm.SearchResults.Items.Count
                            End Function)
@@ -248,8 +273,8 @@ Public Class MenusTests
         w.OnUi(Sub() w.Window.soccerOverUnderCouponMenuItem.PerformClick())
         w.WaitUntil(Function() w.OnUi(Function() tb.TabControl2.TabCount = 1 AndAlso Not tb.couponIsLoading))
         Dim ids = w.OnUi(Function() {tb.currentMarketId, CType(tb.TabControl2.TabPages(0), betfairTabPage).currentMarketId})
-        Assert.Contains("3000190", ids)
-        Assert.Contains("3000191", ids)
+        Assert.Contains("3000113", ids)
+        Assert.Contains("3000115", ids)
     End Sub
 
     ' The all in-play coupon opens the markets in play at the exchange, and no other.
@@ -405,18 +430,9 @@ Public Class MainWindowFixture
             setMainArgs(1, {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Betting Assistant Betdaq.exe")})
         End If
         Dim exchPort = freePort()
-        ' the stand-in's data, two soccer markets named as the over/under coupon looks for them and
-        ' a match that started 20 minutes ago (in play)
+        ' the stand-in's data and a match that started 20 minutes ago (in play)
         data = Path.Combine(Path.GetTempPath(), "menus_" & Guid.NewGuid().ToString("N") & ".txt")
         File.WriteAllText(data, File.ReadAllText(checkoutFile("stubs", "BetdaqStub", "betdaq-data.txt")) & vbLf &
-            "EVENT|200190|200020|Leeds v Hull|30" & vbLf &
-            "MARKET|3000190|200190|Total Goals (2.5)|4||110|1|1|5||0" & vbLf &
-            "SEL|40001901|3000190|Over 2.5 Goals|1.9|||||||||||" & vbLf &
-            "SEL|40001902|3000190|Under 2.5 Goals|2.0|||||||||||" & vbLf &
-            "EVENT|200191|200020|Fulham v Wolves|45" & vbLf &
-            "MARKET|3000191|200191|Total Goals (2.5)|4||110|1|1|5||0" & vbLf &
-            "SEL|40001911|3000191|Over 2.5 Goals|2.1|||||||||||" & vbLf &
-            "SEL|40001912|3000191|Under 2.5 Goals|1.8|||||||||||" & vbLf &
             "EVENT|200192|200020|Bristol v Derby|-20" & vbLf &
             "MARKET|3000192|200192|Match Odds|3||110|1|1|5||0" & vbLf &
             "SEL|40001921|3000192|Bristol|2.2|||||||||||" & vbLf &

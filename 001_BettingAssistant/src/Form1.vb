@@ -18,7 +18,7 @@ Partial Public Class betfairTabPage
     End Structure
     Public BetsData As DataTable
     Public horseRacing As Boolean
-    Private rightPanel As Panel
+    Private WithEvents rightPanel As Panel
     Public WithEvents fullStreamCheckBox As CheckBox
     Public WithEvents keepInPlayCheckbox As CheckBox
     Public WithEvents spInPlayCheckBox As CheckBox
@@ -254,6 +254,10 @@ Partial Public Class betfairTabPage
 
     Private Sub mainFillPanel_collapsedChanged() Handles mainFillPanel.collapsedChanged
         positionBetsManager()
+    End Sub
+    Private Sub rightPanel_SizeChanged(sender As Object, e As EventArgs) Handles rightPanel.SizeChanged
+        ' The collapsed bets manager stays a strip at the bottom as the tab is sized.
+        If mainFillPanel.collapsed Then mainTopPanel.Height = rightPanel.Height - 17
     End Sub
     Private Sub refreshBetsObj_matchedBetsChanged() Handles refreshBetsObj.matchedBetsChanged
         Try

@@ -364,6 +364,9 @@ Partial Public Class Main
         If frm.ResultsWorksheetList.SelectedIndex <> -1 Then link.resultsSheet = frm.ResultsWorksheetList.Items(frm.ResultsWorksheetList.SelectedIndex).ToString
         link.showBalanceInExcel = frm.ShowBalance.Checked
         tb.connectExcel(link)
+        'the dialog's "restore" button: the bet refs logged to this sheet in the last session
+        tb.loadExcelLogRefs = frm.loadLogRefs
+        If tb.loadExcelLogRefs Then tb.xl.loadLogRefs()
         excelLinkMenuItem.Checked = True
         triggerBettingMenuItem.Visible = True
         triggerBettingMenuItem.Checked = tb.enableTriggeredBetting

@@ -190,6 +190,7 @@ Partial Public Class betfairTabPage
         Try
             Dim mp As DecompressedMarketPrices = refreshPricesObj.marketPricesDecomp
             If IsNothing(mp) OrElse mp.marketId <> currentMarketId Or marketChanging Then Exit Sub
+            lastMarketIdRefreshed = currentMarketId
             marketSuspended = mp.marketSuspended
             marketClosed = mp.marketClosed
             inPlayDelay = mp.inPlayDelay
