@@ -16,7 +16,8 @@ for p in 002_IRemoteLib/src/IRemoteLib.vbproj \
          004_BABetdaqLauncher/src/BABetdaqLauncher.vbproj \
          stubs/VendorStub/VendorStub.vbproj \
          stubs/BetdaqStub/BetdaqStub.vbproj \
-         001_BettingAssistant/src/BettingAssistant.vbproj; do
+         001_BettingAssistant/src/BettingAssistant.vbproj \
+         005_BettingAssistantBetdaqComApplica/example/ComExample.vbproj; do
   echo "== build $p"
   dotnet build -nologo -clp:ErrorsOnly "$p" || status=1
 done

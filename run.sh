@@ -32,6 +32,7 @@ profile() {
   <Betting_Assistant_raldador_Service1 serializeAs="String">http://127.0.0.1:18081/SilksService.asmx</Betting_Assistant_raldador_Service1>
   <Betting_Assistant_toteWebRef_BFToteService serializeAs="String">http://127.0.0.1:18081/BFToteService</Betting_Assistant_toteWebRef_BFToteService>
   <streamPrices serializeAs="String">False</streamPrices>
+  <enableCOM serializeAs="String">True</enableCOM>
 </settings>
 XML
 }
