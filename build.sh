@@ -23,7 +23,10 @@ for p in 002_IRemoteLib/src/IRemoteLib.vbproj \
 done
 passed=0; failed=0
 if [ $status -eq 0 ]; then
-  out=$(xvfb-run -a dotnet test -nologo tests/Tests.vbproj 2>&1); rc=$?
+  # the tests keep the program's settings and profiles in a folder of their own, new each run
+  cfg=$(mktemp -d)
+  out=$(XDG_CONFIG_HOME="$cfg" xvfb-run -a dotnet test -nologo tests/Tests.vbproj 2>&1); rc=$?
+  rm -rf "$cfg"
   echo "$out"
   line=$(echo "$out" | grep -E "(Passed|Failed)!" | tail -n 1)
   passed=$(echo "$line" | sed -nE 's/.*Passed: *([0-9]+).*/\1/p'); failed=$(echo "$line" | sed -nE 's/.*Failed: *([0-9]+).*/\1/p')

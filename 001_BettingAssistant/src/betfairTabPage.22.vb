@@ -54,6 +54,8 @@ Partial Public Class betfairTabPage
             End If
 
             updateMyBetsFailed = False
+            ' the bets changed, and with them the account's balance and exposure
+            BetfairBalance.updateBalance(True)
 
             ' The view sort is cleared while rows are added and edited, and is put back near the
             ' end of the Try block.

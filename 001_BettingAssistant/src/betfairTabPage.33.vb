@@ -225,7 +225,8 @@ Partial Public Class betfairTabPage
                     Next
                 Next
             End If
-            calcGreenUpIndividual()
+            ' the grid's own choice of green-up figures (standardGrid's hover does the same)
+            If My.Settings.gridIndividualLevelProfit Then calcGreenUpIndividual() Else calcGreenUp()
             If Not IsNothing(gridInterface) Then gridInterface.refreshCells()
             RaiseEvent pricesDisplayUpdated()
             If excelSheet <> "" And Not IsNothing(xl) Then xl.requestRefresh(False)
@@ -383,7 +384,7 @@ Partial Public Class betfairTabPage
                 For Each pl As RefreshBets.ProfitAndLoss In refreshBetsObj.marketProfitAndLoss
                     If pl.selectionId.ToString = BetsData.Rows(r)("SelectionId").ToString And pl.handicap.ToString = BetsData.Rows(r)("SubMarket").ToString Then
                         If numberOfWinners = 1 Then
-                            ifWin = pl.ifWin1
+                            ifWin = pl.ifWin
                             ifLose = pl.ifLoss1
                         Else
                             ifWin = pl.ifWin
@@ -776,15 +777,32 @@ Partial Public Class betfairTabPage
     ''' </summary>
     Private Sub showFuturePosition(ByVal rowNrs() As Integer, ByVal betTypes() As String, ByVal stakes() As Decimal, ByVal odds() As Decimal, ByVal altOdds() As Decimal, ByVal altStakes() As Decimal, ByVal alt As Boolean)
         Try
-            For i As Integer = 0 To rowNrs.Length - 1
-                Dim s As Decimal = stakes(i), o As Decimal = odds(i)
-                If alt And Not IsNothing(altStakes) AndAlso i < altStakes.Length Then
-                    s = altStakes(i)
-                    o = altOdds(i)
-                End If
-                calcFuturePosition(rowNrs(i), betTypes(i), s, o, i > 0)
+            ' The level profit columns get the projection; the what-if arrays of an open verify
+            ' dialog are kept.
+            Dim fp() As Decimal = futurePosition, fw() As Decimal = futureIfWin, fl() As Decimal = futureIfLose
+            For pass As Integer = 0 To 1
+                If (pass = 0 And alt) Or (pass = 1 And IsNothing(altStakes)) Then Continue For
+                futurePosition = Nothing
+                For i As Integer = 0 To rowNrs.Length - 1
+                    Dim s As Decimal = stakes(i), o As Decimal = odds(i)
+                    If pass = 1 AndAlso i < altStakes.Length Then
+                        s = altStakes(i)
+                        o = altOdds(i)
+                    End If
+                    calcFuturePosition(rowNrs(i), betTypes(i), s, o, i > 0)
+                Next
+                For r As Integer = 0 To BetsData.Rows.Count - 1
+                    Dim v As String = Format(futurePosition(r), "0.00")
+                    If pass = 0 Then
+                        BetsData.Rows(r)("FutureLevelProfit") = v
+                    ElseIf alt Then
+                        BetsData.Rows(r)("AltFutureLevelProfit") = BetsData.Rows(r)("AltFutureLevelProfit").ToString & "|" & v
+                    Else
+                        BetsData.Rows(r)("AltFutureLevelProfit") = v
+                    End If
+                Next
             Next
-            whatIf = True
+            futurePosition = fp : futureIfWin = fw : futureIfLose = fl
             If Not IsNothing(gridInterface) Then gridInterface.refreshCells()
         Catch ex As Exception
         End Try
