@@ -3,8 +3,8 @@ Imports Xunit
 Imports Betting_Assistant
 
 ' How a Betdaq order kept by the bets poll (exchAPI's betdaqOrders cache) becomes the program's bets.
-' In the stand-in's collection, as its tests' bets poll fills the same cache.
-<Collection("Betdaq stand-in")>
+' In the program's collection, as its bets poll fills the same cache.
+<Collection("Program")>
 Public Class BetdaqOrderTests
 
     Private Shared ReadOnly cache As Hashtable = CType(GetType(exchAPI).GetField("betdaqOrders", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Hashtable)

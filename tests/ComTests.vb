@@ -3,17 +3,16 @@ Imports Xunit
 Imports Betting_Assistant
 
 ' The COM library (005's ComClass, as a spreadsheet macro creates it) driving the running program over
-' .NET remoting IPC: the main window of MainWindowFixture publishes its RemoteLib at start (enableCOM,
+' .NET remoting IPC: the main window of ProgramFixture publishes its RemoteLib at start (enableCOM,
 ' port comPort 8000, which ServerPort.config beside the library names too), and the library's calls
 ' and events go through it to a tab of the program and the exchange stand-in (stubs/BetdaqStub).
 ' Needs Xvfb (DISPLAY) and MONO_IOMAP=all, as the start command does.
-<Collection("Main window")>
+<Collection("Program")>
 Public Class ComTests
-    Implements IClassFixture(Of MainWindowFixture)
 
-    Private ReadOnly w As MainWindowFixture
+    Private ReadOnly w As ProgramFixture
 
-    Public Sub New(ByVal fixture As MainWindowFixture)
+    Public Sub New(ByVal fixture As ProgramFixture)
         w = fixture
     End Sub
 

@@ -9,16 +9,11 @@ Imports Betting_Assistant
 ' exchange stand-in (stubs/BetdaqStub), whose ref comes back into the sheet. The workbook is read back
 ' from the saved file, and the trigger is written into the file as a person editing it would.
 ' Needs Xvfb (DISPLAY) and MONO_IOMAP=all, as the start command does.
-<Collection("Betdaq stand-in")>
+<Collection("Program")>
 Public Class ExcelTests
 
-    ' The program's pictures come from Application.ExecutablePath (see StartTests).
-    <Runtime.InteropServices.DllImport("__Internal", EntryPoint:="mono_runtime_set_main_args")>
-    Private Shared Function setMainArgs(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
-
     ' The win market at Ascot of the stand-in's data file, and its first two runners.
-    Private Const marketId As String = BetdaqStandIn.MarketId
+    Private Const marketId As String = ProgramFixture.MarketId
     Private Shared ReadOnly runners As String()() = {
         New String() {"40001001", "Silver Arrow", "2.5", "2.52"},
         New String() {"40001002", "Northern Comet", "4", "4.1"}}
@@ -49,7 +44,6 @@ Public Class ExcelTests
     ' the bet at the exchange and writes its ref into the bet ref column (T).
     <Fact>
     Public Sub TriggerInTheSheetPlacesABetAndWritesItsRef()
-        BetdaqStandIn.EnsureLoggedIn()
         Dim s = Betting_Assistant.My.MySettings.Default
         s.excelBetsAsync = False
         Dim book = newWorkbook()
@@ -72,7 +66,7 @@ Public Class ExcelTests
         End Using
         Assert.True(Val(Convert.ToString(ref, Globalization.CultureInfo.InvariantCulture)) > 0, "no bet ref in T5: " & Convert.ToString(ref))
         Dim placed = New exchAPI().getBets({CLng(Val(Convert.ToString(ref, Globalization.CultureInfo.InvariantCulture))).ToString}, False)
-        Assert.Equal(BetdaqStandIn.SelectionId, placed(0).bet.selectionId)
+        Assert.Equal(ProgramFixture.SelectionId, placed(0).bet.selectionId)
         Assert.Equal(BetTypeEnum.B, placed(0).bet.betType)
     End Sub
 
@@ -91,14 +85,7 @@ Public Class ExcelTests
     ' A tab showing the test market, linked to the sheet "Prices" of the workbook at A1 as Quick Link
     ' leaves it (ExcelQuickLink.logMarketsThread).
     Private Shared Function linkedTab(book As String, triggeredBetting As Boolean) As betfairTabPage
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then
-            setMainArgs(1, {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Betting Assistant Betdaq.exe")})
-        End If
-        ' Main sets these at start.
-        If Module1.appNameSpace Is Nothing Then Module1.appNameSpace = GetType(Main).Namespace
-        If Module1.reqCounter Is Nothing Then Module1.reqCounter = New RequestCounter(True, "", Module1.reqCounterSync)
-        ' The main window a tab lives in (not shown: the Excel link's calls onto the window thread fail and are skipped).
-        If Module1.MainForm Is Nothing Then Module1.MainForm = New Main()
+        ' The main window of ProgramFixture is Module1.MainForm; the tab stands outside it.
         Dim tb As New betfairTabPage(False, Nothing, 0)
         tb.currentMarketId = marketId
         tb.lastMarketIdRefreshed = marketId

@@ -1,22 +1,20 @@
 Imports System.IO
-Imports System.Runtime.InteropServices
 Imports System.Threading
 Imports System.Windows.Forms
 Imports Xunit
 Imports Betting_Assistant
 
 ' The main window's menus and the screens only they open (Main.Menus.vb). One main window runs for
-' the whole class (MainWindowFixture): it logs in to the exchange stand-in (stubs/BetdaqStub), loads
+' the whole run (ProgramFixture): it logs in to the exchange stand-in (stubs/BetdaqStub), loads
 ' the market tree, and each test works it through its menu items and the screens they open, on the
 ' window's own thread. The vendor service is the stand-in of stubs/VendorStub. Needs Xvfb (DISPLAY)
 ' and MONO_IOMAP=all, as the start command does.
-<Collection("Main window")>
+<Collection("Program")>
 Public Class MenusTests
-    Implements IClassFixture(Of MainWindowFixture)
 
-    Private ReadOnly w As MainWindowFixture
+    Private ReadOnly w As ProgramFixture
 
-    Public Sub New(ByVal fixture As MainWindowFixture)
+    Public Sub New(ByVal fixture As ProgramFixture)
         w = fixture
     End Sub
 
@@ -397,197 +395,5 @@ Public Class MenusTests
     End Sub
 
 #End Region
-
-End Class
-
-<CollectionDefinition("Main window", DisableParallelization:=True)>
-Public Class MainWindowCollection
-End Class
-
-''' <summary>
-''' One main window for a test class: the exchange and vendor stand-ins on free ports, the settings
-''' pointed at them, the window run on its own STA thread and logged in as the stand-in's user.
-''' </summary>
-Public Class MainWindowFixture
-    Implements IDisposable
-
-    Public Window As Main
-    Private ReadOnly ui As Thread
-    Private ReadOnly vendor As VendorStub.VendorServer
-    Private failure As Exception
-    Private ReadOnly data As String
-    Private ReadOnly savedSettings() As String
-
-    ' The program loads its pictures from the resources of Application.ExecutablePath, which Mono
-    ' takes from the process's first argument: in the test host that is the host's exe. The
-    ' argument is pointed at the program's exe beside the tests, as when the program runs itself.
-    <DllImport("__Internal", EntryPoint:="mono_runtime_set_main_args")>
-    Private Shared Function setMainArgs(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
-
-    Public Sub New()
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then
-            setMainArgs(1, {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Betting Assistant Betdaq.exe")})
-        End If
-        Dim exchPort = freePort()
-        ' the stand-in's data and a match that started 20 minutes ago (in play)
-        data = Path.Combine(Path.GetTempPath(), "menus_" & Guid.NewGuid().ToString("N") & ".txt")
-        File.WriteAllText(data, File.ReadAllText(checkoutFile("stubs", "BetdaqStub", "betdaq-data.txt")) & vbLf &
-            "EVENT|200192|200020|Bristol v Derby|-20" & vbLf &
-            "MARKET|3000192|200192|Match Odds|3||110|1|1|5||0" & vbLf &
-            "SEL|40001921|3000192|Bristol|2.2|||||||||||" & vbLf &
-            "SEL|40001922|3000192|Derby|3.4|||||||||||" & vbLf &
-            "SEL|40001923|3000192|Draw|3.3|||||||||||" & vbLf)
-        Dim exchThread As New Thread(Sub() BetdaqStub.Program.Main({exchPort.ToString(), "--data", data}))
-        exchThread.IsBackground = True
-        exchThread.Start()
-        vendor = New VendorStub.VendorServer(New VendorStub.VendorOptions With {
-            .Port = freePort(), .MessagesFile = checkoutFile("stubs", "VendorStub", "data", "messages.txt")})
-        vendor.Start()
-        Dim s = Betting_Assistant.My.MySettings.Default
-        savedSettings = {s.betdaqExchUrl, s.betdaqServer, CStr(s("Betting_Assistant_raldador_Service1"))}
-        s.betdaqExchUrl = "http://127.0.0.1:" & exchPort & "/stand-in"
-        s.betdaqServer = ".com"
-        s("Betting_Assistant_raldador_Service1") = vendor.Url
-        s.lastRaldadorMessageId = 0
-        s.enableCOM = True ' the window publishes its COM server at start (ComTests)
-
-        Dim ready As Boolean = False
-        ui = New Thread(
-            Sub()
-                Try
-                    Dim watch As New System.Windows.Forms.Timer With {.Interval = 250}
-                    Dim mainForm As Main = Betting_Assistant.My.MyProject.Forms.Main
-                    Window = mainForm
-                    AddHandler watch.Tick,
-                        Sub()
-                            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                If TypeOf f Is LoginForm AndAlso f.Visible Then
-                                    Dim lf = CType(f, LoginForm)
-                                    lf.userId.Text = "stubuser"
-                                    lf.password.Text = "stubpass"
-                                    lf.Button1.PerformClick()
-                                End If
-                            Next
-                            If Not IsNothing(mainForm.selectMarketTreeFrm) AndAlso Not IsNothing(mainForm.selectMarketTreeFrm.selectMarketTree) AndAlso
-                               mainForm.selectMarketTreeFrm.selectMarketTree.Nodes.Count > 0 AndAlso
-                               mainForm.selectMarketTreeFrm.selectMarketTree.updateComplete Then
-                                watch.Stop()
-                                ready = True
-                            End If
-                        End Sub
-                    watch.Start()
-                    Application.Run(mainForm)
-                Catch ex As Exception
-                    failure = ex
-                End Try
-            End Sub)
-        ui.SetApartmentState(ApartmentState.STA)
-        ui.IsBackground = True
-        ui.Start()
-        WaitUntil(Function() ready Or failure IsNot Nothing Or Not ui.IsAlive, 120)
-        If failure IsNot Nothing Then Throw failure
-        If Not ready Then Throw New Exception("the main window did not start")
-    End Sub
-
-    ''' <summary>Runs the function on the window's thread. A message box left open there fails the
-    ''' test instead of hanging it.</summary>
-    Public Function OnUi(Of T)(ByVal f As Func(Of T)) As T
-        Dim r = Window.BeginInvoke(f)
-        Assert.True(r.AsyncWaitHandle.WaitOne(60000), "the window's thread did not answer (a message box open?)")
-        Return CType(Window.EndInvoke(r), T)
-    End Function
-
-    Public Sub OnUi(ByVal a As Action)
-        OnUi(Function()
-                 a()
-                 Return True
-             End Function)
-    End Sub
-
-    ''' <summary>Waits (up to the seconds given) for the condition, polling it.</summary>
-    Public Sub WaitUntil(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 30)
-        Dim until = Date.Now.AddSeconds(seconds)
-        Do
-            If condition() Then Exit Sub
-            Thread.Sleep(100)
-        Loop While Date.Now < until
-        Assert.True(condition(), "timed out waiting")
-    End Sub
-
-    ''' <summary>The visible form of the type, once it shows.</summary>
-    Public Function WaitForForm(Of TForm As Form)() As TForm
-        Dim found As TForm = Nothing
-        WaitUntil(Function()
-                      found = OnUi(Function() Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(f) f.Visible))
-                      Return found IsNot Nothing
-                  End Function)
-        Return found
-    End Function
-
-    ''' <summary>Clicks a menu item whose handler shows a modal dialog, and returns the dialog.</summary>
-    Public Function ClickForDialog(Of TForm As Form)(ByVal item As MenuItem) As TForm
-        Window.BeginInvoke(New Action(Sub() item.PerformClick()))
-        Return WaitForForm(Of TForm)()
-    End Function
-
-    Public ReadOnly Property FirstTab As betfairTabPage
-        Get
-            Return CType(Window.TabControl1.TabPages(0), betfairTabPage)
-        End Get
-    End Property
-
-    ''' <summary>Opens the market in a tab of its own (or selects the tab that shows it) and waits for its runners.</summary>
-    Public Function OpenMarket(ByVal marketId As Integer) As betfairTabPage
-        OnUi(Sub() Window.openMarketInNewTab(Window.selectMarketTreeFrm.selectMarketTree.getNodeByMarketId(marketId, False)))
-        WaitUntil(Function() OnUi(Function() CType(Window.TabControl1.SelectedTab, betfairTabPage).currentMarketId = marketId.ToString AndAlso
-                                         CType(Window.TabControl1.SelectedTab, betfairTabPage).BetsData.Rows.Count > 0))
-        Return OnUi(Function() CType(Window.TabControl1.SelectedTab, betfairTabPage))
-    End Function
-
-    ''' <summary>A new empty tab, selected.</summary>
-    Public Function NewEmptyTab() As betfairTabPage
-        Return OnUi(Function()
-                        Dim tb = Window.newTabPage(True)
-                        Window.TabControl1.SelectTab(tb)
-                        Return tb
-                    End Function)
-    End Function
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Try
-            If ui.IsAlive Then
-                Window.BeginInvoke(New Action(Sub() Window.Close()))
-                ui.Join(60000)
-            End If
-        Catch ex As Exception
-        End Try
-        vendor.Stop()
-        'the addresses the other test classes set for themselves
-        Dim s = Betting_Assistant.My.MySettings.Default
-        s.betdaqExchUrl = savedSettings(0)
-        s.betdaqServer = savedSettings(1)
-        s("Betting_Assistant_raldador_Service1") = savedSettings(2)
-        File.Delete(data)
-    End Sub
-
-    Private Shared Function freePort() As Integer
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        Return port
-    End Function
-
-    ''' <summary>A file of the checkout, found from the test assembly's folder upwards.</summary>
-    Private Shared Function checkoutFile(ByVal ParamArray parts() As String) As String
-        Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While d IsNot Nothing
-            Dim f = Path.Combine({d.FullName}.Concat(parts).ToArray())
-            If File.Exists(f) Then Return f
-            d = d.Parent
-        End While
-        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, parts.Last())
-    End Function
 
 End Class

@@ -4,12 +4,12 @@ Imports Betting_Assistant
 ' 001's prices: a market chosen in the market tree opens in the first tab and another in a new tab,
 ' and each tab's price refresh (refreshTimer, RefreshPrices, exchAPI.getPrices against the exchange
 ' stand-in stubs/BetdaqStub) shows the exchange's best back and lay prices in the tab's grid.
+<Collection("Program")>
 Public Class PricesTests
-    Implements IClassFixture(Of MainWindowFixture)
 
-    Private ReadOnly w As MainWindowFixture
+    Private ReadOnly w As ProgramFixture
 
-    Public Sub New(ByVal fixture As MainWindowFixture)
+    Public Sub New(ByVal fixture As ProgramFixture)
         w = fixture
     End Sub
 
