@@ -14,6 +14,12 @@ Public Class ExcelTests
 
     ' The win market at Ascot of the stand-in's data file, and its first two runners.
     Private Const marketId As String = ProgramFixture.MarketId
+    Private ReadOnly fixture As ProgramFixture
+
+    Public Sub New(ByVal fixture As ProgramFixture)
+        Me.fixture = fixture
+    End Sub
+
     Private Shared ReadOnly runners As String()() = {
         New String() {"40001001", "Silver Arrow", "2.5", "2.52"},
         New String() {"40001002", "Northern Comet", "4", "4.1"}}
@@ -69,6 +75,42 @@ Public Class ExcelTests
         Assert.Equal(ProgramFixture.SelectionId, placed(0).bet.selectionId)
         Assert.Equal(BetTypeEnum.B, placed(0).bet.betType)
     End Sub
+
+    ' Quick Link restores its saved rows (the profile's file in My Documents); Start logging links the
+    ' row's workbook sheet to the window's first tab, whose prices then fill the sheet.
+    <Fact>
+    Public Sub QuickLinkLinksTheSavedWorkbookToTheFirstTab()
+        Dim w = fixture
+        Dim book = newWorkbook()
+        Dim rows = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments),
+                                "BA_Betdaq_Excel_Workbooks" & If(Module1.currentProfile <> "Default", "_" & Module1.currentProfile, "") & ".txt")
+        Dim saved = If(File.Exists(rows), File.ReadAllText(rows), Nothing)
+        File.WriteAllText(rows, book & "|Prices|A1|||yes||0|no||no|no|no|no|no|no|no|no|no|no|no|no|no|no" & vbCrLf)
+        Dim tb = w.FirstTab
+        Try
+            w.OnUi(Sub() tb.goMarket(w.Window.selectMarketTreeFrm.selectMarketTree.getNodeByMarketId(CInt(marketId), False), True, False, False, Nothing))
+            w.OnUi(Sub() w.Window.excelLinkMenuItem.PerformClick())
+            Dim frm = w.WaitForForm(Of ExcelQuickLink)()
+            w.OnUi(Sub() frm.logAllMarkets())
+            w.WaitUntil(Function() sheetCell(book, "A5") = "Silver Arrow", 60)
+            Assert.True(w.OnUi(Function() tb.xlLinkActive))
+            w.OnUi(Sub() frm.Close())
+        Finally
+            w.OnUi(Sub() tb.xlLinkActive = False)
+            If saved Is Nothing Then File.Delete(rows) Else File.WriteAllText(rows, saved)
+        End Try
+    End Sub
+
+    ' A cell of the saved workbook, or Nothing while the file is being written.
+    Private Shared Function sheetCell(book As String, cell As String) As String
+        Try
+            Using p As New ExcelPackage(New FileInfo(book))
+                Return Convert.ToString(p.Workbook.Worksheets("Prices").Cells(cell).Value)
+            End Using
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
 
     ' A workbook file with an empty sheet "Prices", as a person would make it before linking it.
     Private Shared Function newWorkbook() As String

@@ -163,6 +163,25 @@ Public Class MenusTests
         Assert.Equal("Silver Arrow", first)
     End Sub
 
+    ' A blue key of the Turftrax keypad backs, at the tab's back stake, the runner whose race-card
+    ' number it shows (the number the exchange puts before the runner's name). The numbers come with
+    ' the race card, shown with the silks column (Preferences' column list).
+    <Fact>
+    Public Sub TurftraxKeyBacksTheRunnerWithThatCardNumber()
+        Dim silks = Module1.showSilksPref
+        Module1.showSilksPref = True
+        Dim tb = w.OpenMarket(3000105)
+        w.WaitUntil(Function() w.OnUi(Function() tb.BetsData.Rows.Cast(Of DataRow)().Any(Function(r) r("raceCardNo").ToString = "3")))
+        w.OnUi(Sub() w.Window.turftraxMenuItem.PerformClick())
+        Dim frm = w.WaitForForm(Of Turftrax)()
+        w.OnUi(Sub() frm.Button3.PerformClick())
+        ' the stand-in's data: card number 3 of that race is Starlit Path
+        w.WaitUntil(Function() w.OnUi(Function() tb.BetsManData.Rows.Cast(Of DataRow)().Any(
+                        Function(r) r.RowState <> DataRowState.Deleted AndAlso r("SelectionID").ToString = "40001029" AndAlso r("Type").ToString = "B")), 60)
+        w.OnUi(Sub() frm.Close())
+        Module1.showSilksPref = silks
+    End Sub
+
     ' The transaction log shows the program's transaction log (transCounter.transLog).
     <Fact>
     Public Sub TransactionLogShowsTheLoggedTransactions()
@@ -211,6 +230,21 @@ Public Class MenusTests
 #End Region
 
 #Region "Markets menu"
+
+    ' A quick pick list loaded with "UK WIN" takes the win markets of today's UK races from the market
+    ' tree, and one loaded with "UK PLACE" their place markets.
+    <Fact>
+    Public Sub QuickPickLoadsTodaysUkWinAndPlaceMarkets()
+        Dim tree = w.Window.selectMarketTreeFrm.selectMarketTree
+        Dim today = Function(ids As Integer()) w.OnUi(Function() ids.Where(Function(id) tree.getNodeByMarketId(id, False).bfEvent.startTime.Date = Date.Today).Select(Function(id) id.ToString()).ToArray())
+        Dim listed = Function(type As String) As String()
+                         Dim tb = w.NewEmptyTab()
+                         w.OnUi(Sub() tb.addMarkets(type, False))
+                         Return w.OnUi(Function() tb.quickPickList.Items.Cast(Of eventTreeNode)().Select(Function(n) n.bfEvent.eventId).ToArray())
+                     End Function
+        Assert.Equal(today({3000101, 3000103, 3000105}), listed("UK WIN"))
+        Assert.Equal(today({3000102, 3000104, 3000106}), listed("UK PLACE"))
+    End Sub
 
     ' The quick pick auto-select items set the flags the selected tab's selectMarketTimer reads:
     ' 29 = wait until the scheduled off, 59 = wait until the actual off; the two exclude each other.

@@ -21,7 +21,7 @@ End Class
 Public Class ProgramFixture
     Implements IDisposable
 
-    Public Const MarketId As String = "3000101"           ' {time} Ascot, win market
+    Public Const MarketId As String = "3000101"           ' Ascot's first race, win market
     Public Const SelectionId As Integer = 40001001       ' Silver Arrow, best back price 2.5
 
     Public Window As Main
@@ -63,7 +63,7 @@ Public Class ProgramFixture
         exchThread.IsBackground = True
         exchThread.Start()
         vendor = New VendorStub.VendorServer(New VendorStub.VendorOptions With {
-            .Port = freePort(), .MessagesFile = checkoutFile("stubs", "VendorStub", "data", "messages.txt")})
+            .Port = freePort(), .CatalogueFile = data, .MessagesFile = checkoutFile("stubs", "VendorStub", "data", "messages.txt")})
         vendor.Start()
         Dim s = Betting_Assistant.My.MySettings.Default
         s.betdaqExchUrl = "http://127.0.0.1:" & exchPort & "/stand-in"

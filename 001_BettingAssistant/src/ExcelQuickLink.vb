@@ -19,6 +19,12 @@ Public Class ExcelQuickLink
             Case "Workbook"
                 OpenFileDialog1.Filter = "Excel Workbook|*.xl*"
                 If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    ' Mono drops a value set in the row for new records: the row is added first, with the
+                    ' new row's values and defaults.
+                    If DataGridView1.Rows(e.RowIndex).IsNewRow Then
+                        DataGridView1.Rows.Add(DataGridView1.Rows(e.RowIndex).Cells.Cast(Of DataGridViewCell)().Select(Function(c) c.Value).ToArray())
+                        DataGridView1_DefaultValuesNeeded(DataGridView1, New DataGridViewRowEventArgs(DataGridView1.Rows(e.RowIndex)))
+                    End If
                     DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = OpenFileDialog1.FileName
                     Try
                         getWorksheets(DataGridView1.Rows(e.RowIndex))
