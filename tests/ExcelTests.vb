@@ -101,6 +101,30 @@ Public Class ExcelTests
         End Try
     End Sub
 
+    ' Log current prices (ExcelOptions) lists the workbooks open in Excel; the one chosen, with its sheet
+    ' and origin cell, is linked to the selected tab, whose prices then fill the sheet.
+    <Fact>
+    Public Sub LogCurrentPricesLinksTheChosenOpenWorkbookToTheTab()
+        Dim w = fixture
+        Dim book = newWorkbook()
+        ' the user has the workbook open in Excel
+        Betting_Assistant.Interaction.GetObject(book)
+        ' a tab of its own, with the Leopardstown race of the stand-in's data
+        Dim tb = w.OpenMarket(3000107)
+        Try
+            Dim frm = w.ClickForDialog(Of ExcelOptions)(w.Window.excelOptionsMenuItem)
+            w.OnUi(Sub()
+                       frm.workBookList.SelectedIndex = frm.workBookList.FindStringExact(Path.GetFileName(book))
+                       frm.workSheetList.SelectedIndex = frm.workSheetList.FindStringExact("Prices")
+                       frm.excelCellRefTB.Text = "A1"
+                       frm.Button1.PerformClick()
+                   End Sub)
+            w.WaitUntil(Function() sheetCell(book, "A5") = "Shannon Mist", 60)
+        Finally
+            w.OnUi(Sub() tb.xlLinkActive = False)
+        End Try
+    End Sub
+
     ' A cell of the saved workbook, or Nothing while the file is being written.
     Private Shared Function sheetCell(book As String, cell As String) As String
         Try
@@ -112,11 +136,10 @@ Public Class ExcelTests
         End Try
     End Function
 
-    ' A workbook file with an empty sheet "Prices", as a person would make it before linking it.
+    ' A workbook file with an empty sheet "Prices", as a person would make it before linking it. Its name
+    ' is new too: Excel, like the program, tells open workbooks apart by name.
     Private Shared Function newWorkbook() As String
-        Dim dir = Path.Combine(Path.GetTempPath(), "excel-tests-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Dim book = Path.Combine(dir, "Link.xlsx")
+        Dim book = Path.Combine(Path.GetTempPath(), "excel-test-" & Guid.NewGuid().ToString("N") & ".xlsx")
         Using p As New ExcelPackage(New FileInfo(book))
             p.Workbook.Worksheets.Add("Prices")
             p.Save()
