@@ -14,10 +14,10 @@ Public Class ExcelTests
 
     ' The win market at Ascot of the stand-in's data file, and its first two runners.
     Private Const marketId As String = ProgramFixture.MarketId
-    Private ReadOnly fixture As ProgramFixture
+    Private ReadOnly w As ProgramFixture
 
     Public Sub New(ByVal fixture As ProgramFixture)
-        Me.fixture = fixture
+        w = fixture
     End Sub
 
     Private Shared ReadOnly runners As String()() = {
@@ -80,7 +80,6 @@ Public Class ExcelTests
     ' row's workbook sheet to the window's first tab, whose prices then fill the sheet.
     <Fact>
     Public Sub QuickLinkLinksTheSavedWorkbookToTheFirstTab()
-        Dim w = fixture
         Dim book = newWorkbook()
         Dim rows = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments),
                                 "BA_Betdaq_Excel_Workbooks" & If(Module1.currentProfile <> "Default", "_" & Module1.currentProfile, "") & ".txt")
@@ -105,7 +104,6 @@ Public Class ExcelTests
     ' and origin cell, is linked to the selected tab, whose prices then fill the sheet.
     <Fact>
     Public Sub LogCurrentPricesLinksTheChosenOpenWorkbookToTheTab()
-        Dim w = fixture
         Dim book = newWorkbook()
         ' the user has the workbook open in Excel
         Betting_Assistant.Interaction.GetObject(book)
