@@ -363,6 +363,9 @@ Partial Public Class Main
         link.logResults = frm.LogBetResults.Checked
         If frm.ResultsWorksheetList.SelectedIndex <> -1 Then link.resultsSheet = frm.ResultsWorksheetList.Items(frm.ResultsWorksheetList.SelectedIndex).ToString
         link.showBalanceInExcel = frm.ShowBalance.Checked
+        'a new Excel helper, as Quick Link makes: the tab's old one keeps the workbook and sheets it found first
+        tb.xl = New Excel
+        tb.xl.tb = tb
         tb.connectExcel(link)
         'the dialog's "restore" button: the bet refs logged to this sheet in the last session
         tb.loadExcelLogRefs = frm.loadLogRefs
