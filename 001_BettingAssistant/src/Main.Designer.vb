@@ -78,7 +78,6 @@ Partial Class Main
         Me.triggerBettingMenuItem = New System.Windows.Forms.MenuItem
         Me.MenuItem62 = New System.Windows.Forms.MenuItem
         Me.excelOptionsMenuItem = New System.Windows.Forms.MenuItem
-        Me.excelIndividualLogMenuItem = New System.Windows.Forms.MenuItem
         Me.excelLinkActivityMenuItem = New System.Windows.Forms.MenuItem
         Me.excelErrorLogMenuItem = New System.Windows.Forms.MenuItem
         Me.HelpMenuItem = New System.Windows.Forms.MenuItem
@@ -365,7 +364,7 @@ Partial Class Main
         'ExcelMenuItem
         '
         Me.ExcelMenuItem.Index = 4
-        Me.ExcelMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.excelLinkMenuItem, Me.triggerBettingMenuItem, Me.MenuItem62, Me.excelOptionsMenuItem, Me.excelIndividualLogMenuItem, Me.excelLinkActivityMenuItem, Me.excelErrorLogMenuItem})
+        Me.ExcelMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.excelLinkMenuItem, Me.triggerBettingMenuItem, Me.MenuItem62, Me.excelOptionsMenuItem, Me.excelLinkActivityMenuItem, Me.excelErrorLogMenuItem})
         Me.ExcelMenuItem.Text = "E&xcel"
         '
         'excelLinkMenuItem
@@ -389,19 +388,14 @@ Partial Class Main
         Me.excelOptionsMenuItem.Index = 3
         Me.excelOptionsMenuItem.Text = "&Log current prices..."
         '
-        'excelIndividualLogMenuItem
-        '
-        Me.excelIndividualLogMenuItem.Index = 4
-        Me.excelIndividualLogMenuItem.Text = "Log &individual prices..."
-        '
         'excelLinkActivityMenuItem
         '
-        Me.excelLinkActivityMenuItem.Index = 5
+        Me.excelLinkActivityMenuItem.Index = 4
         Me.excelLinkActivityMenuItem.Text = "Link &activity"
         '
         'excelErrorLogMenuItem
         '
-        Me.excelErrorLogMenuItem.Index = 6
+        Me.excelErrorLogMenuItem.Index = 5
         Me.excelErrorLogMenuItem.Text = "&Error log"
         '
         'HelpMenuItem
@@ -587,7 +581,6 @@ Partial Class Main
     Friend WithEvents triggerBettingMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem62 As System.Windows.Forms.MenuItem
     Friend WithEvents excelOptionsMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents excelIndividualLogMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents excelLinkActivityMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents excelErrorLogMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents HelpMenuItem As System.Windows.Forms.MenuItem

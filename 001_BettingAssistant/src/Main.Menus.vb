@@ -376,11 +376,6 @@ Partial Public Class Main
         If tb.TabControl2.TabCount > 0 Then excelLogCouponMarkets()
     End Sub
 
-    Private Sub excelIndividualLogMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles excelIndividualLogMenuItem.Click
-        Dim frm As New ExcelIndividualLogForm
-        frm.ShowDialog(Me)
-    End Sub
-
     Private Sub excelLinkActivityMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles excelLinkActivityMenuItem.Click
         Dim tb As betfairTabPage = selectedTab()
         If IsNothing(tb) Then Exit Sub
