@@ -70,4 +70,27 @@ Public Class ComTests
         Assert.Equal(2.0, ba.cancelBet(placedRef))
     End Sub
 
+    ' A macro reads a runner's traded volume price by price (getTradedVolume): a bet of its own that
+    ' matches at the runner's best back price adds its stake there.
+    <Fact>
+    Public Sub AMatchedBetAddsToTheTradedVolume()
+        Dim tb = w.OpenMarket(3000114)
+        Dim ba As New BettingAssistantBetdaqCom.Application.ComClass()
+        ba.tabIndex = w.OnUi(Function() w.Window.TabControl1.TabPages.IndexOf(tb))
+        Dim first As Object = Nothing
+        w.WaitUntil(Function()
+                        first = ba.getPrices()(0)
+                        Return first IsNot Nothing
+                    End Function, 60)
+        Dim odds As Double = first.backOdds1
+        Dim matchedAt = Function() As Double
+                            Dim tv As Object() = ba.getTradedVolume(first.selection)
+                            Assert.NotNull(tv)
+                            Return tv.Where(Function(v) v.odds = odds).Sum(Function(v) CDbl(v.totalMatchedAmount))
+                        End Function
+        Dim before = matchedAt()
+        ba.placeBet(0, "B", odds, 2, True, "traded-volume-test")
+        w.WaitUntil(Function() Math.Round(matchedAt(), 2) = Math.Round(before + 2, 2), 60)
+    End Sub
+
 End Class

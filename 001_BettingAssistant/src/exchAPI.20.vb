@@ -295,7 +295,8 @@ Partial Public Class exchAPI
     ''' <summary>
     ''' Fetches the trades of every selection of the market (ListSelectionTrades) since the last
     ''' trade already counted, and adds them per price into tradedVolumes (myVolumeInfo arrays by
-    ''' selection id, as extractTradedVolume keeps them) and averagePrices. A new market starts
+    ''' selection id, as extractTradedVolume keeps them) and averagePrices, and writes them into
+    ''' tradedVolumeString for the COM library. A new market starts
     ''' from scratch. Runs on its own thread from getPricesBetdaq, or inline.
     ''' </summary>
     Private Sub getTradedVolumeBetdaq(ByVal marketPrices As Object)
@@ -367,6 +368,18 @@ Partial Public Class exchAPI
                     If amount <> 0 Then averagePrices(key) = Math.Round((amountP / amount) + 1, 2) Else averagePrices(key) = 0D
                 Next
             End If
+            ' The text getAllTradedVolume returns, as the Betfair branch writes it: for each selection
+            ' ":id~0~actual SP~BSP back~BSP liability" and "|price~amount" for each price traded.
+            Dim vs As New System.Text.StringBuilder
+            For Each s As betdaq.SelectionTypeWithPrices In mp.Selections
+                vs.Append(":" & s.Id & "~0~0~0~0")
+                If Not IsNothing(tradedVolumes(s.Id.ToString)) Then
+                    For Each v As myVolumeInfo In tradedVolumes(s.Id.ToString)
+                        vs.Append("|" & v.odds & "~" & v.totalMatchedAmount)
+                    Next
+                End If
+            Next
+            tradedVolumeString = vs.ToString
             addTradedVolHistory(mp.Id)
             lastTradedVolumeMarketId = mp.Id
         Catch ex As Exception
