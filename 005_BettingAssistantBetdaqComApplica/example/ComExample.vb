@@ -6,7 +6,8 @@ Imports System.Threading
 ''' its events come through a WithEvents variable of the class's type (what the type library gives a
 ''' macro's class module). It reads sports and events, opens a market in the program's first tab,
 ''' reads the market and its prices, places one bet that waits in the market, lists the tab's bets,
-''' cancels that bet and reads the balance, and prints the first pricesUpdated and betPlaced events.
+''' prints the traded volume of the first two runners, cancels that bet and reads the balance, and
+''' prints the first pricesUpdated and betPlaced events.
 ''' Usage: ComExample [marketId [odds [stake]]]. Without a market id it opens the first market
 ''' found in the market tree. The bet backs the first runner at the given odds (default 1000) for
 ''' the given stake (default 2).
@@ -85,6 +86,12 @@ Module ComExample
         Loop Until Now > deadline
         For Each b As Object In bets
             If Not IsNothing(b) Then Console.WriteLine("bet " & b.ref & " " & b.selection & " " & b.betType & " " & b.stake & " @ " & b.odds & IIf(b.matched, " matched", " unmatched") & ", market " & b.marketId)
+        Next
+
+        ' The traded volume of the first two runners, price by price.
+        For Each p As Object In prices.Where(Function(x) Not IsNothing(x)).Take(2)
+            Dim tv As Object() = ba.getTradedVolume(p.selection)
+            If Not IsNothing(tv) Then Console.WriteLine("traded volume " & p.selection & ": " & String.Join(", ", tv.Select(Function(v) v.odds & " " & v.totalMatchedAmount)))
         Next
 
         If placedRef <> "" Then Console.WriteLine("cancelled " & ba.cancelBet(placedRef) & " of bet " & placedRef)
