@@ -363,6 +363,9 @@ Partial Public Class Main
         link.logResults = frm.LogBetResults.Checked
         If frm.ResultsWorksheetList.SelectedIndex <> -1 Then link.resultsSheet = frm.ResultsWorksheetList.Items(frm.ResultsWorksheetList.SelectedIndex).ToString
         link.showBalanceInExcel = frm.ShowBalance.Checked
+        'a new Excel helper, as Quick Link makes: the tab's old one keeps the workbook and sheets it found first
+        tb.xl = New Excel
+        tb.xl.tb = tb
         tb.connectExcel(link)
         'the dialog's "restore" button: the bet refs logged to this sheet in the last session
         tb.loadExcelLogRefs = frm.loadLogRefs
@@ -371,11 +374,6 @@ Partial Public Class Main
         triggerBettingMenuItem.Visible = True
         triggerBettingMenuItem.Checked = tb.enableTriggeredBetting
         If tb.TabControl2.TabCount > 0 Then excelLogCouponMarkets()
-    End Sub
-
-    Private Sub excelIndividualLogMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles excelIndividualLogMenuItem.Click
-        Dim frm As New ExcelIndividualLogForm
-        frm.ShowDialog(Me)
     End Sub
 
     Private Sub excelLinkActivityMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles excelLinkActivityMenuItem.Click
