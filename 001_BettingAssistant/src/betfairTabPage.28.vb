@@ -247,6 +247,7 @@ Partial Public Class betfairTabPage
 
             Else
 
+                couponIsLoading = False
                 loadCouponProgFrm.Close()
 
                 MsgBox("No in play soccer markets found.")
@@ -339,6 +340,7 @@ Partial Public Class betfairTabPage
 
             Else
 
+                couponIsLoading = False
                 loadCouponProgFrm.Close()
 
                 MsgBox("No markets found.")
@@ -784,6 +786,7 @@ Partial Public Class betfairTabPage
 
             Else
 
+                couponIsLoading = False
                 loadCouponProgFrm.Close()
 
                 MsgBox("No in play soccer Over/Under markets found.")
@@ -878,6 +881,7 @@ Partial Public Class betfairTabPage
 
             Else
 
+                couponIsLoading = False
                 loadCouponProgFrm.Close()
 
                 MsgBox("No markets containing unsettled bets found.")

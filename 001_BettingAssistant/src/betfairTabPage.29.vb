@@ -78,6 +78,7 @@ Partial Public Class betfairTabPage
                     initThread.Start(thisObject)
                 End If
             Else
+                couponIsLoading = False
                 loadCouponProgFrm.Close()
 
                 MsgBox("No coupon markets found.")
@@ -141,6 +142,7 @@ Partial Public Class betfairTabPage
                     initThread.Start(thisObject)
                 End If
             Else
+                couponIsLoading = False
                 loadCouponProgFrm.Close()
 
                 MsgBox("No in play tennis matches found.")
@@ -203,6 +205,7 @@ Partial Public Class betfairTabPage
                     initThread.Start(thisObject)
                 End If
             Else
+                couponIsLoading = False
                 loadCouponProgFrm.Close()
 
                 MsgBox("No in play soccer correct score markets found.")
@@ -265,6 +268,7 @@ Partial Public Class betfairTabPage
                     initThread.Start(thisObject)
                 End If
             Else
+                couponIsLoading = False
                 loadCouponProgFrm.Close()
 
                 MsgBox("No in play markets found.")
