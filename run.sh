@@ -6,8 +6,8 @@
 #   bash run.sh launcher [VERSION|none]   the launcher (004); VERSION is stored first as the installed version
 #   bash run.sh example                   the COM library's example program against the running main program
 #   bash run.sh registercom ARGS...       RegisterCom (006), e.g. "BettingAssistantBetdaqCom.Application.dll /u" /silent
-# Settings live under $XDG_CONFIG_HOME (default here: /tmp/ba-config); on the first start the profile's settings
-# file gets the stand-ins' addresses. Without a DISPLAY the windows open under xvfb-run.
+# Settings live under $XDG_CONFIG_HOME (default here: /tmp/ba-config); at each start every profile's settings
+# file gets the stand-ins' addresses it lacks. Without a DISPLAY the windows open under xvfb-run.
 set -u
 root="$(cd "$(dirname "$0")" && pwd)"
 export MONO_IOMAP=all XDG_CONFIG_HOME="${XDG_CONFIG_HOME:-/tmp/ba-config}"
@@ -23,9 +23,10 @@ stubs() {
 }
 profile() {
   d="$XDG_CONFIG_HOME/Raldador Software/Betting Assistant for Betdaq"; mkdir -p "$d"
-  [ -f "$d/user.config" ] || cat > "$d/user.config" <<'XML'
-<?xml version="1.0" encoding="utf-8"?>
-<settings>
+  [ -f "$d/user.config" ] || printf '<?xml version="1.0" encoding="utf-8"?>\n<settings>\n</settings>\n' > "$d/user.config"
+  for f in "$d"/user.config "$d"/user_*.config; do   # every profile's file gets the stand-in lines it lacks
+    [ -f "$f" ] && sed -i 's|<settings */>|<settings>\n</settings>|' "$f" || continue
+    while read -r l; do n=${l#<}; grep -q "<${n%% *}[ >]" "$f" || sed -i "s|</settings>|  $l\n</settings>|" "$f"; done <<'XML'
   <betdaqExchUrl serializeAs="String">http://127.0.0.1:18080/stand-in</betdaqExchUrl>
   <betdaqB2BUrl serializeAs="String">http://127.0.0.1:18080/stand-in-b2b</betdaqB2BUrl>
   <Betting_Assistant_betdaq_ReadOnlyService serializeAs="String">http://127.0.0.1:18080/v2.0/ReadOnlyService.asmx</Betting_Assistant_betdaq_ReadOnlyService>
@@ -33,8 +34,8 @@ profile() {
   <Betting_Assistant_toteWebRef_BFToteService serializeAs="String">http://127.0.0.1:18081/BFToteService</Betting_Assistant_toteWebRef_BFToteService>
   <streamPrices serializeAs="String">False</streamPrices>
   <enableCOM serializeAs="String">True</enableCOM>
-</settings>
 XML
+  done
 }
 cmd="${1:-}"; [ $# -gt 0 ] && shift
 case "$cmd" in

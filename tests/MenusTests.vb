@@ -313,9 +313,10 @@ Public Class MenusTests
     <Fact>
     Public Sub AllInPlayCouponOpensTheMarketsInPlay()
         Dim tb = w.NewEmptyTab()
+        Dim inPlay = {"3000118", "3000119", "3000120", "3000121", "3000122", "3000123", "3000124", "3000125", "3000126", "3000127", "3000192"}
         w.OnUi(Sub() w.Window.allInPlayCouponMenuItem.PerformClick())
-        w.WaitUntil(Function() w.OnUi(Function() tb.currentMarketId = "3000192" AndAlso Not tb.couponIsLoading))
-        Assert.Equal(0, w.OnUi(Function() tb.TabControl2.TabCount))
+        w.WaitUntil(Function() w.OnUi(Function() tb.TabControl2.TabCount = inPlay.Length - 1 AndAlso Not tb.couponIsLoading), 90)
+        Assert.Equal(inPlay, w.OnUi(Function() tb.TabControl2.TabPages.Cast(Of betfairTabPage)().Select(Function(t) t.currentMarketId).Concat({tb.currentMarketId}).OrderBy(Function(id) id).ToArray()))
     End Sub
 
 #End Region

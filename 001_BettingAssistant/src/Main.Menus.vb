@@ -152,7 +152,7 @@ Partial Public Class Main
     Private Sub soccerInPlayCouponMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles soccerInPlayCouponMenuItem.Click
         Dim tb As betfairTabPage = selectedTab()
         If IsNothing(tb) Then Exit Sub
-        tb.openSoccerInPlayCoupon(True, False, False, False, couponFilterTimesSet, couponFromTime, couponToTime, False)
+        tb.openSoccerInPlayCoupon(False, False, False, False, couponFilterTimesSet, couponFromTime, couponToTime, False)
     End Sub
 
     Private Sub soccerInPlayCustomCouponMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles soccerInPlayCustomCouponMenuItem.Click

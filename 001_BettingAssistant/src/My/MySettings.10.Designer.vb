@@ -342,11 +342,11 @@ Namespace My
             End Set
         End Property
 
-        ' False until the stored name is converted to AES (LoginForm.vb:116-121)
+        ' True: this build stores the remembered name AES-encrypted (LoginForm.vb CheckBox1_CheckedChanged, Button1_Click)
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Configuration.SettingsProviderAttribute(GetType(Betting_Assistant.PortableSettingsProvider)), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("False")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("True")> _
         Public Property userNameAESEncrypted() As Boolean
             Get
                 Return CType(Me("userNameAESEncrypted"), Boolean)
