@@ -277,6 +277,32 @@ Public Class MenusTests
         Assert.InRange(secs - offsetted - CLng(offset * 60), -2L, 2L)
     End Sub
 
+    ' "Time before off" alone: once the market shown is that many minutes from its start, the tab
+    ' fetches the next quick pick item ahead and selects it; the item after waits for its own time.
+    <Fact>
+    Public Sub TimeBeforeOffSelectsTheNextQuickPickMarket()
+        Dim tb = w.NewEmptyTab()
+        w.OnUi(Sub()
+                   tb.addMarkets("UK WIN", False)
+                   tb.quickPickList.selecIndex = 0
+               End Sub)
+        w.WaitUntil(Function() w.OnUi(Function() tb.currentMarketId = "3000101" AndAlso tb.secondsUntilStart <> 0))
+        Try
+            ' ten minutes more than the first race's countdown: reached for it, not for the next
+            ' race, 30 minutes later
+            w.OnUi(Sub()
+                       tb.selectMarketOffset = CDec((tb.secondsUntilStart + 600) / 60)
+                       tb.autoSelectMarkets = True
+                   End Sub)
+            w.WaitUntil(Function() w.OnUi(Function() tb.currentMarketId = "3000103"))
+            Thread.Sleep(3000)
+            Assert.Equal("3000103", w.OnUi(Function() tb.currentMarketId))
+            Assert.Equal(1, w.OnUi(Function() tb.quickPickList.selecIndex))
+        Finally
+            w.OnUi(Sub() tb.autoSelectMarkets = False)
+        End Try
+    End Sub
+
     ' Find and add markets: the ticked markets of the search open together in the selected tab.
     <Fact>
     Public Sub SearchAddMarketsOpensTheTickedMarketsInTheTab()

@@ -457,6 +457,9 @@ Partial Public Class betfairTabPage
                         End If
                         Exit Sub
                     Else
+                        ' Time before off: once the offset countdown of the market shown is reached, the
+                        ' next item is queued and its market fetched ahead (queueNextQuickPickMarket).
+                        If autoSelectMarkets And secondsUntilStartOffsetted <= 0 And autoSelectQueue.Count = 0 Then queueNextQuickPickMarket()
                         If quickPickList.Items.Count <> 0 Then
                             Dim selectQuickPickListIndex As Integer = -1
                             Dim evntDetails As AutoSelectMarketDetails = Nothing
@@ -532,6 +535,37 @@ Partial Public Class betfairTabPage
             logDiagnostic(Me, "selectMarketTimer error:" & ex.ToString, Nothing)
             Exit Sub
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Queues the quick pick item after the one selected (its entry in quickPickList.itemsList) and
+    ''' fetches its market on a background thread, as getMarketBackgroundThread does; the entry is
+    ''' ready for selectMarketTimer once pendingMarketResp is False. A failed fetch leaves the queue,
+    ''' so the next tick queues the item again.
+    ''' </summary>
+    Private Sub queueNextQuickPickMarket()
+        Dim nodeIndex As Integer = quickPickList.selecIndex
+        If nodeIndex < 0 Or nodeIndex >= quickPickList.itemsList.Count - 1 Then Exit Sub
+        Dim evntDetails As AutoSelectMarketDetails = CType(quickPickList.itemsList(nodeIndex + 1), AutoSelectMarketDetails)
+        ' Fetched once: an entry taken off the queue while the tab waits for the actual off is
+        ' queued again with the market it holds.
+        Dim fetch As Boolean = IsNothing(evntDetails.marketResp)
+        evntDetails.pendingMarketResp = fetch
+        SyncLock autoSelectQueue.SyncRoot
+            autoSelectQueue.Add(evntDetails)
+        End SyncLock
+        If Not fetch Then Exit Sub
+        Dim t As New Thread(Sub()
+                                Try
+                                    evntDetails.marketResp = New BetfairAPI(True).getMarket(evntDetails.bfEvent.eventId, "en", False, 30000)
+                                Catch ex As Exception
+                                    SyncLock autoSelectQueue.SyncRoot
+                                        autoSelectQueue.Remove(evntDetails)
+                                    End SyncLock
+                                End Try
+                                evntDetails.pendingMarketResp = False
+                            End Sub) With {.IsBackground = True}
+        t.Start()
     End Sub
 
 End Class
