@@ -225,8 +225,11 @@ Partial Public Class betfairTabPage
                     Next
                 Next
             End If
-            ' the grid's own choice of green-up figures (standardGrid's hover does the same)
-            If My.Settings.gridIndividualLevelProfit Then calcGreenUpIndividual() Else calcGreenUp()
+            ' the book percentages (lay in running bot, header cells)
+            calcOverround(backBookPerc, layBookPerc)
+            ' the grid's own choice of green-up figures (standardGrid's hover does the same); prevRow
+            ' -1 (the close all buttons' hover) keeps the figures their close routine places
+            If My.Settings.gridIndividualLevelProfit Or prevRow = -1 Then calcGreenUpIndividual() Else calcGreenUp()
             If Not IsNothing(gridInterface) Then gridInterface.refreshCells()
             RaiseEvent pricesDisplayUpdated()
             If excelSheet <> "" And Not IsNothing(xl) Then xl.requestRefresh(False)
@@ -397,7 +400,7 @@ Partial Public Class betfairTabPage
                 If r < gridProfit.Length Then gridProfit(r) = ifWin
                 If r < gridLiability.Length Then gridLiability(r) = ifLose
             Next
-            calcGreenUp()
+            If My.Settings.gridIndividualLevelProfit Or prevRow = -1 Then calcGreenUpIndividual() Else calcGreenUp()
             RaiseEvent ladderProfitUpdated()
             If Not IsNothing(gridInterface) Then gridInterface.refreshCells()
         Catch ex As Exception
@@ -828,14 +831,11 @@ Partial Public Class betfairTabPage
             If Not custom1Active Or Not custom1FieldLayed Then Exit Sub
             If row.RowState = DataRowState.Deleted OrElse row("Matched").ToString = "U" OrElse row("Type").ToString <> "L" Then Exit Sub
             custom1FieldLayed = False
-            Dim selecId As String = row("SelectionID").ToString
-            Dim t As New Thread(Sub()
-                                    cancelUnmatched(False, "", "L", False)
-                                    If custom1BackStake > 0 And custom1BackOdds > 0 Then
-                                        backLaySelectionLadder(selecId, 0, "B", custom1BackOdds.ToString, custom1BackStake.ToString, False, True, Nothing, 0, "Custom system 1", "")
-                                    End If
-                                End Sub) With {.IsBackground = True}
-            t.Start()
+            cancelUnmatched(False, "", "L", True)
+            ' placed silently from the window's thread, as the lay bot places its bets
+            If custom1BackStake > 0 And custom1BackOdds > 0 Then
+                backLaySelection("Custom system 1", 0, "B", custom1BackOdds.ToString, custom1BackStake.ToString, False, True, False, True, True, selectionId:=CInt(Val(row("SelectionID").ToString)))
+            End If
         Catch ex As Exception
         End Try
     End Sub
