@@ -822,6 +822,14 @@ Partial Public Class betfairTabPage
     End Function
 
     ''' <summary>
+    ''' The pointer on "Close all positions (alt)" works out the close figures as on "Close all
+    ''' positions", so the alt button levels the book too.
+    ''' </summary>
+    Private Sub altCloseAllButton_MouseEnter(sender As Object, e As EventArgs) Handles altCloseAllButton.MouseEnter
+        closeAllButton_MouseEnter(sender, e)
+    End Sub
+
+    ''' <summary>
     ''' Custom system 1 ("Cancel remaining lays and back when matched"): once a lay of a laid field
     ''' is matched, the remaining unmatched lays are cancelled and the matched runner is backed at
     ''' the system's odds and stake.
