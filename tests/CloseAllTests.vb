@@ -18,6 +18,7 @@ Public Class CloseAllTests
     Public Sub CloseAllLevelsTheBookAfterAPriceRefresh()
         Dim tb = w.OpenMarket(3000192)
         Dim refreshes As Integer = 0
+        Dim before = profits(tb)
         w.OnUi(Sub()
                    AddHandler tb.pricesDisplayUpdated, Sub() refreshes += 1
                    ' back Bristol 4 @ 2.2, back Derby 3 @ 3.4, lay the Draw 3 @ 3.35
@@ -27,8 +28,8 @@ Public Class CloseAllTests
                        tb.backLaySelection("Close all test", 0, f(1), f(2), f(3), False, True, False, True, False, selectionId:=CInt(f(0)))
                    Next
                End Sub)
-        ' the book before closing: +4.80 / +6.20 / -14.05
-        w.WaitUntil(Function() profits(tb) = "4.80/6.20/-14.05", 60)
+        ' the bets add +4.80 / +6.20 / -14.05 to the book
+        w.WaitUntil(Function() String.Join("/", profits(tb).Split("/"c).Select(Function(x, i) Format(getVal(x) - getVal(before.Split("/"c)(i)), "0.00"))) = "4.80/6.20/-14.05", 60)
         ' the pointer enters the button, then the prices refresh twice
         w.OnUi(Sub() GetType(Windows.Forms.Control).GetMethod("OnMouseEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tb.closeAllButton, {EventArgs.Empty}))
         Dim seen = refreshes
