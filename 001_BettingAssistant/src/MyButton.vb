@@ -54,7 +54,8 @@ Public Class MyButton
     ''' Draws over the standard painting. With twoTone off, the normal button look stays.
     ''' </summary>
     Private Sub MyButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        If twoTone_ Then
+        ' Mono paints a button also while it has no Parent (taken out of its panel); Windows does not.
+        If twoTone_ And Parent IsNot Nothing Then
 
             Dim r1 As Rectangle = ClientRectangle
             ' One pixel smaller so the right and bottom edges of DrawRectangle stay inside the

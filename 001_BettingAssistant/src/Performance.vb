@@ -3,12 +3,12 @@ Public Class Performance
     Private loaded As Boolean
   
     Private Sub UKPricesTimeout_ValueChanged(sender As Object, e As EventArgs) Handles UKPricesTimeout.ValueChanged
-        My.Settings.pricesTimeout = UKPricesTimeout.Value
+        If loaded Then My.Settings.pricesTimeout = UKPricesTimeout.Value
         UKPricesTimeoutLabel.Text = "Price refresh timeout (" & UKPricesTimeout.Value & " ms)"
     End Sub
 
     Private Sub UKBetsTimeout_ValueChanged(sender As Object, e As EventArgs) Handles UKBetsTimeout.ValueChanged
-        My.Settings.betsTimeout = UKBetsTimeout.Value
+        If loaded Then My.Settings.betsTimeout = UKBetsTimeout.Value
         UKBetsTimeoutLabel.Text = "Bets refresh timeout (" & UKBetsTimeout.Value & " ms)"
     End Sub
 

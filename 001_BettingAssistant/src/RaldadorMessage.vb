@@ -123,6 +123,8 @@ Public Class RaldadorMessage
         Try
             Dim mnuItem As MenuItem = CType(sender, MenuItem)
             e.ItemWidth = e.Graphics.MeasureString(mnuItem.Text, MainForm.Font).Width
+            ' Mono takes the height from here too (0 unless set), and finds no item under a click of that height
+            e.ItemHeight = SystemInformation.MenuHeight
 
         Catch ex As Exception
             e.ItemWidth = 0

@@ -49,11 +49,17 @@ Public Class RedirectMessageFilter
             ' So we need to give it a different task to run on this thread otherwise
             ' we'll end up with a deadlock. To solve this we use Post not Send
 
-            PostMessage( _
-                hWnd:=Me._hWndTo, _
-                wMsg:=m.Msg, _
-                wParam:=m.WParam, _
-                lParam:=m.LParam)
+            Try
+                PostMessage( _
+                    hWnd:=Me._hWndTo, _
+                    wMsg:=m.Msg, _
+                    wParam:=m.WParam, _
+                    lParam:=m.LParam)
+            Catch ex As EntryPointNotFoundException
+                'user32 has no PostMessage under Mono: the target's control takes the message at once
+                Dim c As Control = Control.FromHandle(Me._hWndTo)
+                If c IsNot Nothing Then c.WindowTarget.OnMessage(Message.Create(Me._hWndTo, m.Msg, m.WParam, m.LParam))
+            End Try
 
             ' Suppress this message as we've already sent it.
 

@@ -115,8 +115,9 @@ Namespace EO.WebBrowser
         Friend Sub attachTo(host As Control)
             detach()
             If isDisposed Then Return
+            ' At the top left: Mono paints no LinkLabel text that is aligned otherwise.
             display = New LinkLabel With {.Dock = DockStyle.Fill, .AutoSize = False, .BackColor = Color.White,
-                                          .TextAlign = ContentAlignment.MiddleCenter, .TabStop = True}
+                                          .TabStop = True}
             AddHandler display.LinkClicked, AddressOf displayLinkClicked
             AddHandler display.KeyDown, AddressOf displayKeyDown
             AddHandler display.HandleCreated, AddressOf displayHandleCreated
