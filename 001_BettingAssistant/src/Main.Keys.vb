@@ -21,6 +21,26 @@ Partial Public Class Main
                 If My.Settings.F4TogglesCrossMatching Then
                     My.Settings.crossMatching = Not My.Settings.crossMatching
                 End If
+            ElseIf key = Keys.F3 Then
+                If My.Settings.F3CancelsUnmatched Then rowPage.cancelUnmatched(False, "", "", True)
+            ElseIf key = Keys.F11 Then
+                'off keeps the offset in the box's Tag for the next F11 (1 tick when there was none)
+                If My.Settings.F11TogglesTickOffset Then
+                    If tb.tickOffset.Value > 0 Then
+                        tb.tickOffset.Tag = tb.tickOffset.Value
+                        tb.tickOffset.Value = 0
+                    Else
+                        tb.tickOffset.Value = If(IsNothing(tb.tickOffset.Tag), 1, tb.tickOffset.Tag)
+                    End If
+                End If
+            ElseIf key = Keys.F12 Then
+                If My.Settings.F12TogglesStopLoss Then tb.stopLossOptionsPanel.StopLossEnabled.Checked = Not tb.stopLossOptionsPanel.StopLossEnabled.Checked
+            ElseIf key = Keys.Space Then
+                'the back and the lay box go on together, and off together when either is on
+                If My.Settings.spaceBarTogglesOverrideOdds Then
+                    tb.overrideOddsCheckBox.Checked = Not (tb.overrideOddsCheckBox.Checked Or tb.overrideLayOddsCheckbox.Checked)
+                    tb.overrideLayOddsCheckbox.Checked = tb.overrideOddsCheckBox.Checked
+                End If
             ElseIf key = Keys.R Then
                 If My.Settings.recordHotKeyEnabled Then toggleRecording()
             ElseIf tb.betfairInterfaceType = betfairInterfaceTypes.Grid Then

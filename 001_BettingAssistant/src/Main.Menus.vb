@@ -40,6 +40,7 @@ Partial Public Class Main
     ''' </summary>
     Private Sub preferences_preferencesChanged()
         loadPrefs()
+        initOpenGrids()
         TabControl1.setTabSize()
         TabControl1.Refresh()
         RaiseEvent preferencesChanged()
@@ -54,6 +55,7 @@ Partial Public Class Main
     Private Sub customColumnsMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles customColumnsMenuItem.Click
         Dim frm As New CustomColumns
         frm.ShowDialog(Me)
+        initOpenGrids()
     End Sub
 
 #End Region
@@ -119,6 +121,8 @@ Partial Public Class Main
     Private Sub refreshLogMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles refreshLogMenuItem.Click
         Dim tb As betfairTabPage = selectedTab()
         If IsNothing(tb) Then Exit Sub
+        'the tabs keep refresh entries from the first time the log is opened
+        logBetsRefreshInfo = True
         Dim frm As New RefreshLog
         frm.setLogText(tb.refreshLog)
         frm.Show(Me)
@@ -401,7 +405,7 @@ Partial Public Class Main
 
     Private Sub readMeMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles readMeMenuItem.Click
         Dim frm As New Read_me
-        frm.Show(Me)
+        frm.ShowDialog(Me)
     End Sub
 
     ''' <summary>

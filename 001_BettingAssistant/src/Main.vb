@@ -109,7 +109,7 @@ Public Class Main
             resetMarketTree()
             If showReadMeOnOpen Then
                 Dim frm As New Read_me
-                frm.Show(Me)
+                frm.ShowDialog(Me)
             End If
         Else
             Me.Close()
@@ -675,6 +675,22 @@ Public Class Main
     Public Sub resetGridColumns()
         My.Settings.gridWidths = My.Settings.Properties("gridWidths").DefaultValue
         My.Settings.gridOrder = My.Settings.Properties("gridOrder").DefaultValue
+    End Sub
+
+    ''' <summary>
+    ''' Builds the grids of the open tabs and their coupon rows again from the settings (initGrid),
+    ''' so columns switched on in Preferences or Custom columns show at once.
+    ''' </summary>
+    Public Sub initOpenGrids()
+        For Each page As TabPage In TabControl1.TabPages
+            If page.Name <> "PokerTabPage" Then
+                Dim tb As betfairTabPage = page
+                For Each t As betfairTabPage In {tb}.Concat(tb.TabControl2.TabPages.Cast(Of betfairTabPage))
+                    If t.betfairInterfaceType = betfairInterfaceTypes.Grid And Not IsNothing(t.currentMarketNode) Then t.gridInterface.initGrid()
+                Next
+                tb.resizeTableLayout()
+            End If
+        Next
     End Sub
 
     ''' <summary>

@@ -218,6 +218,7 @@ Partial Public Class Preferences
                 ThrottleLimitUpDown.Maximum = 20
             End If
 
+            HorseNotesFolder.Text = My.Settings.horseNotesFolder
             Prices_API.Checked = My.Settings.prices_API
             ListBets_API.Checked = My.Settings.listBets_API
             PlaceBets_API.Checked = My.Settings.placeBets_API

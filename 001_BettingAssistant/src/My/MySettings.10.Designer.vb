@@ -133,13 +133,15 @@ Namespace My
             End Set
         End Property
 
-        ' HorseNotesFolder text box, empty in the designer
+        ' HorseNotesFolder text box, empty in the designer; left empty it is the settings folder,
+        ' which the program makes at start (Main.setGlobals), as it does for its logs
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Configuration.SettingsProviderAttribute(GetType(Betting_Assistant.PortableSettingsProvider)), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("")> _
         Public Property horseNotesFolder() As String
             Get
+                If CType(Me("horseNotesFolder"), String) = "" Then Return New PortableSettingsProvider().GetAppSettingsPath()
                 Return CType(Me("horseNotesFolder"), String)
             End Get
             Set
