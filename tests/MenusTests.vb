@@ -403,8 +403,7 @@ Public Class MenusTests
     <Fact>
     Public Sub ReadMeSetsWhetherItOpensAtStart()
         Dim was = Module1.showReadMeOnOpen
-        w.OnUi(Sub() w.Window.readMeMenuItem.PerformClick())
-        Dim frm = w.WaitForForm(Of Read_me)()
+        Dim frm = w.ClickForDialog(Of Read_me)(w.Window.readMeMenuItem)
         ' as a click on the box does
         w.OnUi(Sub() frm.CheckBox1.CheckState = If(was, CheckState.Unchecked, CheckState.Checked))
         Dim after = Module1.showReadMeOnOpen

@@ -25,7 +25,7 @@ Public Class SettingsTests
 
             s.SettingsKey = b
             s.Reload()
-            Assert.Equal("", s.horseNotesFolder)
+            Assert.Equal(folder, s.horseNotesFolder)
 
             s.SettingsKey = a
             s.Reload()
