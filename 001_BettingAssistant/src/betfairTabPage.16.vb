@@ -149,6 +149,28 @@ Partial Public Class betfairTabPage
     End Sub
 
     ''' <summary>
+    ''' One runner's row of the ladder screen's summary: its profit (as its ladder shows it), best
+    ''' back and lay price, last price matched and total matched, from its runnerInfo record split
+    ''' as pricesUpdated splits it.
+    ''' </summary>
+    Private Sub showLadderRunnerPrices(ByVal runnerData() As String, ByVal backData() As String, ByVal layData() As String)
+        Try
+            For i As Integer = 0 To ladderRunnerBackOdds.Length - 1
+                If marketDetails.runners(i).selectionId.ToString = runnerData(0) Then
+                    Dim pl As Object = refreshBetsObj.marketProfitAndLossBySelecId(runnerData(0) & "_" & marketDetails.runners(i).handicap.ToString)
+                    If Not IsNothing(pl) Then ladderRunnerProfit(i).Text = Format(pl.ifWin, "0.00") : ladderRunnerProfit(i).ForeColor = If(pl.ifWin < 0, Color.Red, Color.Green)
+                    ladderRunnerBackOdds(i).Text = backData(0)
+                    ladderRunnerLayOdds(i).Text = layData(0)
+                    ladderRunnerLastMatched(i).Text = Format(getVal(runnerData(3)), "0.00")
+                    ladderRunnerTotalMatched(i).Text = Format(getVal(runnerData(2)), "0.00")
+                    Exit For
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Builds the ladder screen: up to NrLadders ladder panels on the left, one summary row per
     ''' runner on the right, and the header controls. Every market runner gets a summary row, not
     ''' only those with a ladder.
@@ -189,6 +211,9 @@ Partial Public Class betfairTabPage
             laddersContainer.Height = pricesPanel.ContentPanel.Height - 20
             laddersContainer.Width = 2000
             pricesPanel.ContentPanel.Controls.Add(laddersContainer)
+            ' As the pop-up ladder does: no price update while the ladders are built (their panel is
+            ' set only below); they centre on the first prices once they are in place.
+            laddersBeingCreated = True
             For x = 1 To maxLadders
                 ladd = New myLadderGrid(Me, False)
                 ladd.binaryMarket = binaryMarket
@@ -200,6 +225,10 @@ Partial Public Class betfairTabPage
                 End If
                 laddersContainer.panel1.Controls.Add(panel)
                 ladd.parentPanel = panel
+            Next
+            laddersBeingCreated = False
+            For Each p As LadderPanel In laddersContainer.panel1.Controls
+                p.lGrid.centerLadder = True
             Next
             ' Uses the last panel's width for every panel, e.g. 3 panels of 250 give 755. With no
             ' ladders, panel is still Nothing, this line throws, and the Catch logs it, so the

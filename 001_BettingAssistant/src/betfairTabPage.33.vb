@@ -208,6 +208,7 @@ Partial Public Class betfairTabPage
                     Dim runnerData() As String = Split(parts(0), "~")
                     Dim backData() As String = Split(parts(1), "~")
                     Dim layData() As String = Split(parts(2), "~")
+                    If betfairInterfaceType = 1 Then showLadderRunnerPrices(runnerData, backData, layData)
                     For r As Integer = 0 To BetsData.Rows.Count - 1
                         If BetsData.Rows(r)("SelectionId").ToString = runnerData(0) And BetsData.Rows(r)("MarketId").ToString = currentMarketId Then
                             BetsData.Rows(r)("Back Odds 1") = New NumericString(priceText(backData, 0))

@@ -1511,6 +1511,9 @@ Public Class myLadderGrid
 
             If gotoRow < 0 Then gotoRow = 0
             FirstDisplayedScrollingRowIndex = gotoRow
+            ' Mono's DataGridView only keeps that index and scrolls from its scroll bar (whose range
+            ' its paint sets), which its OnResize passes on.
+            If Not IsNothing(Type.GetType("Mono.Runtime")) Then Refresh() : VerticalScrollBar.Value = Math.Min(gotoRow * RowTemplate.Height, VerticalScrollBar.Maximum) : OnResize(EventArgs.Empty)
             ' Pop-up ladders skip the tab-wide price refresh.
             If Not popUp Then
                 tb.updatePricesLadder(True, 0)
@@ -2152,6 +2155,8 @@ Public Class myLadderGrid
 
     Public Function getFirstVisibleRow() As Integer
         Dim firstRow As Integer = FirstDisplayedScrollingRowIndex
+        ' Mono's DataGridView leaves that index as last set: the row shown first follows the scroll.
+        If Not IsNothing(Type.GetType("Mono.Runtime")) Then firstRow = Math.Min(VerticalScrollingOffset \ RowTemplate.Height, Rows.Count - DisplayedRowCount(False))
         If firstRow < 0 Then firstRow = 0
         Return firstRow
     End Function
