@@ -16,9 +16,9 @@ Public Class LadderTests
     <Fact>
     Public Sub LadderShowsTheBestPricesAfterTheSwitch()
         Betting_Assistant.My.MySettings.Default.streamPrices = False
-        Dim tb = w.OpenMarket(3000103)
+        Dim tb = w.OpenMarket(3000114)
         w.OnUi(Sub() w.Window.MenuItem42.PerformClick())
-        ' the stand-in's data: King's Gambit, the first ladder's runner, backs at 2.5 and lays at 2.52
+        ' the stand-in's data: Liverpool (v Everton), the first ladder's runner, backs at 1.6 and lays at 1.61
         Dim shown As String = Nothing
         w.WaitUntil(Function() w.OnUi(
             Function()
@@ -37,7 +37,7 @@ Public Class LadderTests
                 shown = ladd.selecName & " " & back & "/" & lay
                 Return back <> 0 And lay <> 0
             End Function))
-        Assert.Equal("King's Gambit 2.50/2.52", shown)
+        Assert.Equal("Liverpool 1.60/1.61", shown)
     End Sub
 
 End Class

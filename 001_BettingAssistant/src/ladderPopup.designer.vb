@@ -186,6 +186,8 @@ Partial Class LadderPopup
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
+        ' The form's resources hold no images (blank placeholder): two blank ones stand in for them.
+        If Me.ImageList1.Images.Count = 0 Then Me.ImageList1.Images.AddRange({New Bitmap(16, 16), New Bitmap(16, 16)})
         Me.ImageList1.Images.SetKeyName(0, "Maximize.bmp")
         Me.ImageList1.Images.SetKeyName(1, "NormalSize.bmp")
         '
