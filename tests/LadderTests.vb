@@ -16,9 +16,9 @@ Public Class LadderTests
     <Fact>
     Public Sub LadderShowsTheBestPricesAfterTheSwitch()
         Betting_Assistant.My.MySettings.Default.streamPrices = False
-        Dim tb = w.OpenMarket(3000114)
+        Dim tb = w.OpenMarket(3000112)
         w.OnUi(Sub() w.Window.MenuItem42.PerformClick())
-        ' the stand-in's data: Liverpool (v Everton), the first ladder's runner, backs at 1.6 and lays at 1.61
+        ' the stand-in's data: Arsenal (v Chelsea), the first ladder's runner, backs at 2.1 and lays at 2.12
         Dim shown As String = Nothing
         w.WaitUntil(Function() w.OnUi(
             Function()
@@ -37,7 +37,7 @@ Public Class LadderTests
                 shown = ladd.selecName & " " & back & "/" & lay
                 Return back <> 0 And lay <> 0
             End Function))
-        Assert.Equal("Liverpool 1.60/1.61", shown)
+        Assert.Equal("Arsenal 2.10/2.12", shown)
     End Sub
 
 End Class
