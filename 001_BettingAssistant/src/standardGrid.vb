@@ -1661,8 +1661,11 @@ Public Class StandardGrid
             fixClipRegionTimer.Stop()
             logDiagnostic(tb, "Invalid clip region detected in standard grid. Attempting to correct.", Nothing)
             ' Undocking and redocking forces a fresh layout and clip before the repaint.
-            Me.Dock = DockStyle.None
-            Me.Dock = DockStyle.Fill
+            ' Mono leaves the grid at its undocked size (240x150) after it, so there it only repaints.
+            If Type.GetType("Mono.Runtime") Is Nothing Then
+                Me.Dock = DockStyle.None
+                Me.Dock = DockStyle.Fill
+            End If
             Me.Refresh()
         End If
     End Sub
