@@ -838,7 +838,7 @@ Partial Public Class betfairTabPage
     Private Sub processCustomSystem1(ByVal row As DataRow)
         Try
             If Not custom1Active Or Not custom1FieldLayed Then Exit Sub
-            If row.RowState = DataRowState.Deleted OrElse row("Matched").ToString = "U" OrElse row("Type").ToString <> "L" Then Exit Sub
+            If row.RowState = DataRowState.Deleted OrElse row("Matched").ToString = "U" OrElse row("Type").ToString <> "L" OrElse row("SelectionID").ToString = "" Then Exit Sub
             custom1FieldLayed = False
             cancelUnmatched(False, "", "L", True)
             ' placed silently from the window's thread, as the lay bot places its bets
