@@ -282,7 +282,8 @@ Partial Public Class betfairTabPage
 
     ''' <summary>
     ''' Best back and lay price of a selection from the grid rows (0 when there is none). Any
-    ''' marketId fits; a selection shown twice (place market) takes the row of that market.
+    ''' marketId fits; a selection shown twice (place market) takes the row of that market. The
+    ''' ladder interface has no rows: there the tab's latest prices of its market answer.
     ''' </summary>
     Public Sub getBestOddsBySelecId(ByVal marketId As Integer, ByVal selecId As String, ByRef backOdds As Decimal, ByRef layOdds As Decimal)
         backOdds = 0
@@ -295,6 +296,13 @@ Partial Public Class betfairTabPage
                     Exit For
                 End If
             Next
+            Dim mp As DecompressedMarketPrices = refreshPricesObj.marketPricesDecomp
+            If betfairInterfaceType = 1 AndAlso (marketId = 0 Or Val(mp.marketId) = marketId) Then
+                For Each rInfo As String In mp.runnerInfo
+                    Dim parts() As String = Split(rInfo, "|")
+                    If parts.Length > 2 AndAlso Split(parts(0), "~")(0) = selecId Then backOdds = getVal(Split(parts(1), "~")(0)) : layOdds = getVal(Split(parts(2), "~")(0))
+                Next
+            End If
         Catch ex As Exception
         End Try
     End Sub
