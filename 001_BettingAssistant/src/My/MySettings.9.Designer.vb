@@ -473,7 +473,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SettingsProviderAttribute(GetType(PortableSettingsProvider)),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property streamOrders() As Boolean
             Get
                 Return CType(Me("streamOrders"),Boolean)
