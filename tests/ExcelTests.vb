@@ -123,6 +123,26 @@ Public Class ExcelTests
         End Try
     End Sub
 
+    ' OK with Log Bet Results ticked and the results sheet the same as the odds sheet shows the check's
+    ' message, and the dialog stays open for a correction (under Mono it closed before the check ran).
+    <Fact>
+    Public Sub LogCurrentPricesStaysOpenWhenTheResultsSheetIsTheOddsSheet()
+        Dim frm = w.ClickForDialog(Of ExcelOptions)(w.Window.excelOptionsMenuItem)
+        w.OnUi(Sub()
+                   frm.LogBetResults.Checked = True
+                   frm.ResultsWorksheetList.SelectedIndex = frm.workSheetList.SelectedIndex
+               End Sub)
+        w.Window.BeginInvoke(New Action(Sub() frm.Button1.PerformClick()))
+        Dim box As Windows.Forms.Form = Nothing
+        w.WaitUntil(Function()
+                        box = w.OnUi(Function() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"))
+                        Return box IsNot Nothing
+                    End Function)
+        w.OnUi(Sub() box.Controls.OfType(Of Windows.Forms.Button)().First().PerformClick())
+        Assert.True(w.OnUi(Function() frm.Visible), "the dialog closed")
+        w.OnUi(Sub() frm.Button2.PerformClick())
+    End Sub
+
     ' A cell of the saved workbook, or Nothing while the file is being written.
     Private Shared Function sheetCell(book As String, cell As String) As String
         Try

@@ -23,7 +23,6 @@ Public Class ExcelOptions
     Public Declare Auto Function GetWindowText Lib "user32" Alias "GetWindowText" _
     (ByVal hWnd As IntPtr, ByVal lpString As StringBuilder, ByVal cch As Integer) As Integer
 
-    Private cancel As Boolean
     Public loadLogRefs As Boolean = False
     Private buttonColor As Color
     Private populatingLists As Boolean
@@ -186,14 +185,6 @@ Public Class ExcelOptions
     Private Sub ExcelOptions_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         NAR(xl)
         xl = Nothing
-    End Sub
-
-    Private Sub ExcelOptions_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Button1 has DialogResult OK, so the form closes after its Click; a failed check sets
-        ' cancel to keep it open. Resetting lets the next close go through.
-        e.Cancel = cancel
-        cancel = False
-
     End Sub
 
     Private Sub ExcelOptions_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -633,20 +624,15 @@ Public Class ExcelOptions
         ' Both worksheet lists are filled from the same Worksheets loop, so equal indexes mean the
         ' same sheet.
         If LogBetResults.Checked And workSheetList.SelectedIndex = ResultsWorksheetList.SelectedIndex Then
-            ' cancel keeps the dialog open; see FormClosing.
-            cancel = True
             MsgBox("The results worksheet cannot be the same worksheet as the odds worksheet, please select a different worksheet")
             Exit Sub
         ElseIf LogBetResults.Checked And workSheetList.SelectedIndex = -1 Then
-            cancel = True
             MsgBox("Results worksheet has not been selected.")
             Exit Sub
         ElseIf workBookList.SelectedIndex = -1 Then
-            cancel = True
             MsgBox("Workbook has not been selected.")
             Exit Sub
         ElseIf workSheetList.SelectedIndex = -1 Then
-            cancel = True
             MsgBox("Worksheet has not been selected.")
             Exit Sub
         End If
@@ -680,7 +666,6 @@ Public Class ExcelOptions
                 tabPage.excelFileName = workBookList.Items(workBookList.SelectedIndex).pathName And
                 tabPage.excelCell = excelCellRefTB.Text Then
                     If MsgBox("This worksheet is already linked. Do you want to link anyway?", vbOKCancel) = MsgBoxResult.Cancel Then
-                        cancel = True
                         Exit Sub
                     End If
                 End If
@@ -757,7 +742,7 @@ Public Class ExcelOptions
 
         My.Settings.updateExcelBalanceOnTrigger = UpdateBalanceOnTriggerCB.Checked
 
-        cancel = False
+        DialogResult = DialogResult.OK
 
     End Sub
 
@@ -773,10 +758,6 @@ Public Class ExcelOptions
             RestoreRefsButton.Visible = False
             IncludePreSettled.Visible = False
         End If
-    End Sub
-
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
-        cancel = False
     End Sub
 
     ''' <summary>

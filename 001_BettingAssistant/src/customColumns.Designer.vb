@@ -84,7 +84,6 @@ Partial Class CustomColumns
         '
         'Button2
         '
-        Me.Button2.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Button2.Location = New System.Drawing.Point(460, 503)
         Me.Button2.Name = "Button2"
         Me.Button2.Size = New System.Drawing.Size(75, 23)

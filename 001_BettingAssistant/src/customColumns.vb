@@ -19,8 +19,8 @@ Public Class CustomColumns
     End Property
 
     ''' <summary>
-    ''' Button2 has DialogResult OK, so clicking it always starts a close. This handler cancels that
-    ''' close when validateSettings has set allowClose back to False.
+    ''' Button2's Click sets DialogResult OK after its check, so clicking it always starts a close. This
+    ''' handler cancels that close when validateSettings has set allowClose back to False.
     ''' </summary>
     Private Sub CustomColumns_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' only allow to close with OK button.
@@ -376,6 +376,7 @@ Public Class CustomColumns
         ' not undo the save.
         saveValues(ColumnNr.Value.ToString)
         validateSettings(Back1.Checked, Odds1, OffsetOdds1, StopLossOdds1)
+        DialogResult = DialogResult.OK
     End Sub
 
     ''' <summary>
