@@ -226,6 +226,14 @@ Partial Public Class betfairTabPage
                     Next
                 Next
             End If
+            ' the charts' samples, at once on lists just made (newPriceHistory), then once a second
+            If newPriceHistory Or (Now - lastRecordedTime).TotalSeconds >= 1 Then
+                lastRecordedTime = Now
+                If newPriceHistory Then firstRecordedTime = lastRecordedTime
+                newPriceHistory = False
+                addPriceHistory(mp, marketDetails, priceHistory)
+                If showPlaceMarketSelected Then addPriceHistory(refreshPricesObj.placeMarketPricesDecomp, placeMarketDetails, priceHistory1)
+            End If
             ' the book percentages (lay in running bot, header cells)
             calcOverround(backBookPerc, layBookPerc)
             ' the grid's own choice of green-up figures (standardGrid's hover does the same); prevRow
@@ -237,6 +245,35 @@ Partial Public Class betfairTabPage
             updateCOMServerPrices()
         Catch ex As Exception
             logDiagnostic(Me, "pricesUpdated error: " & ex.ToString, Nothing)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A chart sample for each runner of the prices, into the list of its place in details' runners:
+    ''' last price matched, total matched and weight of money (the back offers' share of the money).
+    ''' </summary>
+    Private Sub addPriceHistory(ByVal prices As DecompressedMarketPrices, ByVal details As Market, ByVal history() As ChartArrayList)
+        Try
+            For Each rInfo As String In prices.runnerInfo
+                Dim parts() As String = Split(rInfo, "|")
+                If parts.Length < 3 Then Continue For
+                Dim runnerData() As String = Split(parts(0), "~")
+                Dim money(1) As Decimal
+                For side As Integer = 0 To 1
+                    Dim data() As String = Split(parts(side + 1), "~")
+                    For i As Integer = 1 To data.Length - 1 Step 4
+                        money(side) += getVal(data(i))
+                    Next
+                Next
+                For r As Integer = 0 To details.runners.Length - 1
+                    If details.runners(r).selectionId.ToString = runnerData(0) Then
+                        history(r).Add(New chartPrice With {.recordedTime = lastRecordedTime, .price = getVal(runnerData(3)), .matchedAmount = getVal(runnerData(2)),
+                            .wom = If(money(0) + money(1) = 0, 0, money(0) / (money(0) + money(1))), .selectionId = details.runners(r).selectionId})
+                        Exit For
+                    End If
+                Next
+            Next
+        Catch ex As Exception
         End Try
     End Sub
 
