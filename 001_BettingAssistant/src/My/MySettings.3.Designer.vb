@@ -814,7 +814,7 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SettingsProviderAttribute(GetType(PortableSettingsProvider)),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("1")>  _
         Public Property defaultLadderChart() As Byte
             Get
                 Return CType(Me("defaultLadderChart"),Byte)
