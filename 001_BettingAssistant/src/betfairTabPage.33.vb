@@ -335,10 +335,11 @@ Partial Public Class betfairTabPage
             Next
             Dim mp As DecompressedMarketPrices = refreshPricesObj.marketPricesDecomp
             If betfairInterfaceType = 1 AndAlso (marketId = 0 Or Val(mp.marketId) = marketId) Then
-                For Each rInfo As String In mp.runnerInfo
-                    Dim parts() As String = Split(rInfo, "|")
-                    If parts.Length > 2 AndAlso Split(parts(0), "~")(0) = selecId Then backOdds = getVal(Split(parts(1), "~")(0)) : layOdds = getVal(Split(parts(2), "~")(0))
-                Next
+                SyncLock mp.runnerTableSync
+                    For Each sp As SelectionPrices In mp.runnerTable.Values
+                        If sp.selectionId.ToString = selecId Then backOdds = sp.backOdds(0) : layOdds = sp.layOdds(0) : Exit For
+                    Next
+                End SyncLock
             End If
         Catch ex As Exception
         End Try
