@@ -232,11 +232,12 @@ Public Class MenusTests
 #Region "Markets menu"
 
     ' A quick pick list loaded with "UK WIN" takes the win markets of today's UK races from the market
-    ' tree, and one loaded with "UK PLACE" their place markets.
+    ' tree, and one loaded with "UK PLACE" their place markets (today: from midnight to the next
+    ' midnight, both included, as the program reads it).
     <Fact>
     Public Sub QuickPickLoadsTodaysUkWinAndPlaceMarkets()
         Dim tree = w.Window.selectMarketTreeFrm.selectMarketTree
-        Dim today = Function(ids As Integer()) w.OnUi(Function() ids.Where(Function(id) tree.getNodeByMarketId(id, False).bfEvent.startTime.Date = Date.Today).Select(Function(id) id.ToString()).ToArray())
+        Dim today = Function(ids As Integer()) w.OnUi(Function() ids.Where(Function(id) tree.getNodeByMarketId(id, False).bfEvent.startTime >= Date.Today And tree.getNodeByMarketId(id, False).bfEvent.startTime <= Date.Today.AddDays(1)).Select(Function(id) id.ToString()).ToArray())
         Dim listed = Function(type As String) As String()
                          Dim tb = w.NewEmptyTab()
                          w.OnUi(Sub() tb.addMarkets(type, False))
