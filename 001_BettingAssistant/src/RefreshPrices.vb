@@ -463,7 +463,7 @@ Public Class RefreshPrices
                         l = cloneTabs.Count
                         If cloneTabs.Count <> 0 Then
                             For i = 0 To cloneTabs.Count - 1
-                                If cloneTabs(i).isDisposed Or cloneTabs(i).currentMarketId <> currentMarketId Or cloneTabs(i).currentRefreshRate <> tb.currentRefreshRate Or cloneTabs(i).showPlaceMarketSelected <> tb.showPlaceMarketSelected Or cloneTabs(i).betfairInterfaceType <> tb.betfairInterfaceType Or cloneTabs(i).ladderPopUpInstances <> 0 Then
+                                If cloneTabs(i).isDisposed Or cloneTabs(i).currentMarketId <> currentMarketId Or cloneTabs(i).currentRefreshRate <> tb.currentRefreshRate Or cloneTabs(i).showPlaceMarketSelected <> tb.showPlaceMarketSelected Or DirectCast(cloneTabs(i), betfairTabPage).betfairInterfaceType <> tb.betfairInterfaceType Or cloneTabs(i).ladderPopUpInstances <> 0 Then
                                     cloneTabs.Remove(cloneTabs(i))
                                     Exit For
                                 End If
