@@ -226,6 +226,12 @@ Partial Public Class betfairTabPage
                     Next
                 Next
             End If
+            ' the favourites' badges (sortedOdds): each runner's best back price, shortest first; none offered, no entry
+            sortedOdds.Clear()
+            For r As Integer = 0 To BetsData.Rows.Count - 1
+                If getRealOdds(BetsData.Rows(r)("Back Odds 1").ToString) > 0 Then sortedOdds.Add(New SortedOddsEntry(getRealOdds(BetsData.Rows(r)("Back Odds 1").ToString), r))
+            Next
+            sortedOdds.Sort()
             ' the charts' samples, at once on lists just made (newPriceHistory), then once a second
             If newPriceHistory Or (Now - lastRecordedTime).TotalSeconds >= 1 Then
                 lastRecordedTime = Now
