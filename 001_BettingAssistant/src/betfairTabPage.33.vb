@@ -716,15 +716,15 @@ Partial Public Class betfairTabPage
     End Function
 
     ''' <summary>
-    ''' Matched stake of one bet type on a runner, by selection id.
+    ''' Matched stake of one bet type on a runner, by selection id, less the matched stake of the other type.
     ''' </summary>
     Public Function getNetStakeById(ByVal selecId As String, ByVal betType As String) As Decimal
         Dim total As Decimal = 0
         Try
             For Each row As DataRow In BetsManData.Rows
                 If row.RowState = DataRowState.Deleted Then Continue For
-                If row("SelectionID").ToString = selecId And row("Type").ToString = betType And row("Matched").ToString <> "U" Then
-                    total += getVal(row("Stake").ToString)
+                If row("SelectionID").ToString = selecId And row("Matched").ToString <> "U" Then
+                    If row("Type").ToString = betType Then total += getVal(row("Stake").ToString) Else total -= getVal(row("Stake").ToString)
                 End If
             Next
         Catch ex As Exception
