@@ -18,14 +18,9 @@ Public Class FavouritesTests
         Dim favourites = Function() w.OnUi(Function() String.Join(", ", tb.sortedOdds.Cast(Of SortedOddsEntry)().Take(3).Select(Function(e) tb.BetsData.Rows(e.oddsIndex)("Selection").ToString)))
         ' the stand-in's data: Trap 6 backs at 3.0, Trap 1 at 4.0, Trap 2 at 5.0, Trap 3 at 6.0
         w.WaitUntil(Function() favourites() = "Trap 6 Coolavanny Dan, Trap 1 Rapid Rex, Trap 2 Blue Bolt")
-        ' backing all of Trap 6's back offers (965.92, from 3.0 down to 2.82) leaves it none; a lay between the halves spares the funds
-        Dim bf As New BetfairAPI(False)
-        For Each b In {New PlaceExchBets With {.betType = BetTypeEnum.B, .price = 2.82, .size = 483},
-                       New PlaceExchBets With {.betType = BetTypeEnum.L, .price = 3.25, .size = 483},
-                       New PlaceExchBets With {.betType = BetTypeEnum.B, .price = 2.82, .size = 482.92}}
-            b.marketId = 3000110 : b.selectionId = 40001066
-            Assert.Equal(PlaceBetsErrorEnum.OK, bf.placeBets({b}, False, 0, False, tb, 30000).errorCode)
-        Next
+        ' backing all of Trap 6's back offers (965.92, from 3.0 down to 2.82) leaves it none
+        Dim b As New PlaceExchBets With {.betType = BetTypeEnum.B, .price = 2.82, .size = 965.92, .marketId = 3000110, .selectionId = 40001066}
+        Assert.Equal(PlaceBetsErrorEnum.OK, New BetfairAPI(False).placeBets({b}, False, 0, False, tb, 30000).errorCode)
         w.WaitUntil(Function() favourites() = "Trap 1 Rapid Rex, Trap 2 Blue Bolt, Trap 3 Shady Lady")
     End Sub
 

@@ -51,9 +51,10 @@ Public Class ProgramFixture
             setMainArgs(1, {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Betting Assistant Betdaq.exe")})
         End If
         Dim exchPort = freePort()
-        ' the stand-in's data and a match that started 20 minutes ago (in play)
+        ' the stand-in's data, with funds for a test that takes a runner's whole back side (FavouritesTests),
+        ' and a match that started 20 minutes ago (in play)
         data = Path.Combine(Path.GetTempPath(), "program_" & Guid.NewGuid().ToString("N") & ".txt")
-        File.WriteAllText(data, File.ReadAllText(checkoutFile("stubs", "BetdaqStub", "betdaq-data.txt")) & vbLf &
+        File.WriteAllText(data, File.ReadAllText(checkoutFile("stubs", "BetdaqStub", "betdaq-data.txt")).Replace("|GBP|1000.00|", "|GBP|10000.00|") & vbLf &
             "EVENT|200192|200020|Bristol v Derby|-20" & vbLf &
             "MARKET|3000192|200192|Match Odds|3||110|1|1|5||0" & vbLf &
             "SEL|40001921|3000192|Bristol|2.2|||||||||||" & vbLf &
