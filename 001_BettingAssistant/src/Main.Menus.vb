@@ -15,23 +15,25 @@ Partial Public Class Main
 #Region "File"
 
     Private Sub profilesMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles profilesMenuItem.Click
-        Dim frm As New Profiles
-        frm.ShowDialog(Me)
+        Using frm As New Profiles
+            frm.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub preferencesMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles preferencesMenuItem.Click
-        Dim frm As New Preferences
-        frm.tb = selectedTab()
-        If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-        'what the dialog leaves to its caller: a changed proxy, and price streaming switched on or off
-        If frm.proxyServerChanged Then applyProxy()
-        If frm.streamPricesChanged And Not IsNothing(exchAPI.bqStream) Then
-            If My.Settings.streamPrices Then
-                exchAPI.bqStream.subscribeAllMarkets()
-            Else
-                exchAPI.bqStream.stopStreaming()
+        Using frm As New Preferences
+            frm.tb = selectedTab()
+            If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            'what the dialog leaves to its caller: a changed proxy, and price streaming switched on or off
+            If frm.proxyServerChanged Then applyProxy()
+            If frm.streamPricesChanged And Not IsNothing(exchAPI.bqStream) Then
+                If My.Settings.streamPrices Then
+                    exchAPI.bqStream.subscribeAllMarkets()
+                Else
+                    exchAPI.bqStream.stopStreaming()
+                End If
             End If
-        End If
+        End Using
     End Sub
 
     ''' <summary>
@@ -47,14 +49,16 @@ Partial Public Class Main
     End Sub
 
     Private Sub colourPrefsMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles colourPrefsMenuItem.Click
-        Dim frm As New ColorPrefs
-        frm.ShowDialog(Me)
+        Using frm As New ColorPrefs
+            frm.ShowDialog(Me)
+        End Using
         TabControl1.Refresh()
     End Sub
 
     Private Sub customColumnsMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles customColumnsMenuItem.Click
-        Dim frm As New CustomColumns
-        frm.ShowDialog(Me)
+        Using frm As New CustomColumns
+            frm.ShowDialog(Me)
+        End Using
         initOpenGrids()
     End Sub
 
@@ -138,19 +142,20 @@ Partial Public Class Main
     Private Sub searchAddMarketsMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles searchAddMarketsMenuItem.Click
         Dim tb As betfairTabPage = selectedTab()
         If IsNothing(tb) Then Exit Sub
-        Dim frm As New SearchAddMarkets
-        If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-        Dim found() As eventTreeNode = frm.getMarkets()
-        If IsNothing(found) OrElse found.Length = 0 Then Exit Sub
-        Dim nodes As New List(Of eventTreeNode)
-        If Not IsNothing(tb.currentMarketNode) And Val(tb.currentMarketId) > 0 Then
-            nodes.Add(tb.currentMarketNode)
-            For Each child As betfairTabPage In tb.TabControl2.TabPages
-                If Not IsNothing(child.currentMarketNode) Then nodes.Add(child.currentMarketNode)
-            Next
-        End If
-        nodes.AddRange(found)
-        tb.openCustomCoupon(nodes.ToArray())
+        Using frm As New SearchAddMarkets
+            If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            Dim found() As eventTreeNode = frm.getMarkets()
+            If IsNothing(found) OrElse found.Length = 0 Then Exit Sub
+            Dim nodes As New List(Of eventTreeNode)
+            If Not IsNothing(tb.currentMarketNode) And Val(tb.currentMarketId) > 0 Then
+                nodes.Add(tb.currentMarketNode)
+                For Each child As betfairTabPage In tb.TabControl2.TabPages
+                    If Not IsNothing(child.currentMarketNode) Then nodes.Add(child.currentMarketNode)
+                Next
+            End If
+            nodes.AddRange(found)
+            tb.openCustomCoupon(nodes.ToArray())
+        End Using
     End Sub
 
     Private Sub soccerInPlayCouponMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles soccerInPlayCouponMenuItem.Click
@@ -262,10 +267,11 @@ Partial Public Class Main
     Private Sub layInRunningBotMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles layInRunningBotMenuItem.Click
         Dim tb As betfairTabPage = selectedTab()
         If IsNothing(tb) Then Exit Sub
-        Dim frm As New LayInRunningBot1Form
-        If frm.ShowDialog(Me) = DialogResult.OK Then
-            bots.Add(New LayInRunningBot1(tb, frm.BookPerc.Value, frm.MaxOdds.Value, frm.KillDelay.Value, frm.Liability.Value))
-        End If
+        Using frm As New LayInRunningBot1Form
+            If frm.ShowDialog(Me) = DialogResult.OK Then
+                bots.Add(New LayInRunningBot1(tb, frm.BookPerc.Value, frm.MaxOdds.Value, frm.KillDelay.Value, frm.Liability.Value))
+            End If
+        End Using
     End Sub
 
     ''' <summary>
@@ -275,52 +281,58 @@ Partial Public Class Main
     Private Sub custom1MenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles custom1MenuItem.Click
         Dim tb As betfairTabPage = selectedTab()
         If IsNothing(tb) Then Exit Sub
-        Dim frm As New Custom1
-        If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-        tb.custom1BackStake = getVal(frm.BackStake.Text)
-        tb.custom1BackOdds = getVal(frm.BackOdds.Text)
+        Using frm As New Custom1
+            If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            tb.custom1BackStake = getVal(frm.BackStake.Text)
+            tb.custom1BackOdds = getVal(frm.BackOdds.Text)
+        End Using
         tb.custom1Active = True
     End Sub
 
     'the dialogs below set values that no engine in the program reads; they open as they are
     Private Sub layFavSysMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles layFavSysMenuItem.Click
-        Dim frm As New LayFavSysForm
-        frm.ShowDialog(Me)
+        Using frm As New LayFavSysForm
+            frm.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub greyhoundSystemMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles greyhoundSystemMenuItem.Click
-        Dim frm As New GreyhoundSystem
-        frm.ShowDialog(Me)
+        Using frm As New GreyhoundSystem
+            frm.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub layFieldWhenLayMatchedMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles layFieldWhenLayMatchedMenuItem.Click
-        Dim frm As New LayFieldWhenLayMatched
-        frm.ShowDialog(Me)
+        Using frm As New LayFieldWhenLayMatched
+            frm.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub laySelectionWhenBackMatchedMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles laySelectionWhenBackMatchedMenuItem.Click
-        Dim frm As New LaySelectionWhenBackMatched
-        frm.ShowDialog(Me)
+        Using frm As New LaySelectionWhenBackMatched
+            frm.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub mirrorBetsMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mirrorBetsMenuItem.Click
-        Dim frm As New MirrorBets
-        'six accounts; bet placement reads them from mirrorUserName, mirrorBackPerc and mirrorLayPerc
-        For i As Integer = 0 To 5
-            If mirrorUserName(i) <> "" Then
-                mirrorControl(frm, "UserId", i).Text = mirrorUserName(i)
-                mirrorControl(frm, "Password", i).Text = mirrorPassword(i)
-                CType(mirrorControl(frm, "BackPercentage", i), NumericUpDown).Value = mirrorBackPerc(i)
-                CType(mirrorControl(frm, "LayPercentage", i), NumericUpDown).Value = mirrorLayPerc(i)
-            End If
-        Next
-        If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-        For i As Integer = 0 To 5
-            mirrorUserName(i) = Trim(mirrorControl(frm, "UserId", i).Text)
-            mirrorPassword(i) = mirrorControl(frm, "Password", i).Text
-            mirrorBackPerc(i) = CType(mirrorControl(frm, "BackPercentage", i), NumericUpDown).Value
-            mirrorLayPerc(i) = CType(mirrorControl(frm, "LayPercentage", i), NumericUpDown).Value
-        Next
+        Using frm As New MirrorBets
+            'six accounts; bet placement reads them from mirrorUserName, mirrorBackPerc and mirrorLayPerc
+            For i As Integer = 0 To 5
+                If mirrorUserName(i) <> "" Then
+                    mirrorControl(frm, "UserId", i).Text = mirrorUserName(i)
+                    mirrorControl(frm, "Password", i).Text = mirrorPassword(i)
+                    CType(mirrorControl(frm, "BackPercentage", i), NumericUpDown).Value = mirrorBackPerc(i)
+                    CType(mirrorControl(frm, "LayPercentage", i), NumericUpDown).Value = mirrorLayPerc(i)
+                End If
+            Next
+            If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            For i As Integer = 0 To 5
+                mirrorUserName(i) = Trim(mirrorControl(frm, "UserId", i).Text)
+                mirrorPassword(i) = mirrorControl(frm, "Password", i).Text
+                mirrorBackPerc(i) = CType(mirrorControl(frm, "BackPercentage", i), NumericUpDown).Value
+                mirrorLayPerc(i) = CType(mirrorControl(frm, "LayPercentage", i), NumericUpDown).Value
+            Next
+        End Using
     End Sub
 
     'the dialog's controls of account i (0 to 5) are named UserId1, Password1, ... UserId6
@@ -350,34 +362,35 @@ Partial Public Class Main
     Private Sub excelOptionsMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles excelOptionsMenuItem.Click
         Dim tb As betfairTabPage = selectedTab()
         If IsNothing(tb) Then Exit Sub
-        Dim frm As New ExcelOptions
-        If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-        If frm.workBookList.SelectedIndex = -1 Or frm.workSheetList.SelectedIndex = -1 Then Exit Sub
-        Dim wb As ExcelWorkBook = frm.workBookList.Items(frm.workBookList.SelectedIndex)
-        My.Settings.enableTriggeredBetting = frm.enableTriggeredBetting.Checked
-        My.Settings.excelLogCurrentBets = frm.LogCurrentBets.Checked
-        Dim link As New betfairTabPage.excelConnectionInfo
-        link.excelWorkBook = wb.ToString
-        link.excelFileName = wb.pathName
-        link.excelSheet = frm.workSheetList.Items(frm.workSheetList.SelectedIndex).ToString
-        link.excelCell = frm.excelCellRefTB.Text
-        link.clearTriggerClearsOdds = frm.CheckBox1.Checked
-        link.autoSelectClearsTriggers = frm.CheckBox2.Checked
-        link.manualSelectClearsTriggers = frm.CheckBox3.Checked
-        link.logResults = frm.LogBetResults.Checked
-        If frm.ResultsWorksheetList.SelectedIndex <> -1 Then link.resultsSheet = frm.ResultsWorksheetList.Items(frm.ResultsWorksheetList.SelectedIndex).ToString
-        link.showBalanceInExcel = frm.ShowBalance.Checked
-        'a new Excel helper, as Quick Link makes: the tab's old one keeps the workbook and sheets it found first
-        tb.xl = New Excel
-        tb.xl.tb = tb
-        tb.connectExcel(link)
-        'the dialog's "restore" button: the bet refs logged to this sheet in the last session
-        tb.loadExcelLogRefs = frm.loadLogRefs
-        If tb.loadExcelLogRefs Then tb.xl.loadLogRefs()
-        excelLinkMenuItem.Checked = True
-        triggerBettingMenuItem.Visible = True
-        triggerBettingMenuItem.Checked = tb.enableTriggeredBetting
-        If tb.TabControl2.TabCount > 0 Then excelLogCouponMarkets()
+        Using frm As New ExcelOptions
+            If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            If frm.workBookList.SelectedIndex = -1 Or frm.workSheetList.SelectedIndex = -1 Then Exit Sub
+            Dim wb As ExcelWorkBook = frm.workBookList.Items(frm.workBookList.SelectedIndex)
+            My.Settings.enableTriggeredBetting = frm.enableTriggeredBetting.Checked
+            My.Settings.excelLogCurrentBets = frm.LogCurrentBets.Checked
+            Dim link As New betfairTabPage.excelConnectionInfo
+            link.excelWorkBook = wb.ToString
+            link.excelFileName = wb.pathName
+            link.excelSheet = frm.workSheetList.Items(frm.workSheetList.SelectedIndex).ToString
+            link.excelCell = frm.excelCellRefTB.Text
+            link.clearTriggerClearsOdds = frm.CheckBox1.Checked
+            link.autoSelectClearsTriggers = frm.CheckBox2.Checked
+            link.manualSelectClearsTriggers = frm.CheckBox3.Checked
+            link.logResults = frm.LogBetResults.Checked
+            If frm.ResultsWorksheetList.SelectedIndex <> -1 Then link.resultsSheet = frm.ResultsWorksheetList.Items(frm.ResultsWorksheetList.SelectedIndex).ToString
+            link.showBalanceInExcel = frm.ShowBalance.Checked
+            'a new Excel helper, as Quick Link makes: the tab's old one keeps the workbook and sheets it found first
+            tb.xl = New Excel
+            tb.xl.tb = tb
+            tb.connectExcel(link)
+            'the dialog's "restore" button: the bet refs logged to this sheet in the last session
+            tb.loadExcelLogRefs = frm.loadLogRefs
+            If tb.loadExcelLogRefs Then tb.xl.loadLogRefs()
+            excelLinkMenuItem.Checked = True
+            triggerBettingMenuItem.Visible = True
+            triggerBettingMenuItem.Checked = tb.enableTriggeredBetting
+            If tb.TabControl2.TabCount > 0 Then excelLogCouponMarkets()
+        End Using
     End Sub
 
     Private Sub excelLinkActivityMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles excelLinkActivityMenuItem.Click
@@ -402,16 +415,18 @@ Partial Public Class Main
 #Region "Help"
 
     Private Sub readMeMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles readMeMenuItem.Click
-        Dim frm As New Read_me
-        frm.ShowDialog(Me)
+        Using frm As New Read_me
+            frm.ShowDialog(Me)
+        End Using
     End Sub
 
     ''' <summary>
     ''' The subscription dialog runs the licence check (checkRegistration) itself.
     ''' </summary>
     Private Sub subscriptionMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles subscriptionMenuItem.Click
-        Dim frm As New Subscription
-        frm.ShowDialog(Me)
+        Using frm As New Subscription
+            frm.ShowDialog(Me)
+        End Using
     End Sub
 
 #End Region

@@ -97,6 +97,12 @@ Public Class Main
     ''' </summary>
     Private Sub Main_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         If loggedIn Then
+            'Read me before the tree is listed: a modal dialog up while the listing ends keeps its progress window on screen under Mono
+            If showReadMeOnOpen Then
+                Using frm As New Read_me
+                    frm.ShowDialog(Me)
+                End Using
+            End If
             'the market tree window has to be loaded before the first tab, which lists the markets into it
             selectMarketTreeFrm = New SelectMarketTreeForm
             selectMarketTreeFrm.Show(Me)
@@ -107,10 +113,6 @@ Public Class Main
             TabControl1.SelectTab(firstTab)
             setBettingOptionsBackColor()
             resetMarketTree()
-            If showReadMeOnOpen Then
-                Dim frm As New Read_me
-                frm.ShowDialog(Me)
-            End If
         Else
             Me.Close()
         End If
@@ -157,58 +159,59 @@ Public Class Main
     Private Function login() As Boolean
         Dim api As New exchAPI
         Do
-            Dim frm As New LoginForm
-            If frm.ShowDialog() <> DialogResult.OK Then
-                Return False
-            End If
-
-            'values the dialog saved into the settings, kept across the profile switch
-            Dim server_ As String = My.Settings.betdaqServer
-            Dim useProxy As Boolean = My.Settings.useProxyServer
-            Dim proxyServer As String = My.Settings.proxyServer
-            Dim proxyPort As Integer = My.Settings.proxyPort
-            Dim proxyUserId As String = My.Settings.proxyUserId
-            Dim proxyPassword As String = My.Settings.proxyPassword
-
-            Dim profile As String = Trim(frm.ProfilesCB.Text)
-            If profile = "" Then profile = "Default"
-            If Not takeProfile(profile) Then
-                If MsgBox("The profile " & profile & " is in use by another instance of the program.", MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation, "Login") = MsgBoxResult.Cancel Then
+            Using frm As New LoginForm
+                If frm.ShowDialog() <> DialogResult.OK Then
                     Return False
                 End If
-                Continue Do
-            End If
 
-            My.Settings.betdaqServer = server_
-            My.Settings.useProxyServer = useProxy
-            My.Settings.proxyServer = proxyServer
-            My.Settings.proxyPort = proxyPort
-            My.Settings.proxyUserId = proxyUserId
-            My.Settings.proxyPassword = proxyPassword
-            applyProxy()
+                'values the dialog saved into the settings, kept across the profile switch
+                Dim server_ As String = My.Settings.betdaqServer
+                Dim useProxy As Boolean = My.Settings.useProxyServer
+                Dim proxyServer As String = My.Settings.proxyServer
+                Dim proxyPort As Integer = My.Settings.proxyPort
+                Dim proxyUserId As String = My.Settings.proxyUserId
+                Dim proxyPassword As String = My.Settings.proxyPassword
 
-            Dim msg As String
-            Dim resp As LoginResp = api.login(frm.userId.Text, frm.password.Text)
-            Select Case resp.errorCode
-                Case LoginErrorEnum.OK
-                    userName = frm.userId.Text
-                    password = frm.password.Text
-                    sessionCurrency = resp.currency
-                    logDiagnostic(Nothing, "Logged in, profile " & currentProfile & ", currency " & sessionCurrency)
-                    Return True
-                Case LoginErrorEnum.INVALID_USERNAME_OR_PASSWORD
-                    msg = "Invalid user name or password."
-                Case LoginErrorEnum.API_ERROR
-                    msg = "Could not connect to the exchange. Please check your internet connection and the server selected."
-                Case Else
-                    msg = "Login refused by the exchange (" & resp.errorCode.ToString & ")."
-            End Select
-            logDiagnostic(Nothing, "Login failed: " & resp.errorCode.ToString)
-            'the next try offers the profile again
-            releaseProfile()
-            If MsgBox(msg, MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation, "Login") = MsgBoxResult.Cancel Then
-                Return False
-            End If
+                Dim profile As String = Trim(frm.ProfilesCB.Text)
+                If profile = "" Then profile = "Default"
+                If Not takeProfile(profile) Then
+                    If MsgBox("The profile " & profile & " is in use by another instance of the program.", MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation, "Login") = MsgBoxResult.Cancel Then
+                        Return False
+                    End If
+                    Continue Do
+                End If
+
+                My.Settings.betdaqServer = server_
+                My.Settings.useProxyServer = useProxy
+                My.Settings.proxyServer = proxyServer
+                My.Settings.proxyPort = proxyPort
+                My.Settings.proxyUserId = proxyUserId
+                My.Settings.proxyPassword = proxyPassword
+                applyProxy()
+
+                Dim msg As String
+                Dim resp As LoginResp = api.login(frm.userId.Text, frm.password.Text)
+                Select Case resp.errorCode
+                    Case LoginErrorEnum.OK
+                        userName = frm.userId.Text
+                        password = frm.password.Text
+                        sessionCurrency = resp.currency
+                        logDiagnostic(Nothing, "Logged in, profile " & currentProfile & ", currency " & sessionCurrency)
+                        Return True
+                    Case LoginErrorEnum.INVALID_USERNAME_OR_PASSWORD
+                        msg = "Invalid user name or password."
+                    Case LoginErrorEnum.API_ERROR
+                        msg = "Could not connect to the exchange. Please check your internet connection and the server selected."
+                    Case Else
+                        msg = "Login refused by the exchange (" & resp.errorCode.ToString & ")."
+                End Select
+                logDiagnostic(Nothing, "Login failed: " & resp.errorCode.ToString)
+                'the next try offers the profile again
+                releaseProfile()
+                If MsgBox(msg, MsgBoxStyle.RetryCancel Or MsgBoxStyle.Exclamation, "Login") = MsgBoxResult.Cancel Then
+                    Return False
+                End If
+            End Using
         Loop
     End Function
 

@@ -22,6 +22,8 @@ Public Class StopLossBetsForm
 
     Public Sub New(ByVal tb_ As betfairTabPage)
         InitializeComponent()
+        ' Made now: Mono makes it at the first edit of the Condition cell and rebinds the grid, which ended that edit with an empty list.
+        BindingContext = New BindingContext
         tb = tb_
         AddHandler tb.pricesDisplayUpdated, AddressOf pricesUpdated
     End Sub
