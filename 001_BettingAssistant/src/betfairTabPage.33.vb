@@ -229,7 +229,8 @@ Partial Public Class betfairTabPage
             ' the favourites' badges (sortedOdds): each runner's best back price, shortest first; none offered, no entry
             sortedOdds.Clear()
             For r As Integer = 0 To BetsData.Rows.Count - 1
-                If getRealOdds(BetsData.Rows(r)("Back Odds 1").ToString) > 0 Then sortedOdds.Add(New SortedOddsEntry(getRealOdds(BetsData.Rows(r)("Back Odds 1").ToString), r))
+                Dim bestBack As Decimal = getRealOdds(BetsData.Rows(r)("Back Odds 1").ToString)
+                If bestBack > 0 Then sortedOdds.Add(New SortedOddsEntry(bestBack, r))
             Next
             sortedOdds.Sort()
             ' the charts' samples, at once on lists just made (newPriceHistory), then once a second
@@ -705,37 +706,35 @@ Partial Public Class betfairTabPage
     End Function
 
     ''' <summary>
-    ''' Matched back stake less matched lay stake on the runner (by name or id and bet type).
+    ''' Matched back stake less matched lay stake on the runner, by name.
     ''' </summary>
     Public Function getNetStake(ByVal selecName As String) As Decimal
-        Dim net As Decimal = 0
-        Try
-            For Each row As DataRow In BetsManData.Rows
-                If row.RowState = DataRowState.Deleted Then Continue For
-                If row("Selection").ToString = selecName And row("Matched").ToString <> "U" Then
-                    If row("Type").ToString = "B" Then net += getVal(row("Stake").ToString) Else net -= getVal(row("Stake").ToString)
-                End If
-            Next
-        Catch ex As Exception
-        End Try
-        Return net
+        Return netStake("Selection", selecName)
     End Function
 
     ''' <summary>
     ''' Matched stake of one bet type on a runner, by selection id, less the matched stake of the other type.
     ''' </summary>
     Public Function getNetStakeById(ByVal selecId As String, ByVal betType As String) As Decimal
-        Dim total As Decimal = 0
+        Dim net As Decimal = netStake("SelectionID", selecId)
+        Return If(betType = "B", net, -net)
+    End Function
+
+    ''' <summary>
+    ''' Matched back stake less matched lay stake of the bets whose column holds value.
+    ''' </summary>
+    Private Function netStake(ByVal column As String, ByVal value As String) As Decimal
+        Dim net As Decimal = 0
         Try
             For Each row As DataRow In BetsManData.Rows
                 If row.RowState = DataRowState.Deleted Then Continue For
-                If row("SelectionID").ToString = selecId And row("Matched").ToString <> "U" Then
-                    If row("Type").ToString = betType Then total += getVal(row("Stake").ToString) Else total -= getVal(row("Stake").ToString)
+                If row(column).ToString = value And row("Matched").ToString <> "U" Then
+                    If row("Type").ToString = "B" Then net += getVal(row("Stake").ToString) Else net -= getVal(row("Stake").ToString)
                 End If
             Next
         Catch ex As Exception
         End Try
-        Return total
+        Return net
     End Function
 
     ''' <summary>
