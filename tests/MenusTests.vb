@@ -280,11 +280,15 @@ Public Class MenusTests
 
     ' "Time before off" alone: once the market shown is that many minutes from its start, the tab
     ' fetches the next quick pick item ahead and selects it; the item after waits for its own time.
+    ' Ascot's win markets come from the market tree's "Add all win markets to quick pick", which,
+    ' unlike the quick pick menus, also lists races after midnight.
     <Fact>
     Public Sub TimeBeforeOffSelectsTheNextQuickPickMarket()
         Dim tb = w.NewEmptyTab()
+        Dim tree = w.Window.selectMarketTreeFrm.selectMarketTree
         w.OnUi(Sub()
-                   tb.addMarkets("UK WIN", False)
+                   w.Window.newTabNode = CType(tree.getNodeByMarketId(3000101, False).Parent, eventTreeNode)
+                   tree.addWinMarketsMenuItem.PerformClick()
                    tb.quickPickList.selecIndex = 0
                End Sub)
         w.WaitUntil(Function() w.OnUi(Function() tb.currentMarketId = "3000101" AndAlso tb.secondsUntilStart <> 0))
