@@ -40,4 +40,38 @@ Public Class LadderTests
         Assert.Equal("Arsenal 2.10/2.12", shown)
     End Sub
 
+    ' Net stake mode (the ladder's net button): a click stakes the size of the runner's net matched
+    ' position, also when the runner is net lay.
+    <Fact>
+    Public Sub NetStakeClickBacksTheNetLayStake()
+        Dim tb = w.OpenMarket(3000108)
+        ' 1 Shannon Mist (back 1.4 at the stand-in), the first ladder's runner: lay 9, back 4, both matched
+        w.OnUi(Sub()
+                   tb.backLaySelection("Net stake test", 0, "L", "1.6", "9", False, True, False, True, False, selectionId:=40001049)
+                   tb.backLaySelection("Net stake test", 0, "B", "1.3", "4", False, True, False, True, False, selectionId:=40001049)
+               End Sub)
+        w.OnUi(Sub() w.Window.MenuItem42.PerformClick())
+        Dim panel As LadderPanel = Nothing
+        w.WaitUntil(Function() w.OnUi(Function()
+                                          If tb.laddersContainer.panel1.Controls.Count = 0 Then Return False
+                                          panel = CType(tb.laddersContainer.panel1.Controls(0), LadderPanel)
+                                          Return panel.netButton.Text = "-5.00"
+                                      End Function), 60)
+        ' net stake mode (the net button is not selectable, so it takes no PerformClick), then with no
+        ' verify dialog a click on the back money cell of the top row shown (above the best price)
+        w.OnUi(Sub()
+                   GetType(Windows.Forms.Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(panel.netButton, {EventArgs.Empty})
+                   tb.verifyBetsCheckBox.Checked = False
+                   Dim ladd = panel.lGrid
+                   Dim cell = ladd.GetCellDisplayRectangle(ladd.Columns("backMoneyAvail").Index, ladd.HitTest(1, ladd.ColumnHeadersHeight + 1).RowIndex, False)
+                   GetType(Windows.Forms.Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ladd, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)})
+               End Sub)
+        Dim placed As String = ""
+        w.WaitUntil(Function()
+                        placed = w.OnUi(Function() String.Join(", ", tb.BetsManData.Select("SelectionID = '40001049' AND Matched = 'U'").Select(Function(r) r("Type").ToString & " " & getVal(r("Stake").ToString))))
+                        Return placed <> ""
+                    End Function, 60)
+        Assert.Equal("B 5", placed)
+    End Sub
+
 End Class

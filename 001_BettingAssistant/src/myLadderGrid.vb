@@ -1690,11 +1690,11 @@ Public Class myLadderGrid
                         Dim posn As Integer = CType(r - firstVisibleRow, Integer)
 
                         ' A white stake button means the fixed ladder stake is used. Otherwise the
-                        ' net stake is used, and lay clicks then pass it unconverted.
+                        ' size of the net stake (net back or net lay) is used, and lay clicks then pass it unconverted.
                         If ladderStakeButton.BackColor = Color.White Then
                             stake = g.ladderStake
                         Else
-                            stake = tb.getNetStake(CStr(selecCombo.items(selecCombo.SelectedIndex).selecName))
+                            stake = Math.Abs(tb.getNetStake(CStr(selecCombo.items(selecCombo.SelectedIndex).selecName)))
                             ladderLevelProfitEnabled = True
                         End If
 
