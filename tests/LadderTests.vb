@@ -66,12 +66,7 @@ Public Class LadderTests
                    Dim cell = ladd.GetCellDisplayRectangle(ladd.Columns("backMoneyAvail").Index, ladd.HitTest(1, ladd.ColumnHeadersHeight + 1).RowIndex, False)
                    GetType(Windows.Forms.Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ladd, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)})
                End Sub)
-        Dim placed As String = ""
-        w.WaitUntil(Function()
-                        placed = w.OnUi(Function() String.Join(", ", tb.BetsManData.Select("SelectionID = '40001049' AND Matched = 'U'").Select(Function(r) r("Type").ToString & " " & getVal(r("Stake").ToString))))
-                        Return placed <> ""
-                    End Function, 60)
-        Assert.Equal("B 5", placed)
+        Assert.Equal("B 5", w.UnmatchedBets(tb, 40001049))
     End Sub
 
 End Class

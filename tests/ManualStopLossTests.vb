@@ -27,12 +27,7 @@ Public Class ManualStopLossTests
         w.OnUi(Sub()
                    Dim sl As New ManualStopLoss(3000116, 40001083, 0, 2D, "B", 0, tb)
                End Sub)
-        Dim placed As String = ""
-        w.WaitUntil(Function()
-                        placed = w.OnUi(Function() String.Join(", ", tb.BetsManData.Select("SelectionID = '40001083' AND Matched = 'U'").Select(Function(r) r("Type").ToString & " " & getVal(r("Stake").ToString))))
-                        Return placed <> ""
-                    End Function, 60)
-        Assert.Equal("B 5", placed)
+        Assert.Equal("B 5", w.UnmatchedBets(tb, 40001083))
     End Sub
 
 End Class

@@ -217,6 +217,16 @@ Public Class ProgramFixture
         Return tb
     End Function
 
+    ''' <summary>The tab's first unmatched bets on the runner, as "B 5" (type and stake), once there are any.</summary>
+    Public Function UnmatchedBets(ByVal tb As betfairTabPage, ByVal selectionId As Integer) As String
+        Dim placed As String = ""
+        WaitUntil(Function()
+                      placed = OnUi(Function() String.Join(", ", tb.BetsManData.Select("SelectionID = '" & selectionId & "' AND Matched = 'U'").Select(Function(r) r("Type").ToString & " " & getVal(r("Stake").ToString))))
+                      Return placed <> ""
+                  End Function, 60)
+        Return placed
+    End Function
+
     ''' <summary>The bets the poll holds for the market once a poll has run after this call.</summary>
     Public Function PolledBets() As MUBet()
         ' the wait has no time limit of its own: a poll that has stopped fails the test instead of hanging it
