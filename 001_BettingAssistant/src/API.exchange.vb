@@ -152,8 +152,8 @@ Partial Public Class exchAPI
 
     ''' <summary>
     ''' Builds a Bet from the cached betdaqOrders table keyed by bet id. Callers hold
-    ''' betsRefreshSync while this reads the table. A missing id gives C, and exceptions are
-    ''' swallowed, returning whatever fields were already filled.
+    ''' betsRefreshSync while this reads the table. A missing id gives C, and an exception gives
+    ''' Nothing rather than a partly filled bet.
     ''' </summary>
     Private Function getBetdaqOrderAsBet(ByVal betid As String, ByVal getSelecName As Boolean) As Bet
         Dim result As New Bet
@@ -258,6 +258,7 @@ Partial Public Class exchAPI
                 result.betStatus = BetStatusEnum.C
             End If
         Catch ex As Exception
+            Return Nothing
         End Try
 
         Return result
@@ -266,7 +267,7 @@ Partial Public Class exchAPI
     ''' <summary>
     ''' Builds a Bet from the cached valreniaOrders table, using the same status, side and
     ''' persistence mapping as getBetdaqOrderAsBet. Callers hold betsRefreshSync while this reads
-    ''' the table. A missing id gives C, and exceptions are swallowed.
+    ''' the table. A missing id gives C, and an exception gives Nothing.
     ''' </summary>
     Private Function getValreniaOrderAsBet(ByVal betid As String, ByVal getSelecName As Boolean) As Bet
         Dim result As New Bet
@@ -363,7 +364,7 @@ Partial Public Class exchAPI
                 result.betStatus = BetStatusEnum.C
             End If
         Catch ex As Exception
-
+            Return Nothing
         End Try
 
         Return result
