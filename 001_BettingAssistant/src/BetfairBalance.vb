@@ -74,8 +74,10 @@ Public Class BetfairBalance
         Catch
 
         Finally
-            SyncLock sync1 : updateBalanceThreadCount -= 1 : End SyncLock
-            refreshInProgress = False
+            SyncLock sync1
+                updateBalanceThreadCount -= 1
+                If updateBalanceThreadCount = 0 Then refreshInProgress = False
+            End SyncLock
         End Try
     End Sub
     Public Shared Sub updateDisplay()
