@@ -22,7 +22,7 @@ Public Class BetfairChart
             'first define my default box that I use to draw in
             Dim rect As Rectangle = e.CellBounds
 
-            Dim textFormat = New StringFormat()
+            Using textFormat As New StringFormat()
             textFormat.Alignment = StringAlignment.Far
 
             'now format the Price column
@@ -130,6 +130,7 @@ Public Class BetfairChart
                 e.Handled = True
                 e.Graphics.DrawRectangle(Pens.Gray, e.CellBounds)
             End If
+            End Using
             Exit Sub
 
         Catch ex As Exception
