@@ -41,7 +41,7 @@ Public Class BetfairLiveVideoFirefoxPopUp
     End Function
 
     <System.Runtime.InteropServices.DllImport("user32", CharSet:=System.Runtime.InteropServices.CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)>
-    Private Shared Function SetWindowPos(ByVal hwnd As Long, ByVal hWndInsertAfter As Long, ByVal x As Long, ByVal y As Long, ByVal cx As Long, ByVal cy As Long, ByVal wFlags As Long) As Long
+    Private Shared Function SetWindowPos(ByVal hwnd As IntPtr, ByVal hWndInsertAfter As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
     End Function
 
     Private WithEvents pr As New Process
@@ -135,7 +135,7 @@ Public Class BetfairLiveVideoFirefoxPopUp
                         positionChangeValue = HWND_NOTOPMOST
                     End If
 
-                    SetWindowPos(handle, positionChangeValue, My.Settings.liveVideoScreenPosX, My.Settings.liveVideoScreenPosY, 500, 450, FLAGS)
+                    SetWindowPos(handle, New IntPtr(positionChangeValue), My.Settings.liveVideoScreenPosX, My.Settings.liveVideoScreenPosY, 500, 450, FLAGS)
                     windowPosSet = True
                 Else
                     ' Only Left and Top are stored, not the size.
