@@ -133,6 +133,7 @@ Public Class BetfairLoginForm
                 If Trim(newProfName) = "" Then
                     DialogResult = Windows.Forms.DialogResult.Cancel
                     Close()
+                    Exit Sub
                 End If
                 ' A name already in use, ignoring case, gets "_2" appended until it is unique. For
                 ' example, "Work" becomes "Work_2_2" when "Work" and "Work_2" already exist.
@@ -166,9 +167,7 @@ Public Class BetfairLoginForm
             Dim createdNew As Boolean
             tempMutex = New System.Threading.Mutex(False, instName, createdNew)
             isInstanceRunning = createdNew = False
-            If createdNew Then
-                tempMutex.Close()
-            End If
+            tempMutex.Close()
         Catch ex As Exception
             isInstanceRunning = False
         End Try
@@ -245,6 +244,7 @@ Public Class BetfairLoginForm
                 If My.Settings.autoLogon = True Then
                     ' username holds what ScriptCallDone captured from the page as the user typed.
                     My.Settings.autoUserNameStr = StringEncryption.AES_Encrypt(username)
+                    My.Settings.userNameAESEncrypted = True
                 End If
                 Close()
             Else
@@ -282,6 +282,7 @@ Public Class BetfairLoginForm
                 password = PasswordTB.Text
                 If My.Settings.autoLogon = True Then
                     My.Settings.autoUserNameStr = StringEncryption.AES_Encrypt(username)
+                    My.Settings.userNameAESEncrypted = True
                 End If
                 loginSuccess = True
                 directLogin = True
