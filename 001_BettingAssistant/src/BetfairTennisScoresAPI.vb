@@ -54,7 +54,7 @@ Public Class BetfairTennisScoresAPI
             Try
                 response = myRequest.GetResponse
             Catch ex As System.Net.WebException
-                If ex.Status = WebExceptionStatus.Timeout Then
+                If ex.Status = WebExceptionStatus.Timeout Or ex.Status = WebExceptionStatus.RequestCanceled Then
                     timedOut = True
                 End If
 
@@ -208,7 +208,11 @@ Public Class BetfairTennisScoresAPI
 
                 ' An event that is not currently available is only unsubscribed, but
                 ' marketSubscribed is still raised.
-                If availableEvents.ContainsKey(params.parentId.ToString) Then
+                Dim isAvailable As Boolean
+                SyncLock scoresSync
+                    isAvailable = availableEvents.ContainsKey(params.parentId.ToString)
+                End SyncLock
+                If isAvailable Then
                     If scoreRefreshers.Contains(intervalMs) Then
                         refresher = scoreRefreshers(intervalMs)
                     Else
