@@ -843,7 +843,7 @@ Public Class BetfairWeb
 
 
       Catch exp2 As System.Net.WebException
-
+        logDiagnostic(Nothing, exp2.ToString, Nothing)
       End Try
       Return page
     Catch ex As Exception
@@ -890,7 +890,6 @@ Public Class BetfairWeb
         Else
           r.errorMsg = ""
         End If
-        r.errorMsg = ""
         r.betRef = params(0)
         r.matchedOdds = Val(params(1))
         r.matchedStake = Val(params(2))
@@ -1013,10 +1012,10 @@ Public Class BetfairWeb
         Dim r As Decimal
         Dim mt As Decimal
 
+        totalStake = 0
+        rt = 0
         p = 1
         While Not InStr(p, s, "GlobalTableCell") = Nothing
-          totalStake = 0
-          rt = 0
           For i = 1 To 8
             p = InStr(p, s, "GlobalTableCell") + 1
           Next
@@ -1105,7 +1104,7 @@ Public Class BetfairWeb
         Else
           winRef &= placeBets(i).betType.ToString() & "%7C"
           winSelections &= placeBets(i).selectionId & "%7C"
-          If placeBets(0).betType = BetTypeEnum.B Then
+          If placeBets(i).betType = BetTypeEnum.B Then
             winPrices &= "1000%7C"
           Else
             winPrices &= "1.01%7C"
@@ -1171,8 +1170,12 @@ Public Class BetfairWeb
         For i = 0 To backResponse.betRef.Length - 1
           layIds &= backResponse.newBetRef(i) & "%7C"
           selectionIds &= "C%7C"
-          prices &= placeBets(i).price & "%7C"
-          stakes &= placeBets(i).size & "%7C"
+        Next i
+        For i = 0 To placeBets.Length - 1
+          If placeBets(i).size < sessMinStake Then
+            prices &= placeBets(i).price & "%7C"
+            stakes &= placeBets(i).size & "%7C"
+          End If
         Next i
 
         params = "BetIDs=" & layIds & betIds & _
@@ -1251,10 +1254,10 @@ Public Class BetfairWeb
               results(i).betId = newRef
               results(i).success = True
 
-              results(i).averagePriceMatched = 0
+              results(i).averagePriceMatched = matchedOdds
               results(i).newBetId = 0
               results(i).resultCode = ""
-              results(i).sizeMatched = 0
+              results(i).sizeMatched = matchedStake
 
             End If
 
@@ -1378,6 +1381,7 @@ Public Class BetfairWeb
         cancelled(i).success = True
         cancelled(i).resultCode = ""
       Else
+        p = Len(response) + 1
         cancelled(i).sizeCancelled = 0
         cancelled(i).sizeMatched = bets(i).stake
         cancelled(i).success = True
@@ -1444,7 +1448,7 @@ Public Class BetfairWeb
       bUIs(0).newBetId = Rupdate2(0)
       bUIs(0).newPrice = Rupdate2(1)
       bUIs(0).newSize = Rupdate2(2)
-      bUIs(0).sizeCancelled = Rupdate2(2)
+      bUIs(0).sizeCancelled = getBetResponse(response).cancelledAmount
 
       bUIs(0).success = True
 
@@ -1558,7 +1562,9 @@ Public Class BetfairWeb
             items(ec).handicap = 0
           Next
         Next
-      Catch
+      Catch ex As Exception
+        logDiagnostic(Nothing, ex.ToString, Nothing)
+        Return Nothing
       End Try
 
       Array.Sort(items, New betsSorter())
@@ -1621,7 +1627,7 @@ Public Class BetfairWeb
 
           p = InStr(q, t, "oRunner =")
           e = InStr(q, t, "oMyBet =")
-          Do While (p > e Or p = Nothing)
+          Do While (p > e Or p = Nothing) And Not e = Nothing
 
             e = InStr(e, t, "(") + 1
             q = InStr(e, t, ")")
@@ -1672,7 +1678,9 @@ Public Class BetfairWeb
       Loop Until ended
 
 
-    Catch
+    Catch ex As Exception
+      logDiagnostic(Nothing, ex.ToString, Nothing)
+      Return Nothing
     End Try
 
     Array.Sort(items, New betsSorter())
