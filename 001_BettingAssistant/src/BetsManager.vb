@@ -361,6 +361,12 @@ Public Class BetsManager
             AddHandler newBet.Payout.CheckedChanged, AddressOf payoutCheckChanged
             AddHandler newBet.Liability.CheckedChanged, AddressOf liabCheckChanged
 
+            ' Add to collection
+            newBetsRangeLength += 1
+            ReDim Preserve newBetsRange(newBetsRangeLength)
+            newBetsRange(newBetsRangeLength) = newBet
+            newBets.Add(newBet)
+
             ' Fix lay liability to new lay bets if necessary
             If (fixedLayLiability And newBet.betType = 1) Then
                 If tb.newBetPayoutMode Then
@@ -378,12 +384,6 @@ Public Class BetsManager
                     calcMaxLiab(0, newBet.betType)
                 End If
             End If
-
-            ' Add to collection
-            newBetsRangeLength += 1
-            ReDim Preserve newBetsRange(newBetsRangeLength)
-            newBetsRange(newBetsRangeLength) = newBet
-            newBets.Add(newBet)
         End If
 
         ' Add to display
@@ -1737,7 +1737,15 @@ Public Class BetsManager
             MainForm.Invoke(d)
 
         Catch ex As Exception
-
+            Try
+                Dim fail As updateMyBetsManagerDeleg = Sub()
+                                                           logDiagnostic(tb, ex.ToString, Nothing)
+                                                           clearEditFlagFromThread(param(7, 0))
+                                                           updateMyBetsManager(0, 0, 0)
+                                                       End Sub
+                MainForm.Invoke(fail)
+            Catch
+            End Try
         End Try
     End Sub
 
@@ -2201,7 +2209,7 @@ Public Class BetsManager
 
                         ' Use opposite side on main betfair page for opposing market prices
                         If tb.overrideLayOddsCheckbox.Checked = False Then
-                            odds = tb.getOdds(tb.BetsData.Rows(selecon).Item("Lay Odds 1").ToString)
+                            odds = tb.getOdds(tb.BetsData.Rows(i).Item("Lay Odds 1").ToString)
                         Else
                             odds = getVal(tb.overrideLayOddsTB.Text)
                         End If
@@ -2213,7 +2221,7 @@ Public Class BetsManager
 
                         ' Add bet to interface
                         addNewBet(tb.placeMarketDetails.runners(selecon).selectionId, tb.marketDetails.runners(selecon).handicap, selecon, "L", odds,
-                                    getVal(tb.BetsData.Rows(selecon).Item("Lay Stake").ToString), True, False, keepTypeFromCheckbox, False, True, True, True, True)
+                                    getVal(tb.BetsData.Rows(i).Item("Lay Stake").ToString), True, False, keepTypeFromCheckbox, False, True, True, True, True)
                     End If
                 Next
             End If
@@ -2223,7 +2231,8 @@ Public Class BetsManager
             focusTopNewBet()
 
         Catch ex As Exception
-
+            logDiagnostic(tb, ex.ToString, Nothing)
+            addNewBet(Nothing, Nothing, Nothing, "", Nothing, Nothing, False, False, 0, False, True, True, True, False)
         End Try
     End Sub
 
@@ -2300,7 +2309,7 @@ Public Class BetsManager
 
                         ' Use opposite side on main betfair page for opposing market prices
                         If tb.overrideOddsCheckBox.Checked = False Then
-                            odds = tb.getOdds(tb.BetsData.Rows(selecNo).Item("Back Odds 1").ToString)
+                            odds = tb.getOdds(tb.BetsData.Rows(i).Item("Back Odds 1").ToString)
                         Else
                             odds = getVal(tb.overrideBackOddsTB.Text)
                         End If
@@ -2312,7 +2321,7 @@ Public Class BetsManager
 
                         ' Add bet to interface
                         addNewBet(tb.placeMarketDetails.runners(selecNo).selectionId, tb.marketDetails.runners(selecNo).handicap, selecNo, "B", odds,
-                                    getVal(tb.BetsData.Rows(selecNo).Item("Back Stake").ToString), True, False, keepTypeFromCheckbox, False, True, True, True, True)
+                                    getVal(tb.BetsData.Rows(i).Item("Back Stake").ToString), True, False, keepTypeFromCheckbox, False, True, True, True, True)
 
                     End If
                 Next
@@ -2324,6 +2333,8 @@ Public Class BetsManager
             focusTopNewBet()
 
         Catch ex As Exception
+            logDiagnostic(tb, ex.ToString, Nothing)
+            addNewBet(Nothing, Nothing, Nothing, "", Nothing, Nothing, False, False, 0, False, True, True, True, False)
         End Try
 
     End Sub
