@@ -87,17 +87,18 @@ Public Class BetsManagerLabel
     End Sub
 
     Private Sub BetsManagerLabel_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        Dim sf As New StringFormat With {.Alignment = StringAlignment.Near, .LineAlignment = StringAlignment.Center}
-        e.Graphics.FillRectangle(New SolidBrush(BackColor), New Rectangle(0, 0, Width, Height))
-        e.Graphics.DrawString(Me.Text & " (" & startRec.ToString & "-" & toRec.ToString & ")", Font, New SolidBrush(ForeColor), rect1, sf)
-        If nextRec <> 0 Then
-            sf.Alignment = StringAlignment.Far
-            e.Graphics.DrawString("(" & nextRec.ToString & " - " & nextToRec.ToString & ")", New Font("Courier", 9, FontStyle.Underline), Brushes.Blue, rect3, sf)
-        End If
-        If prevRec <> 0 Then
-            sf.Alignment = StringAlignment.Far
-            e.Graphics.DrawString("(" & prevRec.ToString & " - " & prevToRec.ToString & ")", New Font("Courier", 9, FontStyle.Underline), Brushes.Blue, rect2, sf)
-        End If
+        Using sf As New StringFormat With {.Alignment = StringAlignment.Near, .LineAlignment = StringAlignment.Center}, backBrush As New SolidBrush(BackColor), foreBrush As New SolidBrush(ForeColor), linkFont As New Font("Courier", 9, FontStyle.Underline)
+            e.Graphics.FillRectangle(backBrush, New Rectangle(0, 0, Width, Height))
+            e.Graphics.DrawString(Me.Text & " (" & startRec.ToString & "-" & toRec.ToString & ")", Font, foreBrush, rect1, sf)
+            If nextRec <> 0 Then
+                sf.Alignment = StringAlignment.Far
+                e.Graphics.DrawString("(" & nextRec.ToString & " - " & nextToRec.ToString & ")", linkFont, Brushes.Blue, rect3, sf)
+            End If
+            If prevRec <> 0 Then
+                sf.Alignment = StringAlignment.Far
+                e.Graphics.DrawString("(" & prevRec.ToString & " - " & prevToRec.ToString & ")", linkFont, Brushes.Blue, rect2, sf)
+            End If
+        End Using
     End Sub
 
     Private Sub BetsManagerLabel_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
