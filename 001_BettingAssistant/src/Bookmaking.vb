@@ -111,6 +111,13 @@ Public Class Bookmaking
 
     End Function
 
+    Private Sub clearStakes()
+        Dim ctr As Integer
+        For ctr = 0 To BookGrid.Rows.Count - 1
+            BookGrid.Rows(ctr).Cells("Stake").Value = "0.00"
+        Next
+    End Sub
+
     Private Sub calcBackStakes(adjust As Boolean)
 
         Try
@@ -140,6 +147,7 @@ Public Class Bookmaking
                 ' Steps rows to getNextOdds one at a time, last row first, and stops at the first
                 ' change that brings the book to the target. Rows nearer the bottom are therefore
                 ' moved first and most often.
+                Dim lastBook As Decimal = -1
                 Do
                     For ctr = BookGrid.Rows.Count - 1 To 0 Step -1
                         backOdds = Val(BookGrid.Rows(ctr).Cells("ReqBackOdds").Value)
@@ -149,6 +157,9 @@ Public Class Bookmaking
                             Exit For
                         End If
                     Next
+                    ' A pass that leaves the book unchanged means no row can move any further.
+                    If calcBookPerc() = lastBook Then Exit Do
+                    lastBook = calcBookPerc()
                 Loop Until calcBookPerc() <= Val(BetPerc.Text)
             End If
 
@@ -184,7 +195,8 @@ Public Class Bookmaking
             calcBackProfitAndLoss()
 
         Catch ex As Exception
-
+            clearStakes()
+            logDiagnostic(Nothing, ex.ToString, Nothing)
         End Try
     End Sub
 
@@ -192,7 +204,8 @@ Public Class Bookmaking
     ''' Dutches the profit across the included rows only. The stake for row i is profit × (product
     ''' of the other odds) / (product of all odds − sum of those products). For odds 2 and 3 with
     ''' profit 10: product 6, sum 3 + 2 = 5, so the stakes are 30 and 20. Either winner returns 60 −
-    ''' 50 = 10. With fewer than two included rows it exits, keeping the stakes from calcBackStakes.
+    ''' 50 = 10. With fewer than two included rows it zeroes excluded rows and exits, keeping the
+    ''' stakes from calcBackStakes on the rest.
     ''' </summary>
     Private Sub calculateDutchBackStakes()
 
@@ -210,7 +223,12 @@ Public Class Bookmaking
             End If
         Next
 
-        If numToInclude <= 1 Then Exit Sub
+        If numToInclude <= 1 Then
+            For ctr = 0 To tickCount - 1
+                If Not BookGrid.Rows(ctr).Cells("Include").Value Then BookGrid.Rows(ctr).Cells("Stake").Value = "0.00"
+            Next
+            Exit Sub
+        End If
 
         ' Arrays are filled from index 1, so index 0 is unused. The counters are Byte, which
         ' limits included rows to 255.
@@ -296,7 +314,12 @@ Public Class Bookmaking
             End If
         Next
 
-        If numToInclude <= 1 Then Exit Sub
+        If numToInclude <= 1 Then
+            For ctr = 0 To tickCount - 1
+                If Not BookGrid.Rows(ctr).Cells("Include").Value Then BookGrid.Rows(ctr).Cells("Stake").Value = "0.00"
+            Next
+            Exit Sub
+        End If
 
         Dim odds(numToInclude) As Decimal
         Dim liability(numToInclude) As Decimal
@@ -384,6 +407,7 @@ Public Class Bookmaking
 
                 ' Lay counterpart: steps rows to getPrevOdds until the book reaches or exceeds the
                 ' target.
+                Dim lastBook As Decimal = -1
                 Do
                     For ctr = BookGrid.Rows.Count - 1 To 0 Step -1
                         backOdds = Val(BookGrid.Rows(ctr).Cells("ReqBackOdds").Value)
@@ -393,6 +417,9 @@ Public Class Bookmaking
                             Exit For
                         End If
                     Next
+                    ' A pass that leaves the book unchanged means no row can move any further.
+                    If calcBookPerc() = lastBook Then Exit Do
+                    lastBook = calcBookPerc()
                 Loop Until calcBookPerc() >= Val(BetPerc.Text)
             End If
 
@@ -424,7 +451,8 @@ Public Class Bookmaking
             calcLayProfitAndLoss()
 
         Catch ex As Exception
-
+            clearStakes()
+            logDiagnostic(Nothing, ex.ToString, Nothing)
         End Try
     End Sub
 
