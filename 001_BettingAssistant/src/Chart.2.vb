@@ -127,7 +127,7 @@ Partial Public Class Chart
             End Select
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
