@@ -158,6 +158,15 @@ Partial Public Class Chart
             End If
         Loop Until firstPointFound
 
+        ReDim Preserve pricePoints(points)
+        ReDim Preserve pricePoints1(points)
+        ReDim Preserve pricePoints2(points)
+        ReDim Preserve pricePoints3(points)
+        ReDim Preserve womPointsBack(points)
+        ReDim Preserve womPointsBack1(points)
+        ReDim Preserve womPointsLay(points)
+        ReDim Preserve womPointsLay1(points)
+
         ' Closes each band into a polygon by adding the baseline points in reverse. For example, 3
         ' points grow to 6, and indices 3 to 5 take womPointsBack1(2), (1) and (0).
         idx1 = womPointsBack.Length
