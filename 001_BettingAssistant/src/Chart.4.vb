@@ -96,31 +96,42 @@ Partial Public Class Chart
                         candle.region = New Rectangle(tempX, fromY, w, h)
                         ' Bodies are filled only when taller than 2 px. A 1 px body is drawn as a
                         ' single horizontal line w pixels long.
-                        If h > 2 Then g.FillRectangle(New SolidBrush(My.Settings.candleRiseFillColour), tempX, fromY, w, h)
-                        If h > 1 Then g.DrawRectangle(New Pen(My.Settings.candleRiseBorderColour), tempX, fromY, w, h) Else g.DrawLine(New Pen(My.Settings.candleRiseBorderColour), tempX, fromY, tempX + (w - 1), fromY + (h - 1))
+                        If h > 2 Then
+                            Using riseFill As New SolidBrush(My.Settings.candleRiseFillColour)
+                                g.FillRectangle(riseFill, tempX, fromY, w, h)
+                            End Using
+                        End If
+                        Using risePen As New Pen(My.Settings.candleRiseBorderColour)
+                            If h > 1 Then g.DrawRectangle(risePen, tempX, fromY, w, h) Else g.DrawLine(risePen, tempX, fromY, tempX + (w - 1), fromY + (h - 1))
                         ' From here tempX is the body centre, where the wicks are drawn. A wick is
                         ' skipped if the centre falls left of the plot area.
                         tempX = Int(tempX + (w / 2))
 
                         If candle.hiPrice > candle.closePrice Then
                             pricehighPoint = clipRectangle.Bottom - ((candle.hiPrice - minPrice) * scaley) - (20 + MACD_ChartHeight)
-                            If tempX >= clipRectangle.Left + 50 Then g.DrawLine(New Pen(My.Settings.candleRiseBorderColour), tempX, fromY, tempX, pricehighPoint)
+                            If tempX >= clipRectangle.Left + 50 Then g.DrawLine(risePen, tempX, fromY, tempX, pricehighPoint)
                         End If
                         If candle.lowPrice < candle.openPrice Then
                             ' fromY still holds the close, so reset it to the open, the bottom of
                             ' a rising body, before drawing the lower wick.
                             fromY = clipRectangle.Bottom - ((candle.openPrice - minPrice) * scaley) - (20 + MACD_ChartHeight)
                             priceLowPoint = clipRectangle.Bottom - ((candle.lowPrice - minPrice) * scaley) - (20 + MACD_ChartHeight)
-                            If tempX >= clipRectangle.Left + 50 Then g.DrawLine(New Pen(My.Settings.candleRiseBorderColour), tempX, fromY, tempX, priceLowPoint)
+                            If tempX >= clipRectangle.Left + 50 Then g.DrawLine(risePen, tempX, fromY, tempX, priceLowPoint)
                         End If
+                        End Using
                     Else
                         fromY = clipRectangle.Bottom - ((candle.openPrice - minPrice) * scaley) - (20 + MACD_ChartHeight)
                         priceClosePoint = clipRectangle.Bottom - ((candle.closePrice - minPrice) * scaley) - (20 + MACD_ChartHeight)
                         h = priceClosePoint - fromY
                         If h < 1 Then h = 1
                         candle.region = New Rectangle(tempX, fromY, w, h)
-                        If h > 2 Then g.FillRectangle(New SolidBrush(My.Settings.candleFallFillColour), tempX, fromY, w, h)
-                        If h > 1 Then g.DrawRectangle(New Pen(My.Settings.candleFallBorderColour), tempX, fromY, w, h) Else g.DrawLine(New Pen(My.Settings.candleFallBorderColour), tempX, fromY, tempX + (w - 1), fromY + (h - 1))
+                        If h > 2 Then
+                            Using fallFill As New SolidBrush(My.Settings.candleFallFillColour)
+                                g.FillRectangle(fallFill, tempX, fromY, w, h)
+                            End Using
+                        End If
+                        Using fallPen As New Pen(My.Settings.candleFallBorderColour)
+                            If h > 1 Then g.DrawRectangle(fallPen, tempX, fromY, w, h) Else g.DrawLine(fallPen, tempX, fromY, tempX + (w - 1), fromY + (h - 1))
 
                         tempX = Int(tempX + (w / 2))
 
@@ -129,13 +140,14 @@ Partial Public Class Chart
                         ' open.
                         If candle.lowPrice < candle.closePrice Then
                             fromY = clipRectangle.Bottom - ((candle.lowPrice - minPrice) * scaley) - (20 + MACD_ChartHeight)
-                            If tempX >= clipRectangle.Left + 50 Then g.DrawLine(New Pen(My.Settings.candleFallBorderColour), tempX, fromY, tempX, priceClosePoint)
+                            If tempX >= clipRectangle.Left + 50 Then g.DrawLine(fallPen, tempX, fromY, tempX, priceClosePoint)
                         End If
                         If candle.hiPrice > candle.openPrice Then
                             fromY = clipRectangle.Bottom - ((candle.hiPrice - minPrice) * scaley) - (20 + MACD_ChartHeight)
                             pricePoint = clipRectangle.Bottom - ((candle.openPrice - minPrice) * scaley) - (20 + MACD_ChartHeight)
-                            If tempX >= clipRectangle.Left + 50 Then g.DrawLine(New Pen(My.Settings.candleFallBorderColour), tempX, fromY, tempX, pricePoint)
+                            If tempX >= clipRectangle.Left + 50 Then g.DrawLine(fallPen, tempX, fromY, tempX, pricePoint)
                         End If
+                        End Using
                     End If
                 End If
             Next count
@@ -249,6 +261,7 @@ Partial Public Class Chart
                     g.DrawLine(drawPen, tempX, pricePoint, tempX + CInt(w / 2), pricePoint)
                     pricePoint = clipRectangle.Bottom - ((candle.closePrice - minPrice) * scaley) - (20 + MACD_ChartHeight)
                     g.DrawLine(drawPen, tempX + CInt(w / 2), pricePoint, candleRight, pricePoint)
+                    drawPen.Dispose()
                 End If
             Next count
         End If
@@ -338,6 +351,7 @@ Partial Public Class Chart
                     g.DrawLine(tickRect, x + 10, y + 17, x, y + 10)
                 End If
                 g.DrawString(key, font, New SolidBrush(My.Settings.chartAxisColour), x + 22, y + 4)
+                font.Dispose()
                 y += 25
             Next idx
         Catch ex As Exception
