@@ -146,12 +146,19 @@ Partial Public Class Chart
             Next
 
             ' An alpha of 100 out of 255 keeps the fill see-through over the candles.
-            If Not My.Settings.bollingerNoFill Then g.FillPolygon(New SolidBrush(Color.FromArgb(100, My.Settings.bollingerFillColour.R, My.Settings.bollingerFillColour.G, My.Settings.bollingerFillColour.B)), bollPolygon)
+            If Not My.Settings.bollingerNoFill Then
+                Using fillBrush As New SolidBrush(Color.FromArgb(100, My.Settings.bollingerFillColour.R, My.Settings.bollingerFillColour.G, My.Settings.bollingerFillColour.B))
+                    g.FillPolygon(fillBrush, bollPolygon)
+                End Using
+            End If
             Dim p As New Pen(My.Settings.chartBollingerBandsColour)
             p.DashStyle = Drawing2D.DashStyle.Dash
             g.DrawLines(p, bollMiddle1)
-            g.DrawLines(New Pen(My.Settings.bollingerOuterColour), bollLower1)
-            g.DrawLines(New Pen(My.Settings.bollingerOuterColour), bollUpper1)
+            p.Dispose()
+            Using outerPen As New Pen(My.Settings.bollingerOuterColour)
+                g.DrawLines(outerPen, bollLower1)
+                g.DrawLines(outerPen, bollUpper1)
+            End Using
 
         End If
 
@@ -215,8 +222,10 @@ Partial Public Class Chart
                 If (prevIncreYDrawn - increY >= 20 Or prevIncreYDrawn = Nothing) And loopEnded = False Then
                     If horizGridLines Then g.DrawLine(pen2, clipRectangle.Left + leftBorder - 5, increY, clipRectangle.Right - (rightBorder - 5), increY) ' horizontal lines
 
-                    g.DrawString(Format(Math.Round(useMinPrice, 2, MidpointRounding.AwayFromZero), "0.00"), New Font("Arial", 7), New SolidBrush(My.Settings.chartAxisColour), clipRectangle.Left + topBorder, increY - 8)
-                    g.DrawString(Format(Math.Round(useMinPrice, 2, MidpointRounding.AwayFromZero), "0.00"), New Font("Arial", 7), New SolidBrush(My.Settings.chartAxisColour), clipRectangle.Right - (rightBorder - 5), increY - 8)
+                    Using labelFont As New Font("Arial", 7), labelBrush As New SolidBrush(My.Settings.chartAxisColour)
+                        g.DrawString(Format(Math.Round(useMinPrice, 2, MidpointRounding.AwayFromZero), "0.00"), labelFont, labelBrush, clipRectangle.Left + topBorder, increY - 8)
+                        g.DrawString(Format(Math.Round(useMinPrice, 2, MidpointRounding.AwayFromZero), "0.00"), labelFont, labelBrush, clipRectangle.Right - (rightBorder - 5), increY - 8)
+                    End Using
                     prevIncreYDrawn = increY
                 End If
                 useMinPrice += priceIncrement
@@ -288,7 +297,7 @@ Partial Public Class Chart
 
                     If (prevIncreY - increY >= 20 Or prevIncreY = Nothing) And passedZero = False Then
 
-                        If vertGridLines Then g.DrawLine(pen2, clipRectangle.Left + leftBorder - 5, increY, clipRectangle.Right - (rightBorder - 5), increY) ' horizontal lines
+                        If horizGridLines Then g.DrawLine(pen2, clipRectangle.Left + leftBorder - 5, increY, clipRectangle.Right - (rightBorder - 5), increY) ' horizontal lines
                         g.DrawString(Format(Math.Round(useMinPrice, 4, MidpointRounding.AwayFromZero), "0.0000"), New Font("Arial", 6.5), New SolidBrush(My.Settings.chartAxisColour), clipRectangle.Left + topBorder, increY - 8)
                         g.DrawString(Format(Math.Round(useMinPrice, 4, MidpointRounding.AwayFromZero), "0.0000"), New Font("Arial", 6.5), New SolidBrush(My.Settings.chartAxisColour), clipRectangle.Right - (rightBorder - 5), increY - 8)
                         prevIncreY = increY
