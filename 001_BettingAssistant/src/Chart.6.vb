@@ -76,7 +76,9 @@ Partial Public Class Chart
             ' Zero line of the histogram. Each bar runs from here to the MACD minus its signal.
             lowYPos = clipRectangle.Bottom - ((0 - lowDiff) * yFactor) - 20
 
-            g.DrawLine(New Pen(My.Settings.macdDiffColour, 2), left + CInt(width / 2), hiYPos, left + CInt(width / 2), lowYPos)
+            Using diffPen As New Pen(My.Settings.macdDiffColour, 2)
+                g.DrawLine(diffPen, left + CInt(width / 2), hiYPos, left + CInt(width / 2), lowYPos)
+            End Using
             lastMacdDisplayed = tempCandle.macdEMA
         Next
 
@@ -244,7 +246,10 @@ Partial Public Class Chart
         Catch ex As Exception
 
         End Try
+        g1.Dispose()
+        Dim oldImage As Image = PictureBox1.Image
         PictureBox1.Image = bm
+        If oldImage IsNot Nothing AndAlso oldImage IsNot bm Then oldImage.Dispose()
         PictureBox1.Refresh()
     End Sub
 
@@ -267,13 +272,13 @@ Partial Public Class Chart
             e.Graphics.SmoothingMode = SmoothingMode.HighSpeed
             Select Case graphType
                 Case 1
-                    drawLastPriceMatchedChart(e.Graphics, e.ClipRectangle)
+                    drawLastPriceMatchedChart(e.Graphics, PictureBox1.ClientRectangle)
                 Case 2
-                    drawCandleStickChart(e.Graphics, e.ClipRectangle)
+                    drawCandleStickChart(e.Graphics, PictureBox1.ClientRectangle)
                 Case 3
-                    drawOHLCChart(e.Graphics, e.ClipRectangle)
+                    drawOHLCChart(e.Graphics, PictureBox1.ClientRectangle)
                 Case 5
-                    drawOverviewChart(e.Graphics, e.ClipRectangle)
+                    drawOverviewChart(e.Graphics, PictureBox1.ClientRectangle)
             End Select
 
         Catch ex As Exception
