@@ -428,8 +428,19 @@ Partial Public Class Chart
     ''' margin.
     ''' </summary>
     Private Sub PictureBox2_Paint(sender As Object, e As PaintEventArgs) Handles PictureBox2.Paint
+        ' The panel is scaled to the whole picture box, not to the part that needs repainting.
+        e = New PaintEventArgs(e.Graphics, PictureBox2.ClientRectangle)
 
+        Dim axisPen As Pen = Nothing, gridPen As Pen = Nothing, volPen As Pen = Nothing, volBorderPen As Pen = Nothing
+        Dim axisBrush As SolidBrush = Nothing, volBrush As SolidBrush = Nothing
+        Dim labelFont As Font = Nothing
         Try
+            axisPen = New Pen(My.Settings.chartAxisColour)
+            volPen = New Pen(My.Settings.tradedVolFillColour)
+            volBorderPen = New Pen(My.Settings.tradedVolBorderColour)
+            axisBrush = New SolidBrush(My.Settings.chartAxisColour)
+            volBrush = New SolidBrush(My.Settings.tradedVolFillColour)
+            labelFont = New Font("Arial", 7)
             Dim diffSeconds As Integer
             Dim timeA As Date, minTime As Date, maxTime As Date, tempTime As Date
             Dim timeInc As Integer
@@ -478,8 +489,8 @@ Partial Public Class Chart
             ' 20 px are held back: 10 below the zero line and topBorder above the top label.
             Dim heightInc As Decimal = (e.ClipRectangle.Height - 20) / heightStep
 
-            e.Graphics.DrawLine(New Pen(My.Settings.chartAxisColour), e.ClipRectangle.Left + leftBorder, e.ClipRectangle.Bottom - 5, e.ClipRectangle.Right - rightBorder, e.ClipRectangle.Bottom - 5)
-            e.Graphics.DrawLine(New Pen(My.Settings.chartAxisColour), e.ClipRectangle.Left + 45, e.ClipRectangle.Bottom - 5, e.ClipRectangle.Left + 45, e.ClipRectangle.Top + topBorder)
+            e.Graphics.DrawLine(axisPen, e.ClipRectangle.Left + leftBorder, e.ClipRectangle.Bottom - 5, e.ClipRectangle.Right - rightBorder, e.ClipRectangle.Bottom - 5)
+            e.Graphics.DrawLine(axisPen, e.ClipRectangle.Left + 45, e.ClipRectangle.Bottom - 5, e.ClipRectangle.Left + 45, e.ClipRectangle.Top + topBorder)
 
             Dim v As Decimal = minVolume
 
@@ -493,7 +504,7 @@ Partial Public Class Chart
                 hStep = CInt(heightStep / 0.01D)
             End If
 
-            Dim gridPen As Pen = New Pen(ControlPaint.LightLight(My.Settings.chartAxisColour))
+            gridPen = New Pen(ControlPaint.LightLight(My.Settings.chartAxisColour))
 
             gridPen.DashStyle = DashStyle.DashDot
 
@@ -522,11 +533,11 @@ Partial Public Class Chart
                         ' Volumes of 10 or more are labelled as whole numbers, smaller ones with
                         ' two decimals. Each label is drawn on both the left and right axes.
                         If v >= 10 Then
-                            e.Graphics.DrawString(Format(Math.Round(v, 0, MidpointRounding.AwayFromZero), "0"), New Font("Arial", 7), New SolidBrush(My.Settings.chartAxisColour), e.ClipRectangle.Left + topBorder, CSng(newV - 8))
-                            e.Graphics.DrawString(Format(Math.Round(v, 0, MidpointRounding.AwayFromZero), "0"), New Font("Arial", 7), New SolidBrush(My.Settings.chartAxisColour), e.ClipRectangle.Right - (rightBorder - 5), CSng(newV - 8))
+                            e.Graphics.DrawString(Format(Math.Round(v, 0, MidpointRounding.AwayFromZero), "0"), labelFont, axisBrush, e.ClipRectangle.Left + topBorder, CSng(newV - 8))
+                            e.Graphics.DrawString(Format(Math.Round(v, 0, MidpointRounding.AwayFromZero), "0"), labelFont, axisBrush, e.ClipRectangle.Right - (rightBorder - 5), CSng(newV - 8))
                         Else
-                            e.Graphics.DrawString(Format(Math.Round(v, 2, MidpointRounding.AwayFromZero), "0.00"), New Font("Arial", 7), New SolidBrush(My.Settings.chartAxisColour), e.ClipRectangle.Left + topBorder, CSng(newV - 8))
-                            e.Graphics.DrawString(Format(Math.Round(v, 2, MidpointRounding.AwayFromZero), "0.00"), New Font("Arial", 7), New SolidBrush(My.Settings.chartAxisColour), e.ClipRectangle.Right - (rightBorder - 5), CSng(newV - 8))
+                            e.Graphics.DrawString(Format(Math.Round(v, 2, MidpointRounding.AwayFromZero), "0.00"), labelFont, axisBrush, e.ClipRectangle.Left + topBorder, CSng(newV - 8))
+                            e.Graphics.DrawString(Format(Math.Round(v, 2, MidpointRounding.AwayFromZero), "0.00"), labelFont, axisBrush, e.ClipRectangle.Right - (rightBorder - 5), CSng(newV - 8))
                         End If
                         oldV = newV
                     End If
@@ -574,7 +585,7 @@ Partial Public Class Chart
                 e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
 
                 For i As Integer = 0 To pricePoints.Length - 1
-                    e.Graphics.DrawLine(New Pen(My.Settings.tradedVolFillColour), pricePoints(i), pricePoints1(i))
+                    e.Graphics.DrawLine(volPen, pricePoints(i), pricePoints1(i))
                 Next
 
 
@@ -621,8 +632,8 @@ Partial Public Class Chart
                             ' only while topBorder is 10.
                             Dim fillTop As Decimal = e.ClipRectangle.Bottom - topBorder
 
-                            e.Graphics.FillRectangle(New SolidBrush(My.Settings.tradedVolFillColour), CSng(leftx), CSng(newV), CSng(width), CSng(fillTop - newV + 1))
-                            e.Graphics.DrawRectangle(New Pen(My.Settings.tradedVolBorderColour), CSng(leftx), CSng(newV), CSng(width), CSng(fillTop - newV + 1))
+                            e.Graphics.FillRectangle(volBrush, CSng(leftx), CSng(newV), CSng(width), CSng(fillTop - newV + 1))
+                            e.Graphics.DrawRectangle(volBorderPen, CSng(leftx), CSng(newV), CSng(width), CSng(fillTop - newV + 1))
                         End If
                     Next
                 End With
@@ -631,6 +642,14 @@ Partial Public Class Chart
 
         Catch ex As Exception
 
+        Finally
+            If axisPen IsNot Nothing Then axisPen.Dispose()
+            If gridPen IsNot Nothing Then gridPen.Dispose()
+            If volPen IsNot Nothing Then volPen.Dispose()
+            If volBorderPen IsNot Nothing Then volBorderPen.Dispose()
+            If axisBrush IsNot Nothing Then axisBrush.Dispose()
+            If volBrush IsNot Nothing Then volBrush.Dispose()
+            If labelFont IsNot Nothing Then labelFont.Dispose()
         End Try
 
 
