@@ -211,6 +211,11 @@ Partial Public Class Chart
             Return tb
         End Get
         Set(ByVal value As betfairTabPage)
+            If Not IsNothing(tb) Then
+                RemoveHandler tb.pricesDisplayUpdated, AddressOf refreshChart
+                RemoveHandler tb.marketLoaded, AddressOf marketChanged
+                RemoveHandler tb.gridInterface.grid.mouseOverSelection, AddressOf mouseMovedOverGridSelection
+            End If
             tb = value
             ' The source arrays and market id follow whichever market the tab is showing;
             ' priceHistory1 and placeMarketId belong to the place market. Val gives 0 for an id
@@ -224,7 +229,7 @@ Partial Public Class Chart
                     marketId = Val(tb.placeMarketId)
                 End If
 
-                ' Handlers are added on every assignment of a tab page.
+                ' Handlers of any previous tab page are removed before these are added.
                 AddHandler tb.pricesDisplayUpdated, AddressOf refreshChart
                 AddHandler tb.marketLoaded, AddressOf marketChanged
                 AddHandler tb.gridInterface.grid.mouseOverSelection, AddressOf mouseMovedOverGridSelection
@@ -273,13 +278,14 @@ Partial Public Class Chart
         Set(ByVal value As Integer)
             Try
                 idx = value
-                If Not tb.showPlaceMarketSelected Then
+                If isLadderChart Or Not (tb.showPlaceMarketSelected And tb.betfairInterfaceType = 0) Then
                     priceHistory = tb.priceHistory
                     marketId = Val(tb.currentMarketId)
                 ElseIf idx Mod 2 = 0 Then
-                    ' With the place market shown, selection indexes interleave win and place
-                    ' runners: even values pick the win market, odd values the place market. For
-                    ' example, 4 gives win runner 2 and 5 gives place runner 2.
+                    ' With the place market shown on the grid, the selection window's indexes
+                    ' interleave win and place runners: even values pick the win market, odd values
+                    ' the place market. For example, 4 gives win runner 2 and 5 gives place runner 2.
+                    ' A ladder lists win runners only.
                     idx = idx / 2
                     priceHistory = tb.priceHistory
                     marketId = Val(tb.currentMarketId)
@@ -330,9 +336,12 @@ Partial Public Class Chart
         ' Copies the current image shifted one pixel left, leaving the rightmost column for the
         ' newest data. PictureBox1.Image must already be set.
         Dim bmp As New Bitmap(w, h)
-        Dim can As Graphics = Graphics.FromImage(bmp)
-        can.DrawImage(PictureBox1.Image, -1, 0)
+        Using can As Graphics = Graphics.FromImage(bmp)
+            can.DrawImage(PictureBox1.Image, -1, 0)
+        End Using
+        Dim oldImage As Image = PictureBox1.Image
         PictureBox1.Image = bmp
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
     Public Sub refreshChart()
