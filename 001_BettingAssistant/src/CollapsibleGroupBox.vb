@@ -16,7 +16,7 @@ Public Class CollapsibleGroupBox
 		Try
 			MyBase.OnPaint(e)
 			Dim BulletBounds As New Rectangle(Me.ClientRectangle.Left, Me.ClientRectangle.Top + 3, 11, 11)
-			Dim TextFormat As New StringFormat
+			Using TextFormat As New StringFormat, bulletFont As New Font("Arial", 10), titleFont As New Font("Arial", 9)
 			TextFormat.Alignment = StringAlignment.Center
 			TextFormat.LineAlignment = StringAlignment.Center
 			e.Graphics.DrawRectangle(Pens.Black, BulletBounds)
@@ -29,15 +29,17 @@ Public Class CollapsibleGroupBox
 				bullet = "-"
 			End If
 
-			e.Graphics.DrawString(bullet, New Font("Arial", 10), Brushes.Black, BulletBounds, TextFormat)
-			Dim TextSize As System.Drawing.SizeF = e.Graphics.MeasureString(Me.title, New Font("Arial", 9))
+			e.Graphics.DrawString(bullet, bulletFont, Brushes.Black, BulletBounds, TextFormat)
+			Dim TextSize As System.Drawing.SizeF = e.Graphics.MeasureString(Me.title, titleFont)
 			Dim TextBounds As New Rectangle(Me.ClientRectangle.Left + 13, Me.ClientRectangle.Y, CInt(TextSize.Width), CInt(TextSize.Height))
 
 			' Filling the title area with the back colour hides the group box frame line behind
 			' the text.
-			Dim backgroundFillBrush As New SolidBrush(Me.BackColor)
+			Using backgroundFillBrush As New SolidBrush(Me.BackColor)
 			e.Graphics.FillRectangle(backgroundFillBrush, TextBounds)
-			e.Graphics.DrawString(Me.title, New Font("Arial", 9), Brushes.Blue, TextBounds.Left, TextBounds.Top)
+			e.Graphics.DrawString(Me.title, titleFont, Brushes.Blue, TextBounds.Left, TextBounds.Top)
+			End Using
+			End Using
 		Catch ex As Exception
 
 		End Try
