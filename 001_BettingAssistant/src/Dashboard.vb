@@ -473,7 +473,7 @@ Public Class Dashboard
                 MainForm.Invoke(removeCancelledBetD, bets(0).betId)
             End If
         Catch ex As Exception
-
+            MsgBox("Could not cancel bet " & bets(0).betId.ToString & ", or could not confirm that it was cancelled. It may still be unmatched." & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Cancel bet")
         End Try
     End Sub
 
