@@ -63,8 +63,12 @@ Class saddleClothCell : Inherits System.Windows.Forms.DataGridViewTextBoxCell
             Dim br As Brush = Brushes.White
 
             graphics.DrawString(raceCardNo, font, br, cellBounds, f)
+            font.Dispose()
+            f.Dispose()
 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
 
         Catch e As Exception
 
@@ -123,8 +127,12 @@ Class stallDrawCell : Inherits System.Windows.Forms.DataGridViewTextBoxCell
                 Dim br As Brush = Brushes.White
 
                 graphics.DrawString(stallDraw, font, br, cellBounds, f)
+                font.Dispose()
+                f.Dispose()
 
-                graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+                Using gridPen As New Pen(DataGridView.GridColor)
+                    graphics.DrawRectangle(gridPen, cellBounds)
+                End Using
 
             End If
 
@@ -301,7 +309,7 @@ Class selectionCell : Inherits System.Windows.Forms.DataGridViewTextBoxCell
             ' A cell reaching below the clip area is flagged on the grid and a timer is
             ' started. Any cell that fits clears the flag.
             Select Case cellBounds.Bottom
-                Case Is > graphics.ClipBounds.Height
+                Case Is > graphics.ClipBounds.Bottom
                     CType(DataGridView, StandardGrid).invalidClipRegion = True
                     CType(DataGridView, StandardGrid).startFixClipRegionTimer()
                 Case Else
@@ -342,14 +350,18 @@ Class selectionCell : Inherits System.Windows.Forms.DataGridViewTextBoxCell
                 End If
             End If
 
-            graphics.DrawString(selec, New Font("Arial", 10, FontStyle.Bold), br, cellBounds)
+            Using selFont As New Font("Arial", 10, FontStyle.Bold)
+                graphics.DrawString(selec, selFont, br, cellBounds)
+            End Using
 
             If My.Settings.showJockeyOnGrid = True Then
 
                 ' The jockey line uses the lower half of the cell. The "/" gives a Double that
                 ' is rounded back to Integer, so a height of 35 gives a half-height of 18.
                 rect = New Rectangle(cellBounds.X, cellBounds.Y + cellBounds.Height / 2, cellBounds.Width, cellBounds.Height / 2)
-                graphics.DrawString(jockeyTrainer, New Font("Arial", 7, FontStyle.Regular), jockeyTrainerBr, rect)
+                Using jtFont As New Font("Arial", 7, FontStyle.Regular)
+                    graphics.DrawString(jockeyTrainer, jtFont, jockeyTrainerBr, rect)
+                End Using
             End If
 
             If My.Settings.hiliteFavs = True Then
@@ -427,14 +439,26 @@ Class selectionCell : Inherits System.Windows.Forms.DataGridViewTextBoxCell
 
                 End If
 
+                f2.Dispose()
             End If
 
             If hilite_ = True And My.Settings.gridMouseOverHighlightsSelection = True And My.Settings.solidSelectionHilite = False Then
                 rect = New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, cellBounds.Width - 3, cellBounds.Height - 3)
-                graphics.DrawRectangle(New Pen(Color.Red, 2), rect)
+                Using hilitePen As New Pen(Color.Red, 2)
+                    graphics.DrawRectangle(hilitePen, rect)
+                End Using
             End If
 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+
+            selBrush.Dispose()
+            fgBrush.Dispose()
+            jockeyTrainerBr.Dispose()
+            font.Dispose()
+            bfont.Dispose()
+            f.Dispose()
 
 
         Catch e As Exception
@@ -466,8 +490,12 @@ Class selectionCell : Inherits System.Windows.Forms.DataGridViewTextBoxCell
         g.Transform = New Matrix(bounds, corners)
 
         g.SmoothingMode = SmoothingMode.AntiAlias
-        g.FillPath(New SolidBrush(c), gp)
-        g.DrawPath(New Pen(c), gp)
+        Using textBrush As New SolidBrush(c)
+            g.FillPath(textBrush, gp)
+        End Using
+        Using textPen As New Pen(c)
+            g.DrawPath(textPen, gp)
+        End Using
         ' The transform must be reset before anything else is drawn, or later text and
         ' rectangles on this Graphics would be stretched by the same matrix.
         g.ResetTransform()
@@ -519,6 +547,7 @@ Class silksCell : Inherits System.Windows.Forms.DataGridViewTextBoxCell
             Dim r As Integer
 
             graphics.FillRectangle(brush, cellBounds)
+            brush.Dispose()
 
             ' With no rows, only the background is painted, and the grid line is skipped too.
             If tb.BetsData.Rows.Count = 0 Then Exit Sub
@@ -551,7 +580,9 @@ Class silksCell : Inherits System.Windows.Forms.DataGridViewTextBoxCell
                                 If IsNothing(tb.refreshSilksObj.silkImage(z)) = False Then
                                     graphics.DrawImage(tb.refreshSilksObj.silkImage(z), rectImg)
                                 Else
-                                    graphics.FillRectangle(New SolidBrush(cellStyle.BackColor), rectImg)
+                                    Using bgBrush As New SolidBrush(cellStyle.BackColor)
+                                        graphics.FillRectangle(bgBrush, rectImg)
+                                    End Using
                                 End If
                             End If
                         Next
@@ -562,7 +593,9 @@ Class silksCell : Inherits System.Windows.Forms.DataGridViewTextBoxCell
             End If
 
             'draw a dividing line between runners
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
 
         Catch e As Exception
         End Try
@@ -587,7 +620,10 @@ Class spacerCell : Inherits System.Windows.Forms.DataGridViewTextBoxCell
             Dim brush As New SolidBrush(cellStyle.BackColor)
 
             graphics.FillRectangle(brush, cellBounds)
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            brush.Dispose()
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
 
         Catch e As Exception
         End Try
