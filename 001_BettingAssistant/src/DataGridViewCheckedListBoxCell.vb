@@ -180,10 +180,12 @@ Public Class DataGridViewCheckedListBoxCell
 
         ' then display as if a textbox
         formattedValue = checkedList.CheckedItems.Count.ToString & " items"
-        cellStyle.Font = New Font(cellStyle.Font.Name, cellStyle.Font.Size, FontStyle.Underline)
+        Dim underlineFont As New Font(cellStyle.Font.Name, cellStyle.Font.Size, FontStyle.Underline)
+        cellStyle.Font = underlineFont
         cellStyle.ForeColor = Color.Blue
 
         MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts)
+        underlineFont.Dispose()
 
     End Sub
 
@@ -198,6 +200,8 @@ Public Class DataGridViewCheckedListBoxCell
         checkedList.Dock = DockStyle.Fill
         popup.Text = DataGridView.Columns(ColumnIndex).HeaderText
         popup.ShowDialog()
+        popup.Controls.Remove(checkedList)
+        popup.Dispose()
 
     End Sub
 
