@@ -650,6 +650,13 @@ Public Class DecompressedMarketPrices
                             End If
 
                             betPosition = bestLayPrices(runnerCount1, 0) * layMoney(runnerCount1, 0)
+
+                            If bestLayPrices(runnerCount1, 0) = 0 Then
+                                impliedOdds = 0
+                                returnedProfit = 0
+                                Exit For
+                            End If
+
                             If (betPosition < returnedProfit Or returnedProfit = -1) And betPosition <> 0 Then returnedProfit = betPosition
                         End If
                     Next
