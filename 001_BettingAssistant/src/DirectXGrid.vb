@@ -11,6 +11,10 @@ Public Class DirectXGrid
     ''' </summary>
     Private graphicsInitialised As Boolean
     ''' <summary>
+    ''' The window handle the native grid was created for, recorded by initGrid.
+    ''' </summary>
+    Private gridHandle As IntPtr
+    ''' <summary>
     ''' Read only by initGrid. Changing it after initGrid has no effect on the grid already created.
     ''' </summary>
     Public defaultRowHeight As Integer = 40
@@ -113,15 +117,15 @@ Public Class DirectXGrid
     End Sub
 
     ''' <summary>
-    ''' Release runs before MyBase.Dispose so that Handle still names the window the native grid was
-    ''' created for.
+    ''' Release uses the handle recorded by initGrid, so it names the window the native grid was
+    ''' created for even if that window no longer exists.
     ''' </summary>
     Protected Overrides Sub Dispose(disposing As Boolean)
         If graphicsInitialised Then
             If Environment.Is64BitProcess Then
-                releaseGraphics(Handle)
+                releaseGraphics(gridHandle)
             Else
-                releaseGraphicsx86(Handle)
+                releaseGraphicsx86(gridHandle)
             End If
         End If
 
@@ -188,6 +192,7 @@ Public Class DirectXGrid
     ''' </summary>
     Public Sub initGrid()
         If Not graphicsInitialised Then
+            gridHandle = Handle
             If Environment.Is64BitProcess Then
                 initGraphics(Handle, 0, 0, Width, Height, defaultRowHeight)
             Else
@@ -202,13 +207,13 @@ Public Class DirectXGrid
     ''' The Integer size widens to Single for the native call. This four-argument overload and the
     ''' five-argument import share a name, and the argument count picks which one runs.
     ''' </summary>
-    Public Sub initFont(fontName As String, size As Integer, align As Integer, paragraphAlign As Integer)
+    Public Function initFont(fontName As String, size As Integer, align As Integer, paragraphAlign As Integer) As Integer
         If Environment.Is64BitProcess Then
-            initFont(Handle, fontName, size, align, paragraphAlign)
+            Return initFont(Handle, fontName, size, align, paragraphAlign)
         Else
-            initFontx86(Handle, fontName, size, align, paragraphAlign)
+            Return initFontx86(Handle, fontName, size, align, paragraphAlign)
         End If
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Unlike OnPaint, this passes the caller's paintAll choice instead of always True.
