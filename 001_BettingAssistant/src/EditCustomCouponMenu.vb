@@ -47,17 +47,17 @@ Public Class EditCustomCouponMenu
 
                         ' Sport and title match case-insensitively, and only the first match is
                         ' replaced. With no match, the setting is rewritten unchanged.
-                        If marketsMenu(0).ToUpper = sport_.ToUpper And marketsMenu(1).ToUpper = title_.ToUpper Then
+                        If marketsMenu.Length > 1 AndAlso (marketsMenu(0).ToUpper = sport_.ToUpper OrElse marketsMenu(0).ToUpper = "*" & sport_.ToUpper) AndAlso marketsMenu(1).ToUpper = title_.ToUpper Then
                             newTitle = TitleTB.Text
                             newMarkets = MarketsTB.Text
 
-                            changingMenu(di) = sport_ & "|" & newTitle & "|" & Replace(newMarkets, ",", "~")
+                            changingMenu(di) = marketsMenu(0) & "|" & newTitle & "|" & Replace(newMarkets, ",", "~")
                             Exit For
                         End If
                     Next
 
                 Else
-                    ReDim Preserve changingMenu(changingMenu.Length)
+                    If .customTreeCoupons <> "" Then ReDim Preserve changingMenu(changingMenu.Length)
                     changingMenu(changingMenu.Length - 1) = sport_ & "|" & TitleTB.Text & "|" & Replace(MarketsTB.Text, ",", "~")
 
                 End If
@@ -76,7 +76,8 @@ Public Class EditCustomCouponMenu
 
             Close()
         Catch ex As Exception
-
+            Me.DialogResult = DialogResult.None
+            MsgBox(ex.Message)
         End Try
     End Sub
 
