@@ -9,9 +9,11 @@ Partial Public Class Excel
     ''' </summary>
     Private Sub updateSupplementaryData(wCellsT1 As Object, r As Int32, id As Int32, ByRef ref As String, ByRef offsetMatchedFlag As String)
         ' The flag reads backwards. It is set True only in the Catch, and the loop repeats while
-        ' it is True. Any exception waits 10 ms and rewrites the whole row from column 6. The
-        ' method returns only after a pass with no exception.
+        ' it is True. Any exception waits 10 ms and rewrites the whole row from column 6, for at
+        ' most 100 passes. The method returns after a pass with no exception, or once the passes
+        ' are used up.
         Dim done As Boolean
+        Dim attempts As Int32 = 0
         Do
             done = False
             Try
@@ -269,8 +271,11 @@ Partial Public Class Excel
                     End If
                 End If
             Catch ex As Exception
-                Thread.Sleep(10)
-                done = True
+                attempts = attempts + 1
+                If attempts < 100 Then
+                    Thread.Sleep(10)
+                    done = True
+                End If
             End Try
         Loop Until done = False
     End Sub
