@@ -235,7 +235,7 @@ Partial Public Class Excel
                         If p <> 0 Then
                             ' remove IFW
                             p = p + 3
-                            Dim p1 As Integer = p
+                            Dim p1 As Integer = p - 1
 
                             Do
                                 p1 = p1 + 1
