@@ -19,6 +19,7 @@ Partial Public Class Excel
         excelRefToRowCol(tb.excelCell, lastBalanceRow, lastBalanceColumn)
         Dim balanceData As Object = getXLRange(rowColToExcelRef(lastBalanceRow + 1, lastBalanceColumn + 7), rowColToExcelRef(lastBalanceRow + 1, lastBalanceColumn + 11), "Getting balance range*", Nothing)
         setCells(balanceData, balanceDict, "Update Balance")
+        NAR(balanceData)
     End Sub
 
     ''' <summary>
@@ -345,6 +346,7 @@ Partial Public Class Excel
                 lastSelectionRow += 1
                 excelRange = getXLRange(rowColToExcelRef(lastSelectionRow, 1), rowColToExcelRef(lastSelectionRow, 1), "Getting MyBets range", myBetsWS)
                 cellData = getCellValue(excelRange, 1, 1, "Getting my bets cell value")
+                NAR(excelRange)
             Loop Until Str1(cellData) = ""
             myBetsPrevRowCount = lastSelectionRow - 2
         Catch ex As Exception
@@ -430,6 +432,7 @@ Partial Public Class Excel
                     myBetsPrevRowCount = betsData.Count
                     xlRange = getXLRange(rowColToExcelRef(1, 1), rowColToExcelRef(maxCount + 1, 6), "Get MyBets range", myBetsWS)
                     setCells(xlRange, myBetsArray, "Update MyBets")
+                    NAR(xlRange)
                 End If
             End If
         Catch ex As Exception
@@ -487,6 +490,7 @@ Partial Public Class Excel
                     myBetsPrevRowCount = excelMyBetsM.allRowsCount
                     xlRange = getXLRange(rowColToExcelRef(1, 1), rowColToExcelRef(maxCount + 1, 7), "Get MyBets range (multi market)", myBetsWS)
                     setCells(xlRange, myBetsArray, "Update MyBets (multi market)")
+                    NAR(xlRange)
                 End If
             End If
         End SyncLock
