@@ -56,6 +56,7 @@ Partial Public Class Excel
                     j = j + 1
                     Dim cell As Object = getXLRange(rowColToExcelRef(tb.quickPickList.Items.Count + j, 1), rowColToExcelRef(tb.quickPickList.Items.Count + j, 1), "Getting refresh rate cell", quickPickWS)
                     refresh = getCellValue(cell, 1, 1, "Reading quick pick list cell")
+                    NAR(cell)
                 Loop Until refresh = ""
 
                 ' The loop stopped at the first empty cell in column 1 below the list. This clears
@@ -282,18 +283,18 @@ Partial Public Class Excel
                                 ' the later update uses the raised value.
                                 betParams.trigOdds(i) = minOdds
                             End If
-                            skipBet(i - first) = "Below minimum stake, back " & sessMinStake.ToString & " @ odds 1000 (" & betParams.trigBetDescription(i - first) & ")"
+                            skipBet(i - first) = "Below minimum stake, back " & sessMinStake.ToString & " @ odds 1000 (" & betParams.trigBetDescription(i - 1) & ")"
                         Else
                             placeParams(i - first).price = minOdds
-                            skipBet(i - first) = "Below minimum stake, lay " & sessMinStake.ToString & " @ odds " & minOdds & " (" & betParams.trigBetDescription(i - first) & ")"
+                            skipBet(i - first) = "Below minimum stake, lay " & sessMinStake.ToString & " @ odds " & minOdds & " (" & betParams.trigBetDescription(i - 1) & ")"
                         End If
 
 
                     Else
                         If betParams.betType(i) = "B" Then
-                            skipBet(i - first) = "Backed " & betParams.selecName(i) & " @ odds:" & betParams.trigOdds(i) & ", stake:" & betParams.trigStake(i) & " (" & betParams.trigBetDescription(i - first) & ")"
+                            skipBet(i - first) = "Backed " & betParams.selecName(i) & " @ odds:" & betParams.trigOdds(i) & ", stake:" & betParams.trigStake(i) & " (" & betParams.trigBetDescription(i - 1) & ")"
                         Else
-                            skipBet(i - first) = "Layed " & betParams.selecName(i) & " @ odds:" & betParams.trigOdds(i) & ", stake:" & betParams.trigStake(i) & " (" & betParams.trigBetDescription(i - first) & ")"
+                            skipBet(i - first) = "Layed " & betParams.selecName(i) & " @ odds:" & betParams.trigOdds(i) & ", stake:" & betParams.trigStake(i) & " (" & betParams.trigBetDescription(i - 1) & ")"
                         End If
                     End If
 
@@ -361,7 +362,7 @@ Partial Public Class Excel
                                 If betParams.betType(i) = "B" Then
                                     updateParams(similarCount).newPrice = 1000
                                 Else
-                                    updateParams(similarCount).newPrice = minOdds
+                                    updateParams(similarCount).newPrice = placeParams(i - first).price
                                 End If
 
                                 ' Provisional values. Price and size are replaced once the partial
@@ -371,14 +372,14 @@ Partial Public Class Excel
                                 If betParams.betType(i) = "B" Then
                                     updateParams(similarCount).oldPrice = 1000
                                 Else
-                                    updateParams(similarCount).oldPrice = minOdds
+                                    updateParams(similarCount).oldPrice = placeParams(i - first).price
                                 End If
 
                                 updateParams(similarCount).oldSize = sessMinStake
 
                                 ReDim Preserve updateTransDescription(similarCount)
 
-                                updateTransDescription(similarCount) = "Below minimum stake, update stake from " & sessMinStake.ToString & " to " & updateParams(similarCount).newSize.ToString & " (" & betParams.trigBetDescription(i - first) & ")"
+                                updateTransDescription(similarCount) = "Below minimum stake, update stake from " & sessMinStake.ToString & " to " & updateParams(similarCount).newSize.ToString & " (" & betParams.trigBetDescription(i - 1) & ")"
 
                             End If
                         End If
@@ -431,9 +432,6 @@ Partial Public Class Excel
                                 ' and new sizes are both the stake and only the price changes.
                                 updateParams(i).newSize = Math.Round(getVal(CStr(similarSize(i))), 2)
                                 updateParams(i).oldSize = Math.Round(getVal(CStr(similarSize(i))), 2)
-                                SyncLock transCounter
-                                    transCounter.addTransLog(0, Now, cancelParams(i).betId.ToString, "Below minimum stake, cancel bet", cancelRes.betResults(i).resultCode.ToString, bf.responseTime)
-                                End SyncLock
                             Next
 
                             updateRes = bf.updateBets(updateParams, tb.currentMarketId, False, 0, tb.ausMarket, tb, 30000)
@@ -457,11 +455,13 @@ Partial Public Class Excel
                                 cancelParams(i).cancelAmount = sessMinStake
                             Next
                             cancelRes = bf.cancelBets(cancelParams, tb.currentMarketId, False, 0, tb.ausMarket, 30000)
-                            For i = 0 To similarCount
-                                SyncLock transCounter
-                                    transCounter.addTransLog(0, Now, cancelParams(i).betId.ToString, "Abort below minimum stake, cancel bet", cancelRes.betResults(i).resultCode.ToString, bf.responseTime)
-                                End SyncLock
-                            Next
+                            If Not IsNothing(cancelRes.betResults) Then
+                                For i = 0 To similarCount
+                                    SyncLock transCounter
+                                        transCounter.addTransLog(0, Now, cancelParams(i).betId.ToString, "Abort below minimum stake, cancel bet", cancelRes.betResults(i).resultCode.ToString, bf.responseTime)
+                                    End SyncLock
+                                Next
+                            End If
                             For i = first To last
                                 If betParams.trigBelowMin(i) Then
                                     betParams.multiErrorMsg(i) = "STAKE_TOO_SMALL"
@@ -580,7 +580,13 @@ Partial Public Class Excel
             End If
 
             If errors Then
-                updateActionLabel("Error placing bets: " & betParams.multiErrorMsg(1), Color.Red)
+                Dim errMsg As String = ""
+                For i = first To last
+                    If errMsg = "" Then
+                        errMsg = betParams.multiErrorMsg(i)
+                    End If
+                Next
+                updateActionLabel("Error placing bets: " & errMsg, Color.Red)
             Else
                 updateActionLabel("Placed excel triggered bet(s) (response time: " & totalResponseTime & " ms)", Color.White)
             End If
