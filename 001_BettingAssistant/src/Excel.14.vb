@@ -314,7 +314,7 @@ Partial Public Class Excel
             End If
 
         Catch ex As Exception
-
+            logDiagnostic(tb, "Excel update bets error:" & ex.ToString, Nothing)
         End Try
 
     End Sub
