@@ -79,7 +79,7 @@ Partial Public Class Excel
                             pricesData.Add(tempPrices)
                         Next
                     Else
-                        pricesData = Nothing
+                        pricesData.Clear()
                     End If
                 End SyncLock
 
@@ -151,11 +151,15 @@ Partial Public Class Excel
             If Not triggersOnly Then
                 ' Full refreshes are refused once more than one is counted, and trigger-only ones
                 ' once one is.
-                If threadsWaiting > 1 Then Exit Sub
-                Interlocked.Increment(threadsWaiting)
+                If Interlocked.Increment(threadsWaiting) > 2 Then
+                    Interlocked.Decrement(threadsWaiting)
+                    Exit Sub
+                End If
             Else
-                If threadsWaitingTriggersOnly > 0 Then Exit Sub
-                Interlocked.Increment(threadsWaitingTriggersOnly)
+                If Interlocked.Increment(threadsWaitingTriggersOnly) > 1 Then
+                    Interlocked.Decrement(threadsWaitingTriggersOnly)
+                    Exit Sub
+                End If
             End If
 
             SyncLock tb.excelSync
