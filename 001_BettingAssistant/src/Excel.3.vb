@@ -138,11 +138,11 @@ Partial Public Class Excel
         End Try
     End Sub
     ''' <summary>
-    ''' The new thread reads action and errorMsg from the shared fields, so those fields must be set
-    ''' before Start. IsBackground stops this thread from keeping the process alive.
+    ''' The new thread logs its own copies of action and errorMsg, so a later call cannot change
+    ''' them. IsBackground stops this thread from keeping the process alive.
     ''' </summary>
     Public Sub excelLogBackground(action As String, errorMsg As String)
-        Dim t As New Thread(AddressOf excelLogThread)
+        Dim t As New Thread(Sub() excelLog(action, errorMsg))
         t.IsBackground = True
         excelLogAction = action
         excelLogMsg = errorMsg
@@ -185,9 +185,9 @@ Partial Public Class Excel
         Dim attempt As Integer
 
         Dim sw = New Stopwatch
+        action += " (range:" & r1 & ":" & r2 & ")"
         Do
             Try
-                action += " (range:" & r1 & ":" & r2 & ")"
                 If retry Then Thread.Sleep(500)
                 retry = False
                 ' All COM calls in this class go through excelCOMSync so that only one thread
@@ -313,8 +313,15 @@ Partial Public Class Excel
         If err Then
             setCells = "Error copying Excel cells." & vbLf & retryErr
         Else
-            ' The diagnostic is written only after a successful write, outside the lock.
-            If logExcelDiagnosticData Then logDiagnostic(tb, action & ": cols:" & xlRange.Columns.Count & " start col:" & xlRange.Column & " rows:" & xlRange.Rows.Count & " start row:" & xlRange.Row, Nothing)
+            ' The diagnostic is written only after a successful write.
+            If logExcelDiagnosticData Then
+                Try
+                    SyncLock excelCOMSync
+                        logDiagnostic(tb, action & ": cols:" & xlRange.Columns.Count & " start col:" & xlRange.Column & " rows:" & xlRange.Rows.Count & " start row:" & xlRange.Row, Nothing)
+                    End SyncLock
+                Catch ex As Exception
+                End Try
+            End If
             setCells = ""
         End If
     End Function
