@@ -65,6 +65,7 @@ Partial Public Class Excel
                 End If
             End If
         Catch ex As Exception
+            logDiagnostic(tb, "Error saving bet refs:" & ex.ToString, Nothing)
         End Try
     End Sub
 
@@ -164,6 +165,8 @@ Partial Public Class Excel
             Dim itm As ExcelResultBetId
             Dim getBetsReq() As String = Nothing
             Dim getBetsReqIx As Integer = -1
+            Dim getBetsReqAus() As String = Nothing
+            Dim getBetsReqAusIx As Integer = -1
             Dim outcomeResults(,) As Object, results(,) As Object
             Dim xlResp() As GetBetResp = Nothing
             For c1 = 0 To logRefs.Count - 1
@@ -280,27 +283,46 @@ Partial Public Class Excel
                 ReDim Preserve betIds(betIx)
                 betIds(betIx) = betId
                 betsIndexed.Add(betId, c2)
-                getBetsReqIx = getBetsReqIx + 1
-                ReDim Preserve getBetsReq(getBetsReqIx)
-                getBetsReq(getBetsReqIx) = betId
+                If itm.ausMarket Then
+                    getBetsReqAusIx = getBetsReqAusIx + 1
+                    ReDim Preserve getBetsReqAus(getBetsReqAusIx)
+                    getBetsReqAus(getBetsReqAusIx) = betId
+                Else
+                    getBetsReqIx = getBetsReqIx + 1
+                    ReDim Preserve getBetsReq(getBetsReqIx)
+                    getBetsReq(getBetsReqIx) = betId
+                End If
             Next
 
             'query the logged bets with the exchange API
             If betIx <> -1 Then
                 Try
+                    Dim rsltAus() As GetBetResp = Nothing
                     If getBetsReqIx <> -1 Then
                         rslt = Me.exchAPI.getBets(getBetsReq, False, True)
                     End If
-                    If Not IsNothing(rslt) Then
+                    If getBetsReqAusIx <> -1 Then
+                        rsltAus = Me.exchAPI.getBets(getBetsReqAus, True, True)
+                    End If
+                    If Not IsNothing(rslt) Or Not IsNothing(rsltAus) Then
                         Dim tempRslt(-1) As GetBetResp
                         c1 = 0
-                        c1 = c1 + rslt.Length
+                        If Not IsNothing(rslt) Then c1 = c1 + rslt.Length
+                        If Not IsNothing(rsltAus) Then c1 = c1 + rsltAus.Length
                         ReDim tempRslt(c1 - 1)
                         c1 = -1
-                        For c2 = 0 To rslt.Length - 1
-                            c1 = c1 + 1
-                            tempRslt(c1) = rslt(c2)
-                        Next
+                        If Not IsNothing(rslt) Then
+                            For c2 = 0 To rslt.Length - 1
+                                c1 = c1 + 1
+                                tempRslt(c1) = rslt(c2)
+                            Next
+                        End If
+                        If Not IsNothing(rsltAus) Then
+                            For c2 = 0 To rsltAus.Length - 1
+                                c1 = c1 + 1
+                                tempRslt(c1) = rsltAus(c2)
+                            Next
+                        End If
                         xlResp = tempRslt
                     Else
                         xlResp = Nothing
@@ -311,6 +333,7 @@ Partial Public Class Excel
                 If Not IsNothing(xlResp) Then
                     'use the Exchange API query result
                     For c2 = 0 To xlResp.Length - 1
+                        If IsNothing(xlResp(c2).bet) Then Continue For
                         c1 = betsIndexed.Item(xlResp(c2).bet.betId.ToString)
                         outcomeResults(c1, 1) = logRefs.Item(xlResp(c2).bet.betId.ToString).selectionName
                         outcomeResults(c1, 2) = xlResp(c2).bet.betType.ToString
@@ -432,7 +455,7 @@ Partial Public Class Excel
                         If Not IsNothing(MktResp.market) Then
                             If Not IsNothing(MktResp.market.runners) Then
                                 For Each runnr As Runner In MktResp.market.runners
-                                    runnerNamesHt.Add(runnr.selectionId.ToString & "_" & runnr.handicap.ToString, runnr.name)
+                                    runnerNamesHt(runnr.selectionId.ToString & "_" & runnr.handicap.ToString) = runnr.name
                                 Next
                             End If
                         End If
@@ -442,7 +465,8 @@ Partial Public Class Excel
                     itm = logRefs.GetByIndex(c1)
                     If itm.selectionName = "" Then
                         selecId = betCountriesHt.Item(itm.id.ToString)
-                        selecName = runnerNamesHt.Item(selecId)
+                        selecName = Nothing
+                        If Not IsNothing(selecId) Then selecName = runnerNamesHt.Item(selecId)
                         ' Runners missing from the market reply leave the selection name blank.
                         If Not IsNothing(selecName) Then
                             itm.selectionName = selecName
