@@ -7,8 +7,8 @@ Partial Public Class Excel
         ' The same lock guards releaseExcelThread, so the Excel objects cannot be released while
         ' this method is reading or writing them.
         SyncLock tb.excelSync
+            Dim newRefreshRate
             Try
-                Dim newRefreshRate
                 Dim retVal As String
                 Dim orderTrigger As String
                 Dim ss As String
@@ -36,12 +36,14 @@ Partial Public Class Excel
                         xlWBTemp = xlWBs(i)
                         If xlWBTemp.Name = tb.excelWorkBook Then
                             ' The workbook is fetched again so that xlWB is held apart from
-                            ' xlWBTemp, which is released after the loop.
+                            ' xlWBTemp, which is released on each pass.
                             xlWB = xlWBs(i)
                             xlWSTemp = xlWB.Worksheets
                             xlWSCount = xlWSTemp.Count
                             NAR(xlWSTemp)
                         End If
+                        NAR(xlWBTemp)
+                        xlWBTemp = Nothing
                     Next
                     NAR(xlWBTemp)
                     NAR(xlWBs)
@@ -240,6 +242,8 @@ Partial Public Class Excel
                     v = Nothing
                 End If
             Catch ex As Exception
+            Finally
+                NAR(newRefreshRate)
             End Try
         End SyncLock
     End Sub
