@@ -44,8 +44,8 @@ Partial Public Class Excel
                             xlWSCount = xlWSTemp.Count
                             NAR(xlWSTemp)
                         End If
+                        NAR(xlWBTemp)
                     Next
-                    NAR(xlWBTemp)
                     NAR(xlWBs)
                 End If
 
