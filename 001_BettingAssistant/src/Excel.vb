@@ -254,6 +254,7 @@ Partial Public Class Excel
     ''' Returns the list without its final ";", or "" when ref has no offset bets.
     ''' </summary>
     Private Function getTickOffsetBets(ByVal ref As String) As String
+        SyncLock (tickOffsetBetRefs)
         If tickOffsetBetRefs.Contains(ref) Then
             Dim bets As String
             bets = tickOffsetBetRefs(ref)
@@ -262,6 +263,7 @@ Partial Public Class Excel
         Else
             Return ""
         End If
+        End SyncLock
     End Function
 
     ''' <summary>
