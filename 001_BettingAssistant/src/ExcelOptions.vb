@@ -595,7 +595,12 @@ Public Class ExcelOptions
                 'dispose of the current Excel instance
                 NAR(xl)
                 'get a new instance for the new worksheet
-                xl = Interaction.GetObject(wb.pathName).Application
+                Try
+                    xl = Interaction.GetObject(wb.pathName).Application
+                Catch ex As Exception
+                    Call logDiagnostic(Nothing, ex.ToString(), Nothing)
+                    xl = Nothing
+                End Try
             End If
 
             populateWorkSheetList()
@@ -626,7 +631,7 @@ Public Class ExcelOptions
         If LogBetResults.Checked And workSheetList.SelectedIndex = ResultsWorksheetList.SelectedIndex Then
             MsgBox("The results worksheet cannot be the same worksheet as the odds worksheet, please select a different worksheet")
             Exit Sub
-        ElseIf LogBetResults.Checked And workSheetList.SelectedIndex = -1 Then
+        ElseIf LogBetResults.Checked And ResultsWorksheetList.SelectedIndex = -1 Then
             MsgBox("Results worksheet has not been selected.")
             Exit Sub
         ElseIf workBookList.SelectedIndex = -1 Then
