@@ -64,8 +64,8 @@ Public Class ExcelPersistBet
 
         ' Lock the Hashtable before removing the item.
         SyncLock excelBetPersistSync
-            ' The entry may already be gone through removeBet, so it is checked first.
-            If parentTable.ContainsKey(betRef) Then parentTable.Remove(betRef)
+            ' The entry may already be gone through removeBet, or it may belong to a newer instance, so it is checked first.
+            If parentTable.ContainsKey(betRef) AndAlso parentTable(betRef) Is Me Then parentTable.Remove(betRef)
         End SyncLock
 
     End Sub
