@@ -209,7 +209,7 @@ Partial Class ExcelQuickLink
         'AdditionalColumns
         '
         Me.AdditionalColumns.HeaderText = "Additional columns"
-        Me.AdditionalColumns.listType = Betting_Assistant.DataGridViewCheckedListBoxColumn.listTypeEnum.markets
+        Me.AdditionalColumns.listType = Betting_Assistant.DataGridViewCheckedListBoxColumn.listTypeEnum.additionalColumns
         Me.AdditionalColumns.Name = "AdditionalColumns"
         Me.AdditionalColumns.ReadOnly = True
         Me.AdditionalColumns.Resizable = System.Windows.Forms.DataGridViewTriState.[True]
