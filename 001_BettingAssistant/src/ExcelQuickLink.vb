@@ -79,10 +79,12 @@ Public Class ExcelQuickLink
         Dim ci = System.Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
 
+        Dim lObjApp1 As Object = Nothing
+        Dim lObjWorkbooks1 As Object = Nothing
         Try
             Dim wb As String = row.Cells("Workbook").Value
-            Dim lObjApp1 As Object = CreateObject("Excel.Application")
-            Dim lObjWorkbooks1 As Object = lObjApp1.Workbooks
+            lObjApp1 = CreateObject("Excel.Application")
+            lObjWorkbooks1 = lObjApp1.Workbooks
             Dim lObjWorkbook1 As Object = lObjWorkbooks1.Open(wb)
             Dim lObjSheets As Object = lObjWorkbook1.Worksheets
             Dim objSheet As Object = Nothing
@@ -111,6 +113,16 @@ Public Class ExcelQuickLink
             lObjApp1.Quit()
             NAR(lObjApp1)
         Catch ex As Exception
+            logDiagnostic(Nothing, "Error listing worksheets in: " & Str1(row.Cells("Workbook").Value) & vbCrLf & ex.ToString, Nothing)
+            If Not IsNothing(lObjWorkbooks1) Then NAR(lObjWorkbooks1)
+            If Not IsNothing(lObjApp1) Then
+                Try
+                    lObjApp1.displayalerts = False
+                    lObjApp1.Quit()
+                Catch
+                End Try
+                NAR(lObjApp1)
+            End If
         Finally
             System.Threading.Thread.CurrentThread.CurrentCulture = ci
         End Try
@@ -146,7 +158,9 @@ Public Class ExcelQuickLink
                 e.Handled = True
                 e.Graphics.FillRectangle(Brushes.White, e.CellBounds)
                 e.Graphics.DrawString(extractWorkbookName(e.Value), Me.DataGridView1.Font, Brushes.Black, e.CellBounds)
-                e.Graphics.DrawRectangle(New Pen(Me.DataGridView1.GridColor), r)
+                Using p As New Pen(Me.DataGridView1.GridColor)
+                    e.Graphics.DrawRectangle(p, r)
+                End Using
         End Select
     End Sub
 
@@ -662,7 +676,7 @@ Public Class ExcelQuickLink
                     If logIndividualMarket = -1 Or currentRow = logIndividualMarket Then
                         With DataGridView1.Rows(currentRow)
                             If .Cells("Workbook").Value <> "" Then
-                                logDiagnostic(Nothing, "Loading Excel quick link item " & currentRow & ", WB:" & .Cells("Workbook").Value.ToString & ", WS:" & .Cells("Worksheet").Value.ToString, Nothing)
+                                logDiagnostic(Nothing, "Loading Excel quick link item " & currentRow & ", WB:" & .Cells("Workbook").Value.ToString & ", WS:" & Str1(.Cells("Worksheet").Value), Nothing)
                                 If IO.File.Exists(.Cells("Workbook").Value) Then
                                     ' The tab number is used up even when getTabPage returns
                                     ' Nothing, so later rows still land on their own positions. A
