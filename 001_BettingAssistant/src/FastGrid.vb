@@ -364,12 +364,15 @@ Public Class FastGrid
 
         For c = 1 To colCount
             bounds = New Rectangle(left, 0, columns(c).colWidth, HeadersPanel.Height)
-            g.FillRectangle(New SolidBrush(columns(c).headerBackColor), bounds)
-            g.DrawString(columns(c).headerText, Font, _
-                         New SolidBrush(columns(c).headerForeColor), bounds, sf)
-            g.DrawRectangle(New Pen(gridLinesColor_), bounds)
+            Using backBrush As New SolidBrush(columns(c).headerBackColor), foreBrush As New SolidBrush(columns(c).headerForeColor), gridPen As New Pen(gridLinesColor_)
+                g.FillRectangle(backBrush, bounds)
+                g.DrawString(columns(c).headerText, Font, _
+                             foreBrush, bounds, sf)
+                g.DrawRectangle(gridPen, bounds)
+            End Using
             left += columns(c).colWidth
         Next
+        sf.Dispose()
     End Sub
 
     Private Sub paintCell(ByVal g As Graphics, ByVal r As Integer, ByVal c As Integer, _
@@ -419,12 +422,17 @@ Public Class FastGrid
                 ' slices can overlap by a pixel.
                 cBounds = New Rectangle(bounds.X, bounds.Y + (s * (bounds.Height / cell.subRowCount)), bounds.Width, bounds.Height / cell.subRowCount)
             End If
-            g.FillRectangle(New SolidBrush(cell.backColor(s)), cBounds)
-            g.DrawString(cell.stringValue(s), Font, _
-                         New SolidBrush(cell.foreColor(s)), _
-                         cBounds, sf)
+            Using backBrush As New SolidBrush(cell.backColor(s)), foreBrush As New SolidBrush(cell.foreColor(s))
+                g.FillRectangle(backBrush, cBounds)
+                g.DrawString(cell.stringValue(s), Font, _
+                             foreBrush, _
+                             cBounds, sf)
+            End Using
         Next
-        g.DrawRectangle(New Pen(gridLinesColor_), bounds)
+        Using gridPen As New Pen(gridLinesColor_)
+            g.DrawRectangle(gridPen, bounds)
+        End Using
+        sf.Dispose()
     End Sub
 
     Private Sub paintImageColumn(ByVal cell As FastGridCell, ByVal g As Graphics, ByVal bounds As Rectangle)
@@ -432,7 +440,9 @@ Public Class FastGrid
             g.DrawImage(cell.cellImage, bounds)
         End If
 
-        g.DrawRectangle(New Pen(gridLinesColor_), bounds)
+        Using gridPen As New Pen(gridLinesColor_)
+            g.DrawRectangle(gridPen, bounds)
+        End Using
     End Sub
 
     Private Sub paintNumericUpDownColumn(ByVal cell As FastGridCell, ByVal g As Graphics, ByVal bounds As Rectangle)
@@ -442,10 +452,13 @@ Public Class FastGrid
         sf.Alignment = StringAlignment.Near
 
         ' Only sub-row 0 colours are used for this cell type.
-        g.FillRectangle(New SolidBrush(cell.backColor(0)), bounds)
-        g.DrawString(FormatNumber(cell.numericUpDownValue, cell.column.numericUpDownDecimals), Font, _
-                         New SolidBrush(cell.foreColor(0)), _
-                         bounds, sf)
+        Using backBrush As New SolidBrush(cell.backColor(0)), foreBrush As New SolidBrush(cell.foreColor(0))
+            g.FillRectangle(backBrush, bounds)
+            g.DrawString(FormatNumber(cell.numericUpDownValue, cell.column.numericUpDownDecimals), Font, _
+                             foreBrush, _
+                             bounds, sf)
+        End Using
+        sf.Dispose()
 
         ' The lower triangle points down and marks the decrement area; the upper one points up and
         ' marks increment.
@@ -459,7 +472,9 @@ Public Class FastGrid
         arrowPts(2) = New Point(bounds.Right - 6, bounds.Top + 1)
         g.FillPolygon(Brushes.DarkGray, arrowPts)
 
-        g.DrawRectangle(New Pen(gridLinesColor_), bounds)
+        Using gridPen As New Pen(gridLinesColor_)
+            g.DrawRectangle(gridPen, bounds)
+        End Using
         ' The arrow hit areas are recorded only when the cell is painted, so clicks are tested
         ' against the last drawn position. The upper half is the increment area and the lower half
         ' the decrement area. Example: height 20 gives top 10 pixels and bottom 10 pixels.
