@@ -38,12 +38,12 @@ Public Class FastGridXColumn
         subRowCount = subRowCount_
         colType = colType_
         colAlignment = colAlignment_
-        If IsNothing(headerBackColor_) Then
+        If headerBackColor_.IsEmpty Then
             headerBackColor = Color.LightGray
         Else
             headerBackColor = headerBackColor_
         End If
-        If IsNothing(headerForeColor_) Then
+        If headerForeColor_.IsEmpty Then
             headerForeColor = Color.Black
         Else
             headerForeColor = headerForeColor_
