@@ -129,7 +129,7 @@ Public Class FillLiability
             betsToCancel(0) = New CancelBets
             betsToCancel(0).betId = ref
             Dim bStart As DateTime = Now
-            Dim cBetsResp As CancelBetsResp = bf.cancelBets(betsToCancel, tb.currentMarketId, False, 0, tb.ausMarket, 10000)
+            Dim cBetsResp As CancelBetsResp = bf.cancelBets(betsToCancel, marketId, False, 0, tb.ausMarket, 10000)
             Dim bEnd As DateTime = Now
             If Not IsNothing(cBetsResp.betResults) Then
                 If Not cBetsResp.betResults(0).success Then
