@@ -138,12 +138,12 @@ Public Class FillOrUpdate
                 If (ref <> 0 Or initialGreenUpBet) And Not tb.marketSuspended Then
 
                     ' When no market was supplied, market, selection and handicap come from the
-                    ' bet itself. iv is the handicap given to the replacement bet.
+                    ' bet itself. handicap is the handicap given to the replacement bet.
                     If marketId = 0 And ref <> 0 Then
                         betDetailsResp = bf.getBet(ref, tb.ausMarket, False, 30000, False)
                         marketId = betDetailsResp.bet.marketId
                         selecId = betDetailsResp.bet.selectionId
-                        iv = betDetailsResp.bet.handicap
+                        handicap = betDetailsResp.bet.handicap
                     End If
 
                     If Not initialGreenUpBet Then
@@ -220,7 +220,7 @@ Public Class FillOrUpdate
                                 ' restarts the timer, so no check runs for the new bet before
                                 ' then.
                                 ref = 0
-                                backLaySelection(selecId, marketId, iv, "Fill or update", unmatchedOdds, stake, betType, AddressOf betPlaced, "")
+                                backLaySelection(selecId, marketId, handicap, "Fill or update", unmatchedOdds, stake, betType, AddressOf betPlaced, "")
                             Else
                                 logDiagnostic(tb, "Fill or update complete. Stake < 0.01", Nothing)
                                 ' Setting the WithEvents timer to Nothing also unhooks its Elapsed
@@ -246,6 +246,13 @@ Public Class FillOrUpdate
 
                     End If
 
+                ElseIf ref <> 0 Or initialGreenUpBet Then
+                    ' Market suspended: check again on the next tick.
+                    checkBetTimer.Start()
+                    Return
+                Else
+                    checkBetTimer = Nothing
+                    RemoveHandler tb.marketLoaded, AddressOf marketLoaded
                 End If
 
                 ' Only the first pass skips the cancel; later passes cancel and replace the
@@ -258,6 +265,9 @@ Public Class FillOrUpdate
                 If ref <> 0 Then
                     ' An initial green-up that has no ref yet is not retried.
                     checkBetTimer.Start()
+                Else
+                    checkBetTimer = Nothing
+                    RemoveHandler tb.marketLoaded, AddressOf marketLoaded
                 End If
             End Try
 
@@ -507,7 +517,7 @@ Public Class FillOrUpdate
             cancelSW.Reset()
             cancelSW.Start()
 
-            Dim res As CancelBetsResp = bf.cancelBets(cancelRequest, tb.currentMarketId, False, 0, tb.ausMarket, 10000)
+            Dim res As CancelBetsResp = bf.cancelBets(cancelRequest, marketId, False, 0, tb.ausMarket, 10000)
 
             cancelSW.Stop()
 
@@ -544,7 +554,7 @@ Public Class FillOrUpdate
             End SyncLock
 
             If My.Settings.streamOrders Then
-                exchAPI.bfOrderStream.waitForNoUnmatched(greenUpMarketId.ToString, "", 0, ref.ToString, "")
+                exchAPI.bfOrderStream.waitForNoUnmatched(marketId.ToString, "", 0, ref.ToString, "")
             End If
 
             ' For a green-up, profit and loss is asked to refresh before calcGreenUpStake reads
@@ -637,7 +647,7 @@ Public Class FillOrUpdate
         'this might shortened the killDelay
         checkBetTimer.Stop()
         ' Every tick after the first waits killDelay_.
-        checkBetTimer.Interval = killDelay_
+        checkBetTimer.Interval = Math.Max(killDelay_, 1)
         checkBet()
     End Sub
 
