@@ -150,7 +150,8 @@ Partial Public Class betfairTabPage
                 CType(TabControl2.TabPages(selectedLayoutRow - 1), betfairTabPage).placeDutchBet()
             End If
         Catch ex As Exception
-
+            logDiagnostic(Nothing, ex.ToString(), Nothing)
+            MsgBox("Dutch bet placement failed: " & ex.Message)
         End Try
 
     End Sub
@@ -176,14 +177,22 @@ Partial Public Class betfairTabPage
     End Sub
     Private Sub cancelUnmatchedAllMarketsThread()
         Try
-            ' This page is cancelled first, then every page in TabControl2. An exception from any
-            ' page ends the loop, so the pages after it are not cancelled.
-            cancelUnmatched(True, "", "", False)
+            ' This page is cancelled first, then every page in TabControl2. An exception from one
+            ' page is logged and the pages after it are still cancelled.
+            Try
+                cancelUnmatched(True, "", "", False)
+            Catch ex As Exception
+                logDiagnostic(Nothing, ex.ToString(), Nothing)
+            End Try
             For i = 0 To TabControl2.TabCount - 1
-                CType(TabControl2.TabPages(i), betfairTabPage).cancelUnmatched(True, "", "", False)
+                Try
+                    CType(TabControl2.TabPages(i), betfairTabPage).cancelUnmatched(True, "", "", False)
+                Catch ex As Exception
+                    logDiagnostic(Nothing, ex.ToString(), Nothing)
+                End Try
             Next
         Catch ex As Exception
-
+            logDiagnostic(Nothing, ex.ToString(), Nothing)
         End Try
 
     End Sub
