@@ -64,11 +64,11 @@ Public Class GreyhoundInfo
             final.Timeout = 30000
             final.CachePolicy = New System.Net.Cache.RequestCachePolicy(System.Net.Cache.RequestCacheLevel.NoCacheNoStore)
             final.ReadWriteTimeout = 30000
-            Dim resp As HttpWebResponse = CType(final.GetResponse(), HttpWebResponse)
-            Dim sr As StreamReader = New StreamReader(resp.GetResponseStream())
-            getPage = sr.ReadToEnd()
-            sr.Close()
-            resp.Close()
+            Using resp As HttpWebResponse = CType(final.GetResponse(), HttpWebResponse)
+                Using sr As StreamReader = New StreamReader(resp.GetResponseStream())
+                    getPage = sr.ReadToEnd()
+                End Using
+            End Using
         Catch ex As WebException
             getPage = ""
         End Try
@@ -145,6 +145,7 @@ Public Class GreyhoundInfo
             p = InStr(t, tme + " " + marketName)
             If p = 0 Then
                 t = getPage("http://www.racingpost.com/greyhounds/card_head.sd?r_date=" + d)
+                p = InStr(t, tme + " " + marketName)
             End If
             If p <> 0 Then
                 RPMainPage = t
@@ -187,6 +188,7 @@ Public Class GreyhoundInfo
                 doUpdate()
             End If
         Catch ex As Exception
+            logDiagnostic(tb, ex.ToString(), Nothing)
         End Try
     End Sub
 
@@ -286,10 +288,12 @@ Public Class GreyhoundInfo
                             d = s
                             lastCell = Replace(Replace(lastCell, "&nbsp;", ""), " ", "")                            
                             Dim f As Decimal = oddsToDecimal(lastCell)
-                            If tb.betfairInterfaceType = 1 Then
-                                Me.Invoke(New updateForecastDeleg(AddressOf updateForecast), New String() {"ForecastPrice" + getDogNr(d).ToString, Format(f, "0.00")})
+                            If getDogNr(d) <> 0 Then
+                                If tb.betfairInterfaceType = 1 Then
+                                    Me.Invoke(New updateForecastDeleg(AddressOf updateForecast), New String() {"ForecastPrice" + getDogNr(d).ToString, Format(f, "0.00")})
+                                End If
+                                rpForeCast(getDogNr(d) - 1) = f
                             End If
-                            rpForeCast(getDogNr(d) - 1) = f
                         End If
                     End If
                 End If
@@ -385,6 +389,7 @@ Public Class GreyhoundInfo
                 If p <> 0 Then
                     p1 = InStr(p, t, "</div>")
                     Dim f1 As String = Mid(t, p, p1 - p)
+                    Dim nextPos As Integer = p1
                     p1 = 1
                     f = ""
                     Dim x As Integer
@@ -404,6 +409,7 @@ Public Class GreyhoundInfo
                             End If
                         End If
                     Next
+                    p1 = nextPos
                     n = n + 1
                     If tb.betfairInterfaceType = 1 Then
                         Me.Invoke(New updateFormDeleg(AddressOf updateForm), New Object() {n, f})
@@ -534,27 +540,27 @@ Public Class GreyhoundInfo
                     backRisky = 6
                     laySafe = 2.4
                     layRisky = 4
-                Case 81 To 100
+                Case 80 To 100
                     backSafe = 13.5
                     backRisky = 7
                     laySafe = 2.8
                     layRisky = 4.5
-                Case 101 To 120
+                Case 100 To 120
                     backSafe = 15
                     backRisky = 8
                     laySafe = 3
                     layRisky = 5
-                Case 121 To 140
+                Case 120 To 140
                     backSafe = 16.5
                     backRisky = 9
                     laySafe = 3.35
                     layRisky = 5.5
-                Case 141 To 160
+                Case 140 To 160
                     backSafe = 18
                     backRisky = 10
                     laySafe = 3.6
                     layRisky = 6
-                Case 161 To 180
+                Case 160 To 180
                     backSafe = 22
                     backRisky = 12
                     laySafe = 3.9
