@@ -287,10 +287,9 @@ Public Class GridPanel
                     Next
                 End If
 
-                ' A Value above Maximum throws, and the catch then leaves the view unchanged. For
-                ' a grid near the end, the offset can pass the drag limit and leave empty space
-                ' below the last grid.
-                vScrlBar.Value = vVal
+                ' For a grid near the end the offset stops at the drag limit, as the wheel does,
+                ' so no empty space is left below the last grid.
+                vScrlBar.Value = Math.Min(vVal, vScrlBar.Maximum - (vScrlBar.LargeChange - 1))
                 setVerticalPositions()
             End If
         Catch ex As Exception
@@ -305,7 +304,7 @@ Public Class GridPanel
         'Using vScrlbar.Value, set the grid controls and the vScrlBar.Value so that the next panel is at the top of the panel.
         'if the last panel is visible then set the next grid to this grid otherwise increment by one the next index
         'set to the first grid if the currently selected grid happends to be the last and there is no next - i.e. bottom would be incremented > count
-        vScrlBar.Value += mainPanel.Height
+        vScrlBar.Value = Math.Min(vScrlBar.Value + mainPanel.Height, vScrlBar.Maximum - (vScrlBar.LargeChange - 1))
         setVerticalPositions()
 
         If mainPanel.Controls.Count > 0 Then
