@@ -808,14 +808,20 @@ Public Class LadderPanel : Inherits SplitContainer
                         SplitterDistance = Me.Height - 210
                     End If
 
+                    Dim oldCloseImage As Image = runnerChartIcon.Image
+                    oStream_chartClose.Position = 0
                     runnerChartIcon.Image = Image.FromStream(oStream_chartClose)
+                    If Not IsNothing(oldCloseImage) Then oldCloseImage.Dispose()
                     ladderChart.updateBetfairChartBackground()
                 Else
 
                     panelChart.Visible = False
                     IsSplitterFixed = True
                     SplitterDistance = Me.Height - 60
+                    Dim oldOpenImage As Image = runnerChartIcon.Image
+                    oStream_chartOpen.Position = 0
                     runnerChartIcon.Image = Image.FromStream(oStream_chartOpen)
+                    If Not IsNothing(oldOpenImage) Then oldOpenImage.Dispose()
 
                 End If
             End If
