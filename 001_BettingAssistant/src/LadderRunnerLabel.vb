@@ -57,6 +57,8 @@ Public Class LadderRunnerLabel
         End If
         g.FillRectangle(backgrd, zone) 'Set it's back color       
         g.DrawString(Me.Text, Me.Font, foregrd, New Rectangle(0, 0, Me.Width, Me.Height))
+        backgrd.Dispose()
+        foregrd.Dispose()
     End Sub
 
     ''' <summary>
@@ -79,11 +81,12 @@ Public Class LadderRunnerLabel
             End If
         End If
         g.FillRectangle(backgrd, zone)
+        backgrd.Dispose()
         'Now draw the right zone
         zone.X += Me.Width / 2
         If l2 = idx Then
             backgrd = New SolidBrush(My.Settings.selecBackColor)
-            foregrd = New SolidBrush(My.Settings.selecForeColor)
+            If foregrd Is Brushes.Black Then foregrd = New SolidBrush(My.Settings.selecForeColor)
         Else
             If l1 <> idx Then 'no ladder selected on this runner
                 backgrd = New SolidBrush(Color.LightGray)
@@ -92,9 +95,11 @@ Public Class LadderRunnerLabel
             End If
         End If
         g.FillRectangle(backgrd, zone)
+        backgrd.Dispose()
         ' Text is drawn once across all zones; its colour is the selection fore colour if any
         ' ladder shows this runner.
         g.DrawString(Me.Text, Me.Font, foregrd, New Rectangle(0, 0, Me.Width, Me.Height))
+        If foregrd IsNot Brushes.Black Then foregrd.Dispose()
     End Sub
 
     Private Sub hiliteThreeLadders(ByVal g As Graphics)
@@ -113,10 +118,11 @@ Public Class LadderRunnerLabel
             End If
         End If
         g.FillRectangle(backgrd, zone)
+        backgrd.Dispose()
         zone.X += Me.Width / 3
         If l2 = idx Then
             backgrd = New SolidBrush(My.Settings.selecBackColor)
-            foregrd = New SolidBrush(My.Settings.selecForeColor)
+            If foregrd Is Brushes.Black Then foregrd = New SolidBrush(My.Settings.selecForeColor)
         Else
             If l1 <> idx And l3 <> idx Then 'no ladder selected on this runner
                 backgrd = New SolidBrush(Color.LightGray)
@@ -125,10 +131,11 @@ Public Class LadderRunnerLabel
             End If
         End If
         g.FillRectangle(backgrd, zone)
+        backgrd.Dispose()
         zone.X += Me.Width / 3
         If l3 = idx Then
             backgrd = New SolidBrush(My.Settings.selecBackColor)
-            foregrd = New SolidBrush(My.Settings.selecForeColor)
+            If foregrd Is Brushes.Black Then foregrd = New SolidBrush(My.Settings.selecForeColor)
         Else
             If l1 <> idx And l2 <> idx Then 'no ladder selected on this runner
                 backgrd = New SolidBrush(Color.LightGray)
@@ -137,7 +144,9 @@ Public Class LadderRunnerLabel
             End If
         End If
         g.FillRectangle(backgrd, zone)
+        backgrd.Dispose()
         g.DrawString(Me.Text, Me.Font, foregrd, New Rectangle(0, 0, Me.Width, Me.Height))
+        If foregrd IsNot Brushes.Black Then foregrd.Dispose()
     End Sub
 
 
