@@ -12,21 +12,22 @@ Public Class LadderRunnerProfitLabel
             Dim amount As SizeF = e.Graphics.MeasureString(toPaint, fnt)
             Dim leftPos As Integer = 0
             If Val(s(0)) >= 0 Then
-                e.Graphics.DrawString(toPaint, fnt, New SolidBrush(Color.Green), leftPos, Me.ClientRectangle.Top)
+                e.Graphics.DrawString(toPaint, fnt, Brushes.Green, leftPos, Me.ClientRectangle.Top)
             Else
-                e.Graphics.DrawString(toPaint, fnt, New SolidBrush(Color.Red), leftPos, Me.ClientRectangle.Top)
+                e.Graphics.DrawString(toPaint, fnt, Brushes.Red, leftPos, Me.ClientRectangle.Top)
             End If
             toPaint = Format(Val(s(1)), "0.00")
             amount = e.Graphics.MeasureString(toPaint, fnt)
             leftPos = 0
             If Val(s(1)) >= 0 Then
-                e.Graphics.DrawString(toPaint, fnt, New SolidBrush(Color.Green), leftPos, Me.ClientRectangle.Top + 9)
+                e.Graphics.DrawString(toPaint, fnt, Brushes.Green, leftPos, Me.ClientRectangle.Top + 9)
             Else
-                e.Graphics.DrawString(toPaint, fnt, New SolidBrush(Color.Red), leftPos, Me.ClientRectangle.Top + 9)
+                e.Graphics.DrawString(toPaint, fnt, Brushes.Red, leftPos, Me.ClientRectangle.Top + 9)
             End If
         Else
             MyBase.OnPaint(e)
         End If
+        fnt.Dispose()
     End Sub
 
 End Class
