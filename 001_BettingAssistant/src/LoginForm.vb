@@ -13,6 +13,7 @@ Public Class LoginForm
             If CheckBox1.Checked Then
                 If MsgBox("Storing the user name on your computer may pose a security risk, are you sure you want it remembered?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     My.Settings.autoUserNameStr = StringEncryption.AES_Encrypt(userId.Text)
+                    My.Settings.userNameAESEncrypted = True
                     My.Settings.autoLogon = True
                 Else
                     CheckBox1.Checked = False
@@ -33,9 +34,7 @@ Public Class LoginForm
             Dim createdNew As Boolean
             Dim m As New Mutex(False, instName, createdNew)
             isInstanceRunning = Not createdNew
-            If createdNew Then
-                m.Close()
-            End If
+            m.Close()
         Catch ex As Exception
             isInstanceRunning = False
         End Try
@@ -191,7 +190,7 @@ Public Class LoginForm
             My.Settings.useProxyServer = UseProxyServer.Checked
             My.Settings.betdaqServer = BetdaqServer.Text
         Catch ex As Exception
-
+            MsgBox("Some settings could not be saved: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
