@@ -44,6 +44,7 @@ Public Class MUBet
         clonedBet.selectionName = Me.selectionName
         clonedBet.size = Me.size
         clonedBet.transactionId = Me.transactionId
+        clonedBet.isInPlay = Me.isInPlay
 
         Return clonedBet
 
