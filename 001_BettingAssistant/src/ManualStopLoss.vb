@@ -183,6 +183,7 @@ Public Class ManualStopLoss
                         End If
                     Next
                 Catch ex As Exception
+                    Return False
 
                 End Try
             End If
