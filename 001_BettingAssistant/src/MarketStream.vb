@@ -103,6 +103,7 @@ Public Class MarketStream
                     serverStream.Write(buffer, 0, buffer.Length)
                     serverStream.Flush()
 
+                    sb.Length = 0
                     Dim thr As New Thread(AddressOf readStreamThread)
                     thr.IsBackground = True
                     thr.Start()
@@ -110,8 +111,12 @@ Public Class MarketStream
                     ' This only means the authentication request was written. connected becomes
                     ' True when the status reply is processed.
                     connectedOK = True
+                Else
+                    connecting.Set()
+                    Exit Do
                 End If
             Catch ex As Exception
+                If clientSocket IsNot Nothing Then clientSocket.Close()
                 retryCount = retryCount + 1
                 ' The first 59 failures wait 5 s each (about 295 s in all), and every later
                 ' failure waits 30 s. retryCount is never reset within one call.
@@ -217,6 +222,7 @@ Public Class MarketStream
             Dim sw As New Stopwatch
 
             Do
+              Try
                 dataInQueue.WaitOne()
 
                 ' The queue is drained and the event reset under the same lock the reader holds
@@ -245,14 +251,22 @@ Public Class MarketStream
                     syncSW.Start()
                     sw.Reset()
                     sw.Start()
-                    SyncLock marketCacheSync
+                    ' The lock is waited for in short steps so that, if the connection drops
+                    ' meanwhile, the batch goes on without it as in the not-connected case.
+                    Dim lockTaken As Boolean = False
+                    Do Until lockTaken OrElse connected = False
+                        lockTaken = Monitor.TryEnter(marketCacheSync, 100)
+                    Loop
+                    Try
                         ' syncSW measures only the wait to acquire marketCacheSync. sw also covers
                         ' processing the whole batch.
                         syncSW.Stop()
                         For Each t As String In jsonToProcess
                             processJson(t)
                         Next
-                    End SyncLock
+                    Finally
+                        If lockTaken Then Monitor.Exit(marketCacheSync)
+                    End Try
                     sw.Stop()
                 Else
                     For Each t As String In jsonToProcess
@@ -270,6 +284,9 @@ Public Class MarketStream
                     ' receive it from every instance.
                     RaiseEvent pricesUpdated(Val(d.Value))
                 Next
+              Catch ex As Exception
+                logDiagnostic(Nothing, ex.ToString, Nothing)
+              End Try
             Loop
         Catch ex As Exception
         End Try
@@ -483,6 +500,7 @@ Public Class MarketStream
                                     hc = "0"
                                 End If
                                 Dim selection As Hashtable = mc("runners")(runner("id") & "_" & hc)
+                                If IsNothing(selection) Then Continue For
 
                                 ' process last traded price and volume
                                 If runner.Contains("ltp") = True Then selection("ltp") = runner("ltp")
@@ -607,6 +625,7 @@ Public Class MarketStream
                                     hc = "0"
                                 End If
                                 selection = cachedMarket("runners")(runner("id").ToString & "_" & hc)
+                                If IsNothing(selection) Then Continue For
 
                                 ' process last traded price and volume
                                 If runner.Contains("ltp") = True Then selection("ltp") = runner("ltp")
