@@ -157,7 +157,7 @@ Public Class MarketsTabControl
                     ' Single-line mode puts the second part first, e.g. "15:30 Ascot - Win".
                     Dim a() As String = splitMarketName(m.Text)
                     ReDim s(0)
-                    If a.Length > 1 Then
+                    If a(1) <> "" Then
                         s(0) = a(1) + " - " + a(0)
                     Else
                         s(0) = m.Text
@@ -172,19 +172,23 @@ Public Class MarketsTabControl
                         If s.Length > 1 Then
                             TextRenderer.DrawText(e.Graphics, Trim(s(1)), tabFont, selectionRect, My.Settings.inRunningTabForeColor, TextFormatFlags.EndEllipsis)
                         End If
-                        e.Graphics.DrawString("(" + m.inPlayDelay.ToString + ")", tabFontBold, New SolidBrush(My.Settings.inRunningTabForeColor), inPlayRect)
+                        e.Graphics.DrawString("(" + m.inPlayDelay.ToString + ")", tabFontBold, inRunningBrushForeColor, inPlayRect)
                     Else
                         ' A zero value means no custom colour, so the default options colour is
                         ' used.
                         If m.tabColor = 0 Then
-                            e.Graphics.FillRectangle(New SolidBrush(My.Settings.bettingOptionsBackColor), r)
+                            Using optionsBrush As New SolidBrush(My.Settings.bettingOptionsBackColor)
+                                e.Graphics.FillRectangle(optionsBrush, r)
+                            End Using
                         Else
                             ' tabColor is packed as &HRRGGBB. For example, &H336699 gives R=51,
                             ' G=102, B=153. The masks make each division exact.
                             Dim Result1 = (m.tabColor And &HFF0000) / &H10000
                             Dim Result2 = (m.tabColor And &HFF00) / &H100
                             Dim Result3 = m.tabColor And &HFF
-                            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(255, Result1, Result2, Result3)), r)
+                            Using tabBrush As New SolidBrush(Color.FromArgb(255, Result1, Result2, Result3))
+                                e.Graphics.FillRectangle(tabBrush, r)
+                            End Using
 
                         End If
                         TextRenderer.DrawText(e.Graphics, Trim(s(0)), tabFont, headerRect, Color.Black, TextFormatFlags.EndEllipsis)
@@ -245,7 +249,9 @@ Public Class MarketsTabControl
                             Dim Result1 = (m.tabColor And &HFF0000) / &H10000
                             Dim Result2 = (m.tabColor And &HFF00) / &H100
                             Dim Result3 = m.tabColor And &HFF
-                            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(255, Result1, Result2, Result3)), r)
+                            Using tabBrush As New SolidBrush(Color.FromArgb(255, Result1, Result2, Result3))
+                                e.Graphics.FillRectangle(tabBrush, r)
+                            End Using
 
 
                         End If
@@ -277,8 +283,11 @@ Public Class MarketsTabControl
                     e.Graphics.DrawString("X", tabFontBold, Brushes.Red, e.Bounds.X + e.Bounds.Width - (closeButtonOffset - 2), e.Bounds.Y + 4)
                 End If
             Else   ' if poker window
+                headerRect = New Rectangle(e.Bounds.X, e.Bounds.Y, My.Settings.tabWidth, tabFontBold.Height + 2)
                 If SelectedIndex = e.Index Then
-                    e.Graphics.FillRectangle(New SolidBrush(My.Settings.bettingOptionsBackColor), r)
+                    Using optionsBrush As New SolidBrush(My.Settings.bettingOptionsBackColor)
+                        e.Graphics.FillRectangle(optionsBrush, r)
+                    End Using
                     TextRenderer.DrawText(e.Graphics, TabPages(e.Index).Text, tabFont, headerRect, Color.Black, TextFormatFlags.EndEllipsis)
 
                 Else
@@ -287,6 +296,11 @@ Public Class MarketsTabControl
                 End If
 
             End If
+            tabFont.Dispose()
+            tabFontBold.Dispose()
+            inRunningBrush.Dispose()
+            inRunningBrushForeColor.Dispose()
+            inRunningPen.Dispose()
         Catch ex As Exception
 
         End Try
