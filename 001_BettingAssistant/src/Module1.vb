@@ -81,6 +81,14 @@ Module Module1
     Private Function DestroyCursor(ByVal hIcon As IntPtr) As Boolean
     End Function
 
+    <DllImport("user32.dll", CharSet:=CharSet.Auto, SetLastError:=True)> _
+    Private Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
+
+    <DllImport("gdi32.dll", SetLastError:=True)> _
+    Private Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
+
     'hardcoded definition for currency symbol
     Friend currencySymbol As String = "£"
 
@@ -584,10 +592,9 @@ Module Module1
                 For Each member1 In objectType.GetMembers
                     If member1.MemberType = MemberTypes.Property Then
                         Dim memberInfo As PropertyInfo = CType(member1, PropertyInfo)
-                        ' Request values go through CStr but response values through ToString, so
-                        ' a Nothing property on resp throws. The catch then closes file 1, leaving
-                        ' that entry's line unfinished.
-                        Print(1, member1.Name & ":" & memberInfo.GetValue(resp, Nothing).ToString & "; ")
+                        ' Request and response values both go through CStr, so a Nothing property
+                        ' is written as an empty value.
+                        Print(1, member1.Name & ":" & CStr(memberInfo.GetValue(resp, Nothing)) & "; ")
                     End If
                 Next
                 PrintLine(1, "")
@@ -978,7 +985,11 @@ Module Module1
         ' With fIcon False, CreateIconIndirect builds a cursor and uses the hotspot fields; for an
         ' icon they are ignored and the centre is used.
         tmp.fIcon = False
+        Dim iconPtr As IntPtr = ptr
         ptr = CreateIconIndirect(tmp)
+        DestroyIcon(iconPtr)
+        DeleteObject(tmp.hbmMask)
+        DeleteObject(tmp.hbmColor)
         Return New Cursor(ptr)
     End Function
 
