@@ -80,12 +80,19 @@ Public Class MyButton
             sf.Alignment = StringAlignment.Center
             sf.LineAlignment = StringAlignment.Center
 
+            Dim parentBrush As New SolidBrush(Parent.BackColor)
+            Dim borderBrush As New SolidBrush(borderColor)
+            Dim foreBrush As New SolidBrush(ForeColor)
+            Dim borderPen As New Pen(borderColor)
+
             ' Draw background
             If Not highlighted_ Then
                 ' Needs a Parent. Its colour fills outside the border.
-                e.Graphics.FillRectangle(New SolidBrush(Parent.BackColor), r1)
+                e.Graphics.FillRectangle(parentBrush, r1)
             Else
-                e.Graphics.FillRectangle(New SolidBrush(darkenColor(Parent.BackColor)), r1)
+                Using darkBrush As New SolidBrush(darkenColor(Parent.BackColor))
+                    e.Graphics.FillRectangle(darkBrush, r1)
+                End Using
             End If
 
             ' Draw inner rectangles
@@ -102,41 +109,52 @@ Public Class MyButton
             ' halves cover rows 2-11 and 12-21.
             r3 = New Rectangle(pr.X, pr.Y, pr.Width, pr.Height / 2)
             e.Graphics.FillRectangle(brush, r3)
+            brush.Dispose()
 
             r3 = New Rectangle(pr.X, pr.Y + pr.Height / 2, pr.Width, pr.Height / 2)
 
             If Not highlighted_ Then
-                e.Graphics.FillRectangle(New SolidBrush(BackColor), r3)
+                Using halfBrush As New SolidBrush(BackColor)
+                    e.Graphics.FillRectangle(halfBrush, r3)
+                End Using
             Else
-                e.Graphics.FillRectangle(New SolidBrush(darkenColor(BackColor)), r3)
+                Using halfBrush As New SolidBrush(darkenColor(BackColor))
+                    e.Graphics.FillRectangle(halfBrush, r3)
+                End Using
             End If
 
-            e.Graphics.DrawRectangle(New Pen(borderColor), r)
+            e.Graphics.DrawRectangle(borderPen, r)
 
             ' Remove edges
-            e.Graphics.FillRectangle(New SolidBrush(Parent.BackColor), r.X, r.Y, 1, 1)
-            e.Graphics.FillRectangle(New SolidBrush(borderColor), r.X + 1, r.Y + 1, 1, 1)
+            e.Graphics.FillRectangle(parentBrush, r.X, r.Y, 1, 1)
+            e.Graphics.FillRectangle(borderBrush, r.X + 1, r.Y + 1, 1, 1)
 
-            e.Graphics.FillRectangle(New SolidBrush(Parent.BackColor), r.Right, r.Y, 1, 1)
-            e.Graphics.FillRectangle(New SolidBrush(borderColor), r.Right - 1, r.Y + 1, 1, 1)
+            e.Graphics.FillRectangle(parentBrush, r.Right, r.Y, 1, 1)
+            e.Graphics.FillRectangle(borderBrush, r.Right - 1, r.Y + 1, 1, 1)
 
-            e.Graphics.FillRectangle(New SolidBrush(Parent.BackColor), r.Right, r.Bottom, 1, 1)
-            e.Graphics.FillRectangle(New SolidBrush(borderColor), r.Right - 1, r.Bottom - 1, 1, 1)
+            e.Graphics.FillRectangle(parentBrush, r.Right, r.Bottom, 1, 1)
+            e.Graphics.FillRectangle(borderBrush, r.Right - 1, r.Bottom - 1, 1, 1)
 
-            e.Graphics.FillRectangle(New SolidBrush(Parent.BackColor), r.X, r.Bottom, 1, 1)
-            e.Graphics.FillRectangle(New SolidBrush(borderColor), r.X + 1, r.Bottom - 1, 1, 1)
+            e.Graphics.FillRectangle(parentBrush, r.X, r.Bottom, 1, 1)
+            e.Graphics.FillRectangle(borderBrush, r.X + 1, r.Bottom - 1, 1, 1)
 
             ' Draw either one or two lines 
             If text_array.Length = 1 Then
-                e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), r1, sf)
+                e.Graphics.DrawString(Text, Font, foreBrush, r1, sf)
             Else
                 ' A line feed splits the text. Only the first two lines are drawn in two halves
                 ' under a 2-pixel margin.
                 Dim r2 As New Rectangle(r1.X, r1.Y + 2, r1.Width, (r1.Height - 4) / 2)
                 Dim r4 As New Rectangle(r1.X, r2.Bottom, r1.Width, (r1.Height - 4) / 2)
-                e.Graphics.DrawString(text_array(0), Font, New SolidBrush(ForeColor), r2, sf)
-                e.Graphics.DrawString(text_array(1), Font, New SolidBrush(ForeColor), r4, sf)
+                e.Graphics.DrawString(text_array(0), Font, foreBrush, r2, sf)
+                e.Graphics.DrawString(text_array(1), Font, foreBrush, r4, sf)
             End If
+
+            sf.Dispose()
+            parentBrush.Dispose()
+            borderBrush.Dispose()
+            foreBrush.Dispose()
+            borderPen.Dispose()
 
         End If
 
