@@ -165,6 +165,7 @@ Public Class MyListBox : Inherits ListBox
                     backBrush = New SolidBrush(Color.FromArgb(51, 153, 255))
                 End If
                 e.Graphics.FillRectangle(backBrush, itemRect)
+                If Not selectedIndexes.Contains(i.ToString) Then backBrush.Dispose()
                 textBrush = Brushes.White
             Else
                 textBrush = Brushes.Black
@@ -189,6 +190,8 @@ Public Class MyListBox : Inherits ListBox
 
     Public Event contentChanged()
     Private WithEvents checkStartTimesTimer As Threading.Timer
+    Private ReadOnly checkStartTimesTimerSync As New Object
+    Private checkStartTimesTimerStopped As Boolean
     Private Shared checkStartTimesSync = New Object
     Private exAPI As exchAPI = New exchAPI
     Private Sub checkStartTimesTimerCallBack(ByVal state As Object)
@@ -202,10 +205,15 @@ Public Class MyListBox : Inherits ListBox
                 ' a leftover one.
                 exAPI.getStartTimesByMarketTokensReset.Reset()
 
+                Dim itemsSnapshot As Object()
+                SyncLock itemsList.SyncRoot
+                    itemsSnapshot = itemsList.ToArray()
+                End SyncLock
+
                 ' The lock object is Shared, so only one list box instance runs this block at a
                 ' time.
                 SyncLock checkStartTimesSync
-                    For Each checkMarket As AutoSelectMarketDetails In itemsList
+                    For Each checkMarket As AutoSelectMarketDetails In itemsSnapshot
                         If isTimeCheckRequired(checkMarket.bfEvent) Then
                             Dim newPath As New MarketPath("1." & checkMarket.bfEvent.eventId, "", "", "", False, False, False, 0, False)
                             ' Path keys carry a "1." prefix. Mid(market.id, 3) below strips those
@@ -279,15 +287,18 @@ Public Class MyListBox : Inherits ListBox
 
             End If
 
-            ' The timer fires once, so each run books the next run for the start of the next
-            ' minute. At 10:15:42 it waits 18 s. An exception before this point skips the
-            ' rebooking, and no further checks run.
-            Dim secsToWait As Integer = 60 - Now.Second
-            checkStartTimesTimer.Dispose()
-            checkStartTimesTimer = New Threading.Timer(AddressOf checkStartTimesTimerCallBack, Nothing, CInt(TimeSpan.FromSeconds(secsToWait).TotalMilliseconds), -1)
-
         Catch ex As Exception
 
+        Finally
+            ' The timer fires once, so each run books the next run for the start of the next
+            ' minute. At 10:15:42 it waits 18 s. No run is booked once the control is disposed.
+            SyncLock checkStartTimesTimerSync
+                If Not checkStartTimesTimerStopped Then
+                    Dim secsToWait As Integer = 60 - Now.Second
+                    checkStartTimesTimer.Dispose()
+                    checkStartTimesTimer = New Threading.Timer(AddressOf checkStartTimesTimerCallBack, Nothing, CInt(TimeSpan.FromSeconds(secsToWait).TotalMilliseconds), -1)
+                End If
+            End SyncLock
         End Try
     End Sub
     ''' <summary>
@@ -755,12 +766,12 @@ Public Class MyListBox : Inherits ListBox
                         isDefaultAction = False
                     End If
                     If isDefaultAction Then
-                        ' Only matching entries end up with "*". Every other entry in the whole
-                        ' setting, for any meeting, loses it.
+                        ' Only matching entries end up with "*". Other entries for the same
+                        ' meeting lose it.
                         If Mid(menuItems(i), 1, 1) <> "*" Then menuItems(i) = "*" & menuItems(i)
                         coupon = coupon & menuItems(i) & "#"
                     Else
-                        If Mid(menuItems(i), 1, 1) = "*" Then menuItems(i) = Mid(menuItems(i), 2)
+                        If Mid(menuItems(i), 1, 1) = "*" And Mid(bits2(0), 2).ToUpper = pnt.ToUpper Then menuItems(i) = Mid(menuItems(i), 2)
                         coupon = coupon & menuItems(i) & "#"
                     End If
                 End If
@@ -796,7 +807,7 @@ Public Class MyListBox : Inherits ListBox
                 Dim deleteMenuItem As Boolean
                 For i As Integer = 0 To menuItems.Length - 1
                     bits2 = Split(menuItems(i), "|")
-                    If bits2(0).ToUpper = pnt.ToUpper And bits2(1).ToUpper = Replace(dat.ToUpper, "&&", "&") Then
+                    If (bits2(0).ToUpper = pnt.ToUpper Or bits2(0).ToUpper = "*" & pnt.ToUpper) And bits2(1).ToUpper = Replace(dat.ToUpper, "&&", "&") Then
                         deleteMenuItem = True
                     Else
                         deleteMenuItem = False
@@ -970,7 +981,7 @@ Public Class MyListBox : Inherits ListBox
                                 Dim nde As eventTreeNode = Me.Items(rightClickIndex)
                                 Dim message As String = "Please enter time for " & nde.bfEvent.eventName
                                 Dim title As String = "Change event time"
-                                Dim e2 = InputBox(message, title, String.Format(nde.bfEvent.startTime.Hour, "00") & ":" & String.Format(nde.bfEvent.startTime.Minute, "00"))
+                                Dim e2 = InputBox(message, title, nde.bfEvent.startTime.Hour.ToString("00") & ":" & nde.bfEvent.startTime.Minute.ToString("00"))
                                 If e2 <> "" Then
                                     Dim bits() As String = Split(e2, ":")
                                     If bits.Length = 2 Then
@@ -1423,15 +1434,17 @@ Public Class MyListBox : Inherits ListBox
             ' itemsList mirrors Items, and quickPickIndex is each row's position. The timer
             ' callback reads itemsList rather than Items, so it must be rebuilt after every
             ' content or order change.
-            itemsList.Clear()
+            SyncLock itemsList.SyncRoot
+                itemsList.Clear()
 
-            For Each nde As eventTreeNode In Items
-                counter = counter + 1
-                itm = New AutoSelectMarketDetails
-                itm.bfEvent = nde.bfEvent
-                itm.quickPickIndex = counter
-                itemsList.Add(itm)
-            Next
+                For Each nde As eventTreeNode In Items
+                    counter = counter + 1
+                    itm = New AutoSelectMarketDetails
+                    itm.bfEvent = nde.bfEvent
+                    itm.quickPickIndex = counter
+                    itemsList.Add(itm)
+                Next
+            End SyncLock
 
 
         Catch ex As Exception
@@ -1460,7 +1473,10 @@ Public Class MyListBox : Inherits ListBox
     Protected Overrides Sub Dispose(disposing As Boolean)
         ' Disposes the current timer, including one the callback has rebooked, so pending
         ' start-time checks stop with the control.
-        checkStartTimesTimer.Dispose()
+        SyncLock checkStartTimesTimerSync
+            checkStartTimesTimerStopped = True
+            checkStartTimesTimer.Dispose()
+        End SyncLock
         MyBase.Dispose(disposing)
     End Sub
 
