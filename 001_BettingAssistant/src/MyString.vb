@@ -8,9 +8,9 @@ Public Class MyString
     ''' </summary>
     Public Function CompareTo(obj As Object) As Integer Implements IComparable.CompareTo
         Try
-            If Convert.ToDouble(getVal(obj.Value)) > _value Then
+            If Convert.ToDouble(getVal(obj.Value)) > Convert.ToDouble(getVal(_value)) Then
                 Return -1
-            ElseIf Convert.ToDouble(getVal(obj.Value)) < _value Then
+            ElseIf Convert.ToDouble(getVal(obj.Value)) < Convert.ToDouble(getVal(_value)) Then
                 Return 1
             Else
                 Return 0
