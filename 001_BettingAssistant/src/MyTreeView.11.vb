@@ -1,6 +1,7 @@
 Imports System.Drawing.Drawing2D
 Imports System.IO
 Imports System.Security.Cryptography.X509Certificates
+Imports System.Text.RegularExpressions
 Imports System.Web
 Imports EO.WebBrowser.DOM
 
@@ -57,11 +58,11 @@ Partial Public Class MyTreeView
             And InStr(textUcase, "TBP") = 0 And InStr(textUcase, "TOBEPLACED") = 0 And InStr(textUcase, "PLACES") = 0 _
             And InStr(textUcase, "EACHWAY") = 0 And InStr(textUcase, "SPECIALS") = 0 And _
             Not IsNothing(fullNode.bfEvent.startTime) Then
-                ' Substring match of those day numbers against the fourth path segment, so a race
+                ' Whole-number match of those day numbers against the fourth path segment, so a race
                 ' dated from yesterday to three days ahead passes.
-                If InStr(pathSplit(3), today) <> 0 _
-                Or (InStr(pathSplit(3), today) <> 0 Or InStr(pathSplit(3), tomorrow1) <> 0 Or InStr(pathSplit(3), yesterday) <> 0 _
-                Or InStr(pathSplit(3), twodays) <> 0 Or InStr(pathSplit(3), threedays) <> 0) Then
+                If hasDayNumber(pathSplit(3), today) _
+                Or (hasDayNumber(pathSplit(3), today) Or hasDayNumber(pathSplit(3), tomorrow1) Or hasDayNumber(pathSplit(3), yesterday) _
+                Or hasDayNumber(pathSplit(3), twodays) Or hasDayNumber(pathSplit(3), threedays)) Then
 
                     'add node if within User specified range.
                     Dim fok As Boolean = False
@@ -95,6 +96,10 @@ Partial Public Class MyTreeView
         ' Returns Nothing, not an empty array, when no node matches, so callers must test for
         ' Nothing.
         Return events
+    End Function
+
+    Private Function hasDayNumber(segment As String, dayNum As String) As Boolean
+        Return Regex.IsMatch(segment, "(?<!\d)0?" & dayNum & "(?!\d)")
     End Function
 
     ''' <summary>
@@ -175,9 +180,9 @@ Partial Public Class MyTreeView
             pathSplit = Split(fullNode.path, "\")
             If InStr(fullNode.path, "Horse Racing") <> 0 And InStr(fullNode.path, "\US Racing\") <> 0 _
             And fullNode.bfEvent.eventName = marketDesc And Not IsNothing(fullNode.bfEvent.startTime) Then
-                If InStr(pathSplit(3), today) <> 0 _
-                Or (InStr(pathSplit(3), today) <> 0 Or InStr(pathSplit(3), tomorrow1) <> 0 Or InStr(pathSplit(3), yesterday) <> 0 _
-                Or InStr(pathSplit(3), twodays) <> 0 Or InStr(pathSplit(3), threedays) <> 0) Then
+                If hasDayNumber(pathSplit(3), today) _
+                Or (hasDayNumber(pathSplit(3), today) Or hasDayNumber(pathSplit(3), tomorrow1) Or hasDayNumber(pathSplit(3), yesterday) _
+                Or hasDayNumber(pathSplit(3), twodays) Or hasDayNumber(pathSplit(3), threedays)) Then
 
                     'add node if within User specified range.
                     Dim fok As Boolean = False
@@ -256,9 +261,9 @@ Partial Public Class MyTreeView
             If InStr(fullNode.path, "Horse Racing") <> 0 And InStr(fullNode.path, "\USA\") <> 0 _
             And pathSplit.Length = 4 And InStr(fullNode.Text.ToUpper, placeDesc) <> 0 _
             And Not IsNothing(fullNode.bfEvent.startTime) Then
-                If InStr(pathSplit(3), today) <> 0 _
-                Or (InStr(pathSplit(3), today) <> 0 Or InStr(pathSplit(3), tomorrow1) <> 0 Or InStr(pathSplit(3), yesterday) <> 0 _
-                Or InStr(pathSplit(3), twodays) <> 0 Or InStr(pathSplit(3), threedays) <> 0) Then
+                If hasDayNumber(pathSplit(3), today) _
+                Or (hasDayNumber(pathSplit(3), today) Or hasDayNumber(pathSplit(3), tomorrow1) Or hasDayNumber(pathSplit(3), yesterday) _
+                Or hasDayNumber(pathSplit(3), twodays) Or hasDayNumber(pathSplit(3), threedays)) Then
 
                     'add node if within User specified range.
                     Dim fok As Boolean = False
