@@ -14,7 +14,7 @@ Partial Public Class MyTreeView : Inherits TreeView
 
         ' Each day number is formatted as two digits and then loses a leading zero. For example,
         ' the 5th gives "05" and then "5", while the 15th stays "15". These strings are then
-        ' searched for as substrings of the fourth path segment.
+        ' searched for as whole numbers, not next to other digits, in the fourth path segment.
         Dim tdy As String = Format(Now.Day, "00")
         If tdy.Length = 2 And Mid(tdy, 1, 1) = "0" Then tdy = Mid(tdy, 2)
 
@@ -42,9 +42,9 @@ Partial Public Class MyTreeView : Inherits TreeView
                Not IsNothing(node.bfEvent.startTime) Then
                 ' A node passes when its fourth path segment contains any of the day strings from
                 ' yesterday through three days ahead.
-                If (InStr(crumbs(3), tdy) <> 0) Or _
-                    (InStr(crumbs(3), tdy) <> 0 Or InStr(crumbs(3), tmrw) <> 0 Or InStr(crumbs(3), ytdy) <> 0 Or InStr(crumbs(3), day2) <> 0 _
-                    Or InStr(crumbs(3), day3) <> 0) Then
+                If (hasDayNumber(crumbs(3), tdy)) Or _
+                    (hasDayNumber(crumbs(3), tdy) Or hasDayNumber(crumbs(3), tmrw) Or hasDayNumber(crumbs(3), ytdy) Or hasDayNumber(crumbs(3), day2) _
+                    Or hasDayNumber(crumbs(3), day3)) Then
 
                     ' The 0 converts to False.
                     Dim incl As Boolean = 0
@@ -136,8 +136,8 @@ Partial Public Class MyTreeView : Inherits TreeView
             ' PLACED for it to be kept.
             If InStr(node.path, "Horse Racing") <> 0 And InStr(node.path, "\RSA\") <> 0 And crumbs.Length = 4 And InStr(node.Text.ToUpper(), "TO BE PLACED") <> 0 And _
                Not IsNothing(node.bfEvent.startTime) Then
-                If (InStr(crumbs(3), tdy) <> 0) Or _
-                    (InStr(crumbs(3), tdy) <> 0 Or InStr(crumbs(3), tmrw) <> 0 Or InStr(crumbs(3), ytdy) <> 0 Or InStr(crumbs(3), day2) <> 0 Or InStr(crumbs(3), day3) <> 0) Then
+                If hasDayNumber(crumbs(3), tdy) Or _
+                    (hasDayNumber(crumbs(3), tdy) Or hasDayNumber(crumbs(3), tmrw) Or hasDayNumber(crumbs(3), ytdy) Or hasDayNumber(crumbs(3), day2) Or hasDayNumber(crumbs(3), day3)) Then
 
                     Dim incl As Boolean = False
                     If options = "A" Then
@@ -211,8 +211,8 @@ Partial Public Class MyTreeView : Inherits TreeView
             crumbs = Split(node.path, "\")
             If InStr(node.path, "Horse Racing") <> 0 And InStr(node.path, "\NZL\") <> 0 And crumbs.Length = 4 And _
                Not IsNothing(node.bfEvent.startTime) Then
-                If (InStr(crumbs(3), tdy) <> 0) Or _
-                    (InStr(crumbs(3), tdy) <> 0 Or InStr(crumbs(3), tmrw) <> 0 Or InStr(crumbs(3), ytdy) <> 0 Or InStr(crumbs(3), day2) <> 0 Or InStr(crumbs(3), day3) <> 0) Then
+                If hasDayNumber(crumbs(3), tdy) Or _
+                    (hasDayNumber(crumbs(3), tdy) Or hasDayNumber(crumbs(3), tmrw) Or hasDayNumber(crumbs(3), ytdy) Or hasDayNumber(crumbs(3), day2) Or hasDayNumber(crumbs(3), day3)) Then
 
                     Dim incl As Boolean = False
                     If options = "A" Then
@@ -284,8 +284,8 @@ Partial Public Class MyTreeView : Inherits TreeView
             crumbs = Split(node.path, "\")
             If InStr(node.path, "Horse Racing") <> 0 And InStr(node.path, "\NZL\") <> 0 And crumbs.Length = 4 And _
                Not IsNothing(node.bfEvent.startTime) Then
-                If (InStr(crumbs(3), tdy) <> 0) Or _
-                    (InStr(crumbs(3), tdy) <> 0 Or InStr(crumbs(3), tmrw) <> 0 Or InStr(crumbs(3), ytdy) <> 0 Or InStr(crumbs(3), day2) <> 0 Or InStr(crumbs(3), day3) <> 0) Then
+                If hasDayNumber(crumbs(3), tdy) Or _
+                    (hasDayNumber(crumbs(3), tdy) Or hasDayNumber(crumbs(3), tmrw) Or hasDayNumber(crumbs(3), ytdy) Or hasDayNumber(crumbs(3), day2) Or hasDayNumber(crumbs(3), day3)) Then
 
                     Dim incl As Boolean = False
                     If options = "A" Then
