@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Text.RegularExpressions
 Imports Newtonsoft
 Imports Betting_Assistant.HorseRacing_BzApi
 Imports Betting_Assistant.HorseRacing_PuntingForm
@@ -75,10 +76,10 @@ Partial Public Class MyTreeView
             If (InStr(thisEventNode.path.ToUpper, "GREYHOUND RACING") <> 0) And (nodesplit.Length = 4) And (Not IsNothing(thisEventNode.bfEvent.startTime)) Then
 
 
-                ' Matching is a plain substring test on the fourth path segment, not a date parse.
-                ' Day 5 becomes "5", which InStr also finds inside "15" or "25". The first operand
+                ' Matching is a whole-number test on the fourth path segment, not a date parse.
+                ' Day 5 becomes "5", which must stand alone as a number, so "15" or "25" do not match. The first operand
                 ' repeats inside the brackets, so only the five day checks decide.
-                If InStr(nodesplit(3), todayDayIs) Or (InStr(nodesplit(3), todayDayIs) Or InStr(nodesplit(3), tomorrowDayIs) Or InStr(nodesplit(3), yesterdayDayIs) Or InStr(nodesplit(3), twoDaysHenceDayIs) Or InStr(nodesplit(3), threeDaysHenceDayIs)) Then
+                If segmentHasDayNumber(nodesplit(3), todayDayIs) Or (segmentHasDayNumber(nodesplit(3), todayDayIs) Or segmentHasDayNumber(nodesplit(3), tomorrowDayIs) Or segmentHasDayNumber(nodesplit(3), yesterdayDayIs) Or segmentHasDayNumber(nodesplit(3), twoDaysHenceDayIs) Or segmentHasDayNumber(nodesplit(3), threeDaysHenceDayIs)) Then
                     '-----------------------------------------------------------------
 
                     Dim foundDate As Boolean = False
@@ -139,9 +140,14 @@ Partial Public Class MyTreeView
 
     End Function
 
+    Private Function segmentHasDayNumber(segment As String, dayIs As String) As Boolean
+        If segment Is Nothing Then Return False
+        Return Regex.IsMatch(segment, "(?<!\d)0?" & Regex.Escape(dayIs) & "(?!\d)")
+    End Function
+
     ''' <summary>
     ''' Returns UK greyhound events whose event name equals the chosen market label and which start
-    ''' within today's window. Date options and exclusions then filter them. Returns Nothing when
+    ''' within today's window (from today on for "T"). Date options and exclusions then filter them. Returns Nothing when
     ''' none match.
     ''' </summary>
     Private Function getAllUKGreyhoundsWinBetdaq(options As String, placeMarket As Boolean, forecastMarket As Boolean) As eventTreeNode()
@@ -207,7 +213,7 @@ Partial Public Class MyTreeView
             'following code filters the path for the date - in case there is something like "greyhounds cures racing" as it will add we
             'also use is nothing filter to avoid null dates
 
-            If ((InStr(thisEventNode.path.ToUpper, "UK GREYHOUND RACING") <> 0) And ((InStr(thisEventNode.path.ToUpper, "DAILY CARDS") <> 0) Or (InStr(thisEventNode.path.ToUpper, "RPTV") <> 0) Or (True = True)) And (thisEventNode.bfEvent.eventName.ToUpper = marketType) And Not IsNothing(thisEventNode.bfEvent.startTime)) AndAlso ((thisEventNode.bfEvent.startTime >= todayDate) And (thisEventNode.bfEvent.startTime <= tomorrowDate)) Then
+            If ((InStr(thisEventNode.path.ToUpper, "UK GREYHOUND RACING") <> 0) And ((InStr(thisEventNode.path.ToUpper, "DAILY CARDS") <> 0) Or (InStr(thisEventNode.path.ToUpper, "RPTV") <> 0) Or (True = True)) And (thisEventNode.bfEvent.eventName.ToUpper = marketType) And Not IsNothing(thisEventNode.bfEvent.startTime)) AndAlso ((thisEventNode.bfEvent.startTime >= todayDate) And (options = "T" Or thisEventNode.bfEvent.startTime <= tomorrowDate)) Then
 
 
                 '-----------------------------------------------------------------
@@ -309,7 +315,7 @@ Partial Public Class MyTreeView
             'following code filters the path for the date - in case there is something like "greyhounds cures racing" as it will add we
             'also use is nothing filter to avoid null dates
 
-            If ((InStr(thisEventNode.path.ToUpper, "AUSTRALIAN GREYHOUND RACING") <> 0) And ((InStr(thisEventNode.path.ToUpper, "DAILY CARDS") <> 0) Or (InStr(thisEventNode.path.ToUpper, "RPTV") <> 0) Or (True = True)) And (thisEventNode.bfEvent.eventName.ToUpper = marketType) And Not IsNothing(thisEventNode.bfEvent.startTime)) AndAlso ((thisEventNode.bfEvent.startTime >= todayDate) And (thisEventNode.bfEvent.startTime <= tomorrowDate)) Then
+            If ((InStr(thisEventNode.path.ToUpper, "AUSTRALIAN GREYHOUND RACING") <> 0) And ((InStr(thisEventNode.path.ToUpper, "DAILY CARDS") <> 0) Or (InStr(thisEventNode.path.ToUpper, "RPTV") <> 0) Or (True = True)) And (thisEventNode.bfEvent.eventName.ToUpper = marketType) And Not IsNothing(thisEventNode.bfEvent.startTime)) AndAlso ((thisEventNode.bfEvent.startTime >= todayDate) And (options = "T" Or thisEventNode.bfEvent.startTime <= tomorrowDate)) Then
 
 
                 '-----------------------------------------------------------------
@@ -407,7 +413,7 @@ Partial Public Class MyTreeView
             'following code filters the path for the date - in case there is something like "greyhounds cures racing" as it will add we
             'also use is nothing filter to avoid null dates
 
-            If ((InStr(thisEventNode.path.ToUpper, "IRISH GREYHOUND RACING") <> 0) And ((InStr(thisEventNode.path.ToUpper, "DAILY CARDS") <> 0) Or (InStr(thisEventNode.path.ToUpper, "RPTV") <> 0) Or (True = True)) And (thisEventNode.bfEvent.eventName.ToUpper = marketType) And Not IsNothing(thisEventNode.bfEvent.startTime)) AndAlso ((thisEventNode.bfEvent.startTime >= todayDate) And (thisEventNode.bfEvent.startTime <= tomorrowDate)) Then
+            If ((InStr(thisEventNode.path.ToUpper, "IRISH GREYHOUND RACING") <> 0) And ((InStr(thisEventNode.path.ToUpper, "DAILY CARDS") <> 0) Or (InStr(thisEventNode.path.ToUpper, "RPTV") <> 0) Or (True = True)) And (thisEventNode.bfEvent.eventName.ToUpper = marketType) And Not IsNothing(thisEventNode.bfEvent.startTime)) AndAlso ((thisEventNode.bfEvent.startTime >= todayDate) And (options = "T" Or thisEventNode.bfEvent.startTime <= tomorrowDate)) Then
 
 
                 '-----------------------------------------------------------------
