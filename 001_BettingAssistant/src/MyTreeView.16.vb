@@ -1,5 +1,6 @@
 Imports System.Net.NetworkInformation
 Imports System.IO
+Imports System.Text.RegularExpressions
 Imports System.Web
 Imports System.Data.SqlClient
 Imports System.Threading.Timer
@@ -63,8 +64,8 @@ Partial Public Class MyTreeView
             nextNextNextDay = Mid(nextNextNextDay, 2)
         End If
 
-        ' A node passes the date test when its last path segment contains, as a substring, the
-        ' unpadded day number of yesterday, today or any of the next three days.
+        ' A node passes the date test when its last path segment contains, as a number not joined
+        ' to other digits, the day number of yesterday, today or any of the next three days.
         For Each nde As DictionaryEntry In allNodes
             valObj = nde.Value
             pathNodes = Split(valObj.path, "\")
@@ -73,7 +74,7 @@ Partial Public Class MyTreeView
             ' segments keeps pathNodes(3), the last segment, in range below.
             If (InStr(valObj.path.ToUpper, "GREYHOUND RACING") <> 0) And ((InStr(valObj.path.ToUpper, "TRP") <> 0) Or (InStr(valObj.path.ToUpper, "RPGTV") <> 0)) And pathNodes.Length = 4 And Not IsNothing(valObj.bfEvent.startTime) Then
                 'is a UK Greyhounds market
-                If (InStr(pathNodes(3), day) <> 0) Or ((InStr(pathNodes(3), day) <> 0) Or InStr(pathNodes(3), nextDay) <> 0 Or InStr(pathNodes(3), lastDay) <> 0 Or InStr(pathNodes(3), nextNextDay) <> 0 Or InStr(pathNodes(3), nextNextNextDay) <> 0) Then
+                If containsDayNumber(pathNodes(3), day) Or (containsDayNumber(pathNodes(3), day) Or containsDayNumber(pathNodes(3), nextDay) Or containsDayNumber(pathNodes(3), lastDay) Or containsDayNumber(pathNodes(3), nextNextDay) Or containsDayNumber(pathNodes(3), nextNextNextDay)) Then
                     Dim addThis As Boolean = False
                     If options = "A" Then addThis = True
                     ' Neither this test nor the "A" check ever sets addThis back to False. So with
@@ -156,7 +157,7 @@ Partial Public Class MyTreeView
             If (InStr(valObj.path.ToUpper, "GREYHOUND RACING") <> 0) And (InStr(valObj.path.ToUpper, "EVENING CARDS") <> 0) And pathNodes.Length = 4 And Not IsNothing(valObj.bfEvent.startTime) Then
                 'is a UK Greyhounds market
 
-                If (InStr(pathNodes(3), day) <> 0) Or ((InStr(pathNodes(3), day) <> 0) Or InStr(pathNodes(3), nextDay) <> 0 Or InStr(pathNodes(3), lastDay) <> 0 Or InStr(pathNodes(3), nextNextDay) <> 0 Or InStr(pathNodes(3), nextNextNextDay) <> 0) Then
+                If containsDayNumber(pathNodes(3), day) Or (containsDayNumber(pathNodes(3), day) Or containsDayNumber(pathNodes(3), nextDay) Or containsDayNumber(pathNodes(3), lastDay) Or containsDayNumber(pathNodes(3), nextNextDay) Or containsDayNumber(pathNodes(3), nextNextNextDay)) Then
                     Dim addThis As Boolean = False
                     If options = "A" Then addThis = True
                     ' As in getAllUKGreyhoundsWinBags, "A" and this setting can only turn addThis
@@ -231,7 +232,7 @@ Partial Public Class MyTreeView
             pathNodes = Split(valObj.path, "\")
             If (InStr(valObj.path.ToUpper, "GREYHOUND RACING") <> 0) And (InStr(valObj.path.ToUpper, "MORNING CARDS") <> 0) And pathNodes.Length = 4 And Not IsNothing(valObj.bfEvent.startTime) Then
                 'is a UK Greyhounds market
-                If (InStr(pathNodes(3), day) <> 0) Or ((InStr(pathNodes(3), day) <> 0) Or InStr(pathNodes(3), nextDay) <> 0 Or InStr(pathNodes(3), lastDay) <> 0 Or InStr(pathNodes(3), nextNextDay) <> 0 Or InStr(pathNodes(3), nextNextNextDay) <> 0) Then
+                If containsDayNumber(pathNodes(3), day) Or (containsDayNumber(pathNodes(3), day) Or containsDayNumber(pathNodes(3), nextDay) Or containsDayNumber(pathNodes(3), lastDay) Or containsDayNumber(pathNodes(3), nextNextDay) Or containsDayNumber(pathNodes(3), nextNextNextDay)) Then
                     Dim addThis As Boolean = False
                     If options = "A" Then addThis = True
                     ' As in getAllUKGreyhoundsWinBags, "A" and this setting can only turn addThis
@@ -304,7 +305,7 @@ Partial Public Class MyTreeView
             pathNodes = Split(valObj.path, "\")
             If (InStr(valObj.path.ToUpper, "GREYHOUND RACING") <> 0) And (InStr(valObj.path.ToUpper, "AFTERNOON CARDS") <> 0) And pathNodes.Length = 4 And Not IsNothing(valObj.bfEvent.startTime) Then
                 'is a UK Greyhounds market
-                If (InStr(pathNodes(3), day) <> 0) Or ((InStr(pathNodes(3), day) <> 0) Or InStr(pathNodes(3), nextDay) <> 0 Or InStr(pathNodes(3), lastDay) <> 0 Or InStr(pathNodes(3), nextNextDay) <> 0 Or InStr(pathNodes(3), nextNextNextDay) <> 0) Then
+                If containsDayNumber(pathNodes(3), day) Or (containsDayNumber(pathNodes(3), day) Or containsDayNumber(pathNodes(3), nextDay) Or containsDayNumber(pathNodes(3), lastDay) Or containsDayNumber(pathNodes(3), nextNextDay) Or containsDayNumber(pathNodes(3), nextNextNextDay)) Then
                     Dim addThis As Boolean = False
                     If options = "A" Then addThis = True
                     ' As in getAllUKGreyhoundsWinBags, "A" and this setting can only turn addThis
@@ -330,5 +331,8 @@ Partial Public Class MyTreeView
         Return apiObj.filterByMarketType(returnNode, Chr(34) & "WIN" & Chr(34), Chr(34) & "GB" & Chr(34))
     End Function
 
+    Private Function containsDayNumber(ByVal text As String, ByVal dayNum As String) As Boolean
+        Return Regex.IsMatch(text, "(?<!\d)0?" & Regex.Escape(dayNum) & "(?!\d)")
+    End Function
 
 End Class
