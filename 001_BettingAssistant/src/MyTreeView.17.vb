@@ -11,8 +11,8 @@ Partial Public Class MyTreeView
         Dim strTmp() As String
 
         Dim currentDay As String = Format(Now.Day, "00")
-        ' Drops the leading zero so day 5 becomes "5". InStr matches substrings, so "5" also
-        ' matches a segment holding "15" or "25".
+        ' Drops the leading zero so day 5 becomes "5". It is matched as a whole number, so "5"
+        ' does not match a segment holding "15" or "25".
         If currentDay.Length = 2 And Mid(currentDay, 1, 1) = "0" Then
             currentDay = Mid(currentDay, 2)
         End If
@@ -50,12 +50,12 @@ Partial Public Class MyTreeView
 
                 ' The last path segment must contain one of five day numbers, from yesterday to
                 ' three days ahead. DateAdd wraps months, so on the 31st choosenDay is "1".
-                If InStr(strTmp(pathBitNum), currentDay) <> 0 _
-                    Or (InStr(strTmp(pathBitNum), currentDay) <> 0 _
-                    Or InStr(strTmp(pathBitNum), choosenDay) <> 0 _
-                    Or InStr(strTmp(pathBitNum), previousDay) <> 0 _
-                    Or InStr(strTmp(pathBitNum), choosenDayPlus2) <> 0 _
-                    Or InStr(strTmp(pathBitNum), choosenDayPlus3) <> 0) Then
+                If hasDayNumber(strTmp(pathBitNum), currentDay) _
+                    Or (hasDayNumber(strTmp(pathBitNum), currentDay) _
+                    Or hasDayNumber(strTmp(pathBitNum), choosenDay) _
+                    Or hasDayNumber(strTmp(pathBitNum), previousDay) _
+                    Or hasDayNumber(strTmp(pathBitNum), choosenDayPlus2) _
+                    Or hasDayNumber(strTmp(pathBitNum), choosenDayPlus3)) Then
 
                     addIt = False
                     ' "A" forces inclusion even when quickPickOnlyToday is on and the event is not
@@ -152,12 +152,12 @@ Partial Public Class MyTreeView
                             And strTmp.Length = 4 _
                             And Not IsNothing(nde.bfEvent.startTime) _
                             Then
-                If (InStr(strTmp(3), currentDay) <> 0 _
-                    Or InStr(strTmp(3), currentDay) <> 0 _
-                    Or InStr(strTmp(3), choosenDay) <> 0 _
-                    Or InStr(strTmp(3), previousDay) <> 0 _
-                    Or InStr(strTmp(3), choosenDayPlus2) <> 0 _
-                    Or InStr(strTmp(3), choosenDayPlus3) <> 0) Then
+                If (hasDayNumber(strTmp(3), currentDay) _
+                    Or hasDayNumber(strTmp(3), currentDay) _
+                    Or hasDayNumber(strTmp(3), choosenDay) _
+                    Or hasDayNumber(strTmp(3), previousDay) _
+                    Or hasDayNumber(strTmp(3), choosenDayPlus2) _
+                    Or hasDayNumber(strTmp(3), choosenDayPlus3)) Then
 
                     Dim addIt As Boolean = False
                     If options = "A" Then
@@ -355,7 +355,7 @@ Partial Public Class MyTreeView
                     End If
                     ' The box runs to 30 px short of the control's right edge. The next lines trim
                     ' 2 px off the height so adjacent rows do not touch.
-                    rectangleF = New Drawing.Rectangle(e.Bounds.X, e.Bounds.Y, Me.Right - e.Bounds.Left - 30, e.Bounds.Height)
+                    rectangleF = New Drawing.Rectangle(e.Bounds.X, e.Bounds.Y, Me.ClientSize.Width - e.Bounds.Left - 30, e.Bounds.Height)
                     rectangleF.Height -= 2
                     If nde.bfEvent.inPlay And My.Settings.ShadedMarketTree Then
                         ' Shifts the box 15 px right to leave room for the in-play icon, which is
@@ -368,9 +368,13 @@ Partial Public Class MyTreeView
                     If rectangleF.Width < e.Graphics.MeasureString(name, Me.Font).Width + 10 Then rectangleF.Width = e.Graphics.MeasureString(name, Me.Font).Width + 10
                     If My.Settings.ShadedMarketTree Then
                         If Not selected Then
-                            e.Graphics.FillRectangle(New Drawing2D.LinearGradientBrush(rectangleF, Color.LightGray, Color.FromArgb(230, 230, 230), Drawing2D.LinearGradientMode.Vertical), rectangleF)
+                            Using gradientBrush As New Drawing2D.LinearGradientBrush(rectangleF, Color.LightGray, Color.FromArgb(230, 230, 230), Drawing2D.LinearGradientMode.Vertical)
+                                e.Graphics.FillRectangle(gradientBrush, rectangleF)
+                            End Using
                         Else
-                            e.Graphics.FillRectangle(New Drawing2D.LinearGradientBrush(rectangleF, Color.DarkGray, Color.FromArgb(100, 100, 100), Drawing2D.LinearGradientMode.Vertical), rectangleF)
+                            Using gradientBrush As New Drawing2D.LinearGradientBrush(rectangleF, Color.DarkGray, Color.FromArgb(100, 100, 100), Drawing2D.LinearGradientMode.Vertical)
+                                e.Graphics.FillRectangle(gradientBrush, rectangleF)
+                            End Using
                         End If
                         ' A name with ":" as its third character is treated as a time prefix, e.g.
                         ' "14:30 Romford"; its first five characters get a light blue box.
@@ -388,6 +392,8 @@ Partial Public Class MyTreeView
                     End If
 
                     If e.Node.IsVisible Then e.Graphics.DrawString(name, Me.Font, brush, rectangleF, stringFormat)
+                    brush.Dispose()
+                    stringFormat.Dispose()
 
                 End If
             End If
