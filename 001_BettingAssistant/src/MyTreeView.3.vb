@@ -345,7 +345,7 @@ Partial Public Class MyTreeView
                             i = InStr(s, e.bfEvent.eventName, " ")
                             num = Mid(e.bfEvent.eventName, s, (i - s))
                             If InStr(nde.bfEvent.eventName.ToUpper, num & " " & placeDesc) = 0 Then
-                                nde.bfEvent.eventName = Replace(nde.bfEvent.eventName.ToUpper, placeDesc, num & " " & nde.bfEvent.eventName)
+                                nde.bfEvent.eventName = Replace(nde.bfEvent.eventName, placeDesc, num & " " & placeDesc, 1, -1, CompareMethod.Text)
                             End If
                         End If
 
