@@ -527,6 +527,8 @@ Partial Public Class MyTreeView
 
         iCount = -1
 
+        If IsNothing(inNdes) Then Return outNdes
+
         For Each nde In inNdes
 
             htNde = getHalfTimeMarket(nde)
