@@ -188,7 +188,7 @@ Partial Public Class MyTreeView
 
 
         Catch ex As Exception
-
+            logDiagnostic(Nothing, ex.ToString(), Nothing)
         End Try
 
         Return allNodes
@@ -254,6 +254,7 @@ Partial Public Class MyTreeView
 #Region "get all events"
 
     Private Function getAllUnsettledBetfair(tb As betfairTabPage) As eventTreeNode()
+        Dim rf As RefreshBets = Nothing
         Try
 
             Dim en2 As eventTreeNode
@@ -262,7 +263,7 @@ Partial Public Class MyTreeView
 
             Dim tmrw As Date = DateAdd(DateInterval.Day, 1, Now)
 
-            Dim rf = New RefreshBets(Me)
+            rf = New RefreshBets(Me)
             rf.currentMarketId = 0
 
             Dim b As MUBet
@@ -300,6 +301,7 @@ Partial Public Class MyTreeView
             rf.dispose()
             Return nodes
         Catch ex As Exception
+            If Not IsNothing(rf) Then rf.dispose()
             Return Nothing
         End Try
     End Function
@@ -357,7 +359,7 @@ Partial Public Class MyTreeView
         Dim ok As Boolean = True
         If Not IsNothing(My.Settings.quickPickExcludeText) Then
             For Each excl As String In My.Settings.quickPickExcludeText
-                If InStr(s.ToUpper, excl.ToUpper) <> 0 Then
+                If excl <> "" AndAlso InStr(s.ToUpper, excl.ToUpper) <> 0 Then
                     ok = False
                 End If
             Next
@@ -404,7 +406,7 @@ Partial Public Class MyTreeView
                Not IsNothing(en2.bfEvent.startTime) Then
                 ' The fourth path segment must contain one of the day numbers from yesterday to
                 ' three days ahead, and must not contain this year or next year.
-                If (InStr(p(3), tdy) <> 0 Or InStr(p(3), nxt) <> 0 Or InStr(p(3), yesty) <> 0 Or InStr(p(3), afternext) <> 0 Or InStr(p(3), afterafternext) <> 0) And _
+                If (hasDayNumber(p(3), tdy) Or hasDayNumber(p(3), nxt) Or hasDayNumber(p(3), yesty) Or hasDayNumber(p(3), afternext) Or hasDayNumber(p(3), afterafternext)) And _
                        InStr(p(3), year) = 0 And _
                        InStr(p(3), nextyear) = 0 Then
                     Dim match As Boolean = False
