@@ -1,7 +1,7 @@
 Partial Public Class MyTreeView : Inherits TreeView
 
     ''' <summary>
-    ''' Returns today's United Arab Emirates win or place market nodes from allNodes, in allNodes
+    ''' Returns today's (tomorrow's and later for "T") United Arab Emirates win or place market nodes from allNodes, in allNodes
     ''' order, after the options, setting and exclusion filters. Returns Nothing when none match.
     ''' </summary>
     Private Function getAllUAEHorseRacingWinBetdaq(ByVal options As String, ByVal placeMarket As Boolean) As eventTreeNode()
@@ -66,8 +66,8 @@ Partial Public Class MyTreeView : Inherits TreeView
             And InStr(nd.path, "\United Arab Emirates Racing\") <> 0 _
             And Mid(nd.bfEvent.eventName, 1, adjWinMarketName.Length) = adjWinMarketName And Not IsNothing(nd.bfEvent.startTime) Then
                 ' Both ends are inclusive, so the window runs from 00:00 today up to and including
-                ' 00:00 tomorrow. An event starting exactly at midnight tonight still passes.
-                If nd.bfEvent.startTime >= startRunDt And nd.bfEvent.startTime <= endRunDt Then
+                ' 00:00 tomorrow, with no upper end for "T". An event starting exactly at midnight tonight still passes.
+                If nd.bfEvent.startTime >= startRunDt And (options = "T" Or nd.bfEvent.startTime <= endRunDt) Then
 
                     matchFound = False
 
@@ -171,7 +171,7 @@ Partial Public Class MyTreeView : Inherits TreeView
             If InStr(nd.path, "Horse Racing") <> 0 _
             And InStr(nd.path, "\New Zealand Racing\") <> 0 _
             And Mid(nd.bfEvent.eventName, 1, adjWinMarketName.Length) = adjWinMarketName And Not IsNothing(nd.bfEvent.startTime) Then
-                If nd.bfEvent.startTime >= startRunDt And nd.bfEvent.startTime <= endRunDt Then
+                If nd.bfEvent.startTime >= startRunDt And (options = "T" Or nd.bfEvent.startTime <= endRunDt) Then
 
                     matchFound = False
 
@@ -267,7 +267,7 @@ Partial Public Class MyTreeView : Inherits TreeView
             If InStr(nd.path, "Horse Racing") <> 0 _
             And InStr(nd.path, "\South African Racing\") <> 0 _
             And nd.bfEvent.eventName = adjWinMarketName And Not IsNothing(nd.bfEvent.startTime) Then
-                If nd.bfEvent.startTime >= startRunDt And nd.bfEvent.startTime <= endRunDt Then
+                If nd.bfEvent.startTime >= startRunDt And (options = "T" Or nd.bfEvent.startTime <= endRunDt) Then
 
                     matchFound = False
 
@@ -372,13 +372,13 @@ Partial Public Class MyTreeView : Inherits TreeView
             And pathSP.Length = 4 _
             And InStr(nd.Text.ToUpper, "TO BE PLACED") <> 0 _
             And Not IsNothing(nd.bfEvent.startTime) Then
-                ' InStr looks for the day number anywhere in the fourth path segment.
-                If InStr(pathSP(3), today) <> 0 _
-                Or (InStr(pathSP(3), today) <> 0 _
-                    Or InStr(pathSP(3), tomorrowDay) <> 0 _
-                    Or InStr(pathSP(3), yesterday) <> 0 _
-                    Or InStr(pathSP(3), secondDay) <> 0 _
-                    Or InStr(pathSP(3), thirdDay) <> 0) Then
+                ' The day number must stand alone as a number in the fourth path segment.
+                If hasDayNumber(pathSP(3), today) _
+                Or (hasDayNumber(pathSP(3), today) _
+                    Or hasDayNumber(pathSP(3), tomorrowDay) _
+                    Or hasDayNumber(pathSP(3), yesterday) _
+                    Or hasDayNumber(pathSP(3), secondDay) _
+                    Or hasDayNumber(pathSP(3), thirdDay)) Then
 
 
                     matchFound = False
