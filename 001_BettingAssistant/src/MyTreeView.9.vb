@@ -40,7 +40,7 @@ Partial Public Class MyTreeView
                 If Not IsNothing(oneTN.bfEvent.startTime) Then
                     ' The day number only has to appear somewhere in the segment. It is not parsed
                     ' as a date.
-                    If InStr(sPath(3), sToday) <> 0 Or (InStr(sPath(3), sToday) <> 0 Or InStr(sPath(3), sTomorrow) <> 0 Or InStr(sPath(3), sYesterday) <> 0 Or InStr(sPath(3), sDayAfter1) <> 0 Or InStr(sPath(3), sDayAfter2) <> 0) Then
+                    If hasDayNumber(sPath(3), sToday) Or (hasDayNumber(sPath(3), sToday) Or hasDayNumber(sPath(3), sTomorrow) Or hasDayNumber(sPath(3), sYesterday) Or hasDayNumber(sPath(3), sDayAfter1) Or hasDayNumber(sPath(3), sDayAfter2)) Then
                         Dim bAddThisOne As Boolean = False
                         If options = "A" Then
                             bAddThisOne = True
@@ -129,7 +129,7 @@ Partial Public Class MyTreeView
             If InStr(oneTN.path, "Horse Racing") <> 0 And InStr(oneTN.path, "\IRE\") <> 0 And sPath.Length = 4 And InStr(oneTN.Text.ToUpper, "TO BE PLACED") <> 0 Then
 
                 If Not IsNothing(oneTN.bfEvent.startTime) Then
-                    If InStr(sPath(3), sToday) <> 0 Or (InStr(sPath(3), sToday) <> 0 Or InStr(sPath(3), sTomorrow) <> 0 Or InStr(sPath(3), sYesterday) <> 0 Or InStr(sPath(3), sDayAfter1) <> 0 Or InStr(sPath(3), sDayAfter2) <> 0) Then
+                    If hasDayNumber(sPath(3), sToday) Or (hasDayNumber(sPath(3), sToday) Or hasDayNumber(sPath(3), sTomorrow) Or hasDayNumber(sPath(3), sYesterday) Or hasDayNumber(sPath(3), sDayAfter1) Or hasDayNumber(sPath(3), sDayAfter2)) Then
                         Dim bAddThisOne As Boolean = False
                         If options = "A" Then
                             bAddThisOne = True
@@ -200,7 +200,7 @@ Partial Public Class MyTreeView
                     ' An empty exclude string turns exclusion off.
                     If keysExcl(0) <> "" Then
                         For i = 0 To keysExcl.Length - 1
-                            If InStr(sPath.ToUpper, Trim(keysExcl(i)).ToUpper) <> 0 Then bAddThisOne = False
+                            If Trim(keysExcl(i)) <> "" AndAlso InStr(sPath.ToUpper, Trim(keysExcl(i)).ToUpper) <> 0 Then bAddThisOne = False
                         Next
                     End If
                     If IsNothing(oneTN.bfEvent.startTime) = True Then
@@ -285,7 +285,7 @@ Partial Public Class MyTreeView
 
             If InStr(oneTN.path, "Horse Racing") <> 0 And InStr(oneTN.path, "\AUS\") <> 0 And sPath.Length = 4 And InStr(oneTN.Text.ToUpper, "TROT") = 0 And InStr(oneTN.Text.ToUpper, "PACE") = 0 Then
                 If Not IsNothing(oneTN.bfEvent.startTime) Then
-                    If InStr(sPath(3), sToday) <> 0 Or (InStr(sPath(3), sToday) <> 0 Or InStr(sPath(3), sTomorrow) <> 0 Or InStr(sPath(3), sYesterday) <> 0 Or InStr(sPath(3), sDayAfter1) <> 0 Or InStr(sPath(3), sDayAfter2) <> 0) Then
+                    If hasDayNumber(sPath(3), sToday) Or (hasDayNumber(sPath(3), sToday) Or hasDayNumber(sPath(3), sTomorrow) Or hasDayNumber(sPath(3), sYesterday) Or hasDayNumber(sPath(3), sDayAfter1) Or hasDayNumber(sPath(3), sDayAfter2)) Then
                         Dim bAddThisOne As Boolean = False
                         If options = "A" Then
                             bAddThisOne = True
