@@ -171,7 +171,7 @@ Public Class MySplitContainer
             resizeWidth()
             ' This uses the same formula as resizeWidth, so the saved width matches the laid-out
             ' ladders.
-            My.Settings.ladderInterfaceLadderWidth = (splitterDistance - 5) / (panel1.Controls.Count)
+            If panel1.Controls.Count > 0 Then My.Settings.ladderInterfaceLadderWidth = (splitterDistance - 5) / (panel1.Controls.Count)
         End If
     End Sub
 
