@@ -179,6 +179,7 @@ Public Class NewBet
     Public Sub setOdds(ByVal odds As Decimal)
         ' While the user has an unsubmitted odds edit, incoming values do not overwrite it. The
         ' edit ends only when the exchange reports the same odds.
+        currentOdds = odds
         If editingOdds = False Then
             If Not OddsSelect.Value = odds Then
                 OddsSelect.Value = odds
@@ -189,13 +190,14 @@ Public Class NewBet
                 OddsSelect.ForeColor = Color.Black
             End If
         End If
-        ' Stored after the control is updated. The first call runs with initialOdds still True, so
-        ' it is not flagged as a user edit.
-        currentOdds = odds
+        ' Odds are stored before the control is updated. The first call runs with initialOdds still
+        ' True, so it is not flagged as a user edit.
         initialOdds = False
     End Sub
 
     Public Sub setStake(ByVal stake As String)
+        ' Kept as a number, so later text changes are compared by value rather than by exact text.
+        currentStake = getVal(stake)
         If editingStake = False Then
             If Not StakeSelect.Text = stake Then
                 StakeSelect.Text = stake
@@ -206,8 +208,6 @@ Public Class NewBet
                 StakeSelect.ForeColor = Color.Black
             End If
         End If
-        ' Kept as a number, so later text changes are compared by value rather than by exact text.
-        currentStake = getVal(stake)
         initialStake = False
     End Sub
 
@@ -867,7 +867,7 @@ Public Class NewBet
                 ' The user is prompted only when the manager has no stored amount for the chosen
                 ' option. Otherwise max stays 0 and the stored amount is used.
                 If betsManagerPanel.maxLiab = 0 And Liability.Checked Then max = getMaxLiabFromUser()
-                If betsManagerPanel.maxLiab = 0 And Payout.Checked Then max = getMaxPayoutFromUser()
+                If betsManagerPanel.maxPayout = 0 And Payout.Checked Then max = getMaxPayoutFromUser()
 
                 ' The flag is set before the recalculation, so unchecking runs no calculation at
                 ' all.
