@@ -312,7 +312,7 @@ Partial Class Performance
         '
         'UKPricesTimeout
         '
-        Me.UKPricesTimeout.Location = New System.Drawing.Point(-23, 48)
+        Me.UKPricesTimeout.Location = New System.Drawing.Point(8, 48)
         Me.UKPricesTimeout.Maximum = 20000
         Me.UKPricesTimeout.Minimum = 200
         Me.UKPricesTimeout.Name = "UKPricesTimeout"
