@@ -17,6 +17,10 @@ Public Class Performance
         refreshTimer.Stop()
         Me.Close()
     End Sub
+
+    Private Sub Performance_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        refreshTimer.Stop()
+    End Sub
     ''' <summary>
     ''' Raises each timeout to its minimum. Setting the trackbar Value fires its ValueChanged, which
     ''' saves the setting again and refreshes the label.
