@@ -25,7 +25,7 @@ Public Class PlaceBetForm
             ' stake mode (sMode 0) the stake text is left as the user typed it.
             If oddsChanged = True And betType = "L" Then
                 If sMode = 1 Then
-                    If odds <> 0 Then
+                    If odds <> 0 And odds <> 1 Then
                         ' Liability mode: stake = liability / (odds - 1), rounded to 2 places. For
                         ' example, a liability of 50 at odds 3.5 gives a stake of 20.
                         stakeInput.Text = Math.Round(requiredLiab / (odds - 1), 2)
