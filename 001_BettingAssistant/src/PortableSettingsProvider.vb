@@ -79,10 +79,11 @@ Public Class PortableSettingsProvider
         Catch ex As Exception
             logDiagnostic(Nothing, ex.ToString, Nothing)
         End Try
-        ' Save errors are swallowed. The in-memory document keeps the new values either way.
+        ' Save errors are logged. The in-memory document keeps the new values either way.
         Try
             SettingsXML.Save(GetAppSettingsPath() & "\" & GetAppSettingsFilename())
         Catch ex As Exception
+            logDiagnostic(Nothing, ex.ToString, Nothing)
         End Try
 
     End Sub
