@@ -137,6 +137,7 @@ Public Class PortfolioSummary
             If marketInfo.ContainsKey(marketId.ToString) = False Then
                 'Only request the market data if we don't have it
                 marketFromServer = apiObj.getMarket(marketId, "en", ausWallet, 5000)
+                If IsNothing(marketFromServer) OrElse IsNothing(marketFromServer.market) Then Exit Sub
                 SyncLock marketInfoSync
                     ' Remove then Add acts as a replace. Remove is a no-op on a missing key, while
                     ' Add would throw if another thread had added it in between.
@@ -610,11 +611,17 @@ Public Class PortfolioSummary
             setLabelCurrency(LockedInPLFixedText, 0)
             setLabelCurrency(FloatingPLText, 0)
             setLabelCurrency(PortfolioValueText, 0)
-            marketPLMatched.Clear()
-            marketPLAll.Clear()
-            marketInfo.Clear()
-            backPrices.Clear()
-            layPrices.Clear()
+            SyncLock marketPLSync
+                marketPLMatched.Clear()
+                marketPLAll.Clear()
+            End SyncLock
+            SyncLock marketInfoSync
+                marketInfo.Clear()
+            End SyncLock
+            SyncLock pricesSync
+                backPrices.Clear()
+                layPrices.Clear()
+            End SyncLock
             marketSelections.Clear()
 
             refreshBetsObj.currentBets = Nothing
