@@ -6,7 +6,7 @@ Partial Public Class Preferences
 
     ''' <summary>
     ''' Copies every control on the dialog into the settings, saves them, then raises
-    ''' preferencesChanged. Any exception ends the copy at that point and is swallowed, so later
+    ''' preferencesChanged. Any exception ends the copy at that point and is shown to the user, so later
     ''' settings keep their old values, the save call is skipped and listeners are never notified.
     ''' Settings already assigned stay changed in memory.
     ''' </summary>
@@ -304,7 +304,7 @@ Partial Public Class Preferences
             ' Reached only when every step above completed without an exception.
             RaiseEvent preferencesChanged()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
         End Try
     End Sub
 
