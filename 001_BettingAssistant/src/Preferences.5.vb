@@ -20,8 +20,8 @@ Partial Public Class Preferences
     Private Sub Preferences_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
             Handles MyBase.Load
 
-        ' Any exception ends loading at the failing line without notice, because the Catch is
-        ' empty. Controls after that line keep their designer values, and later settings,
+        ' Any exception ends loading at the failing line, and the Catch shows a message saying
+        ' so. Controls after that line keep their designer values, and later settings,
         ' including defaults written back into My.Settings, are not applied.
         Try
 
@@ -598,7 +598,7 @@ Partial Public Class Preferences
 
 
         Catch ex As Exception
-
+            MsgBox("Some preferences could not be loaded and are showing default values:" & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, Me.Text)
         End Try
 
     End Sub
