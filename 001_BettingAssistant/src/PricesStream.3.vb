@@ -304,10 +304,10 @@ Partial Public Class PricesStream
                                     Else
                                         marketId = "0"
                                     End If
-                                    ' A runner change must name a runner from the image. An
-                                    ' unknown key gives Nothing, and the first field it carries
-                                    ' raises, ending this message in the Catch.
+                                    ' A runner change should name a runner from the image. An
+                                    ' unknown key gives Nothing, and that change is skipped.
                                     cachedRunner = mcm2("runners")(rc("id").ToString & "_" & marketId)
+                                    If IsNothing(cachedRunner) Then Continue For
                                     ' Scalar fields are overwritten only when present.
                                     If rc.Contains("ltp") Then
                                         cachedRunner("ltp") = rc("ltp")
