@@ -106,10 +106,10 @@ Partial Public Class PricesStream
                                 End If
 
 
-                                ' Every runner in "rc" must already be in the market definition.
-                                ' Otherwise r is Nothing, the next access throws, and the rest of
-                                ' the message is dropped.
+                                ' A runner in "rc" that is not in the market definition gives
+                                ' Nothing, and that change is skipped.
                                 Dim r As Hashtable = mc("runners")(rd("id") & "_" & rawSize)
+                                If IsNothing(r) Then Continue For
 
                                 If rd.Contains("ltp") Then
                                     r("ltp") = rd("ltp")
@@ -288,6 +288,7 @@ Partial Public Class PricesStream
 
 
                                     Dim r As Hashtable = mcOrig("runners")(rd("id").ToString & "_" & rawSize)
+                                    If IsNothing(r) Then Continue For
 
                                     If rd.Contains("ltp") Then
                                         r("ltp") = rd("ltp")
@@ -333,7 +334,7 @@ Partial Public Class PricesStream
                                                             If r(attr).containsKey(myInd2.ToString) Then
                                                                 myPrice = r(attr)(myInd2.ToString)
 
-                                                                If myPrice(1) = a(0) And getVal(myPrice(3)) > 0 Then
+                                                                If myPrice(1) = a(0) AndAlso myPrice.Count > 4 AndAlso getVal(myPrice(3)) > 0 Then
                                                                     Dim matchStake As Decimal = getVal(myPrice(4))
                                                                     'adjust this back/lay matched stake
                                                                     matchStake -= vReducedStake
