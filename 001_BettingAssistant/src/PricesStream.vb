@@ -125,7 +125,8 @@ Partial Public Class PricesStream
     End Sub
 
     ''' <summary>
-    ''' Returns only after the authentication message is written and a reader thread is started.
+    ''' Returns after the authentication message is written and a reader thread is started, or at
+    ''' once when streaming is off, the app key is invalid or there is no session token.
     ''' Failures are retried after a pause.
     ''' </summary>
     Private Sub connect()
@@ -144,7 +145,7 @@ Partial Public Class PricesStream
                         logDiagnostic(Nothing, "Stream connections available are " & streamConnectionsAvailable & ". Waiting 5 minutes before connecting prices stream.", Nothing)
                         Threading.Thread.Sleep(300000)
                     End If
-                    getCurrencies()
+                    If getCurrencyTimer Is Nothing Then getCurrencies()
                     clientSocket = New TcpClient
                     ' Reset before connecting so a later WaitOne blocks until this connection's
                     ' reader signals a drop.
@@ -175,13 +176,21 @@ Partial Public Class PricesStream
                     Dim byteBuf As Byte() = Encoding.ASCII.GetBytes(msg)
                     serverStream.Write(byteBuf, 0, byteBuf.Length)
                     serverStream.Flush()
+                    sb.Clear()
                     'create a thread to read the stream
                     Dim readThread As New Threading.Thread(AddressOf readStreamThread)
                     readThread.IsBackground = True
                     readThread.Start()
                     connectSucess = True
+                Else
+                    ' Nothing can connect now; release the waiter in subscribeAllMarketsThread.
+                    connecting.Set()
+                    Exit Do
                 End If
             Catch ex As Exception
+                If Not IsNothing(clientSocket) Then
+                    clientSocket.Close()
+                End If
                 attempts += 1
                 Dim retryTime As Integer
                 ' The first 59 failures retry after 5 s each (295 s in total), and later ones
@@ -214,7 +223,7 @@ Partial Public Class PricesStream
                 path = path & "\StreamLog_" & Format(Now, "yyyyMMdd") & ".txt"
 
                 'Create file if necessary then close it
-                File.Create(path).Close()
+                If Not File.Exists(path) Then File.Create(path).Close()
 
                 'Open the file for reading
                 streamDataWriter = My.Computer.FileSystem.OpenTextFileWriter(path, True)
@@ -305,6 +314,7 @@ Partial Public Class PricesStream
             Dim messages As New ArrayList
             Dim processSW As New Stopwatch
             Do
+                Try
                 dataInQueue.WaitOne()
                 'take everything that is queued
                 SyncLock streamQueueSync
@@ -324,12 +334,20 @@ Partial Public Class PricesStream
                     syncSW.Start()
                     processSW.Reset()
                     processSW.Start()
-                    SyncLock marketCacheSync
+                    ' The lock is waited for in short steps so that, if the connection drops
+                    ' meanwhile, the batch goes on without it as in the not-connected case.
+                    Dim lockTaken As Boolean = False
+                    Do Until lockTaken OrElse Not connected
+                        lockTaken = Threading.Monitor.TryEnter(marketCacheSync, 100)
+                    Loop
+                    Try
                         syncSW.Stop()
                         For Each message As String In messages
                             processJson(message)
                         Next
-                    End SyncLock
+                    Finally
+                        If lockTaken Then Threading.Monitor.Exit(marketCacheSync)
+                    End Try
                     processSW.Stop()
                 Else
                     For Each message As String In messages
@@ -349,9 +367,13 @@ Partial Public Class PricesStream
                         marketCache.ContainsKey(marketId)
                     End If
                 Next
+                Catch batchEx As Exception
+                    ' A batch that throws is logged and dropped, and the loop goes on.
+                    logDiagnostic(Nothing, batchEx.ToString, Nothing)
+                End Try
             Loop
         Catch ex As Exception
-            ' Any exception ends the loop and this thread; it is only logged.
+            ' It is only logged.
             logDiagnostic(Nothing, ex.ToString, Nothing)
         End Try
     End Sub
