@@ -21,6 +21,10 @@ Public Class ProfitAndLossForm
     Private marketTotals As New Hashtable
     Private totalPandL, totalCommission As Decimal
     ''' <summary>
+    ''' True from the start of a fetch until its callback has filled the grid.
+    ''' </summary>
+    Private busy As Boolean
+    ''' <summary>
     ''' Written by the worker thread; the callback reads it only after Invoke.
     ''' </summary>
     Private profitList As DictionaryEntry()
@@ -202,9 +206,9 @@ Public Class ProfitAndLossForm
                     ' Ids are deduplicated after the name sort. When the service and the built-in
                     ' list share an id, the name that sorts first is kept. The sort is stable, so
                     ' for equal names the service's entry wins.
-                    If Not eventNames.ContainsKey(et.id.ToString) Then
-                        ' Names must be unique too. A second id under an existing name makes Add
-                        ' throw, and the outer Catch ends the loop there.
+                    If Not eventNames.ContainsKey(et.id.ToString) AndAlso Not eventTypes.ContainsKey(et.name) Then
+                        ' Names must be unique too. A second id under an existing name is
+                        ' skipped, so the first entry for that name is kept.
                         eventTypes.Add(et.name, et.id)
                         eventNames.Add(et.id.ToString, et.name)
                         ComboBox1.Items.Add(et.name)
@@ -225,6 +229,7 @@ Public Class ProfitAndLossForm
 
     Private Sub updateProfitAndLoss()
         Try
+            If busy Then Exit Sub
             DataGridView1.Rows.Clear()
             PleaseWaitLabel.Visible = True
             ' The range is widened to whole days: from midnight of the first day to 23:59:59 of
@@ -242,6 +247,7 @@ Public Class ProfitAndLossForm
             ' IsBackground lets the app exit without waiting for the fetch.
             Dim acct As New Thread(AddressOf getAccountStatementAsync)
             acct.IsBackground = True
+            busy = True
             acct.Start()
         Catch ex As Exception
 
@@ -282,6 +288,9 @@ Public Class ProfitAndLossForm
                         Application.DoEvents()
                     End If
                 Next
+                For r As Integer = DataGridView1.Rows.Count - 1 To rowIndex + 1 Step -1
+                    If Not DataGridView1.Rows(r).IsNewRow Then DataGridView1.Rows.RemoveAt(r)
+                Next
                 ' A single & in label text marks a mnemonic, so && shows one ampersand.
                 TotalPandLLabel.Text = "Total P&&L: " & Module1.currencySymbol & FormatNumber(totalPandL, 2)
                 TotalCommissionLabel.Text = "Total Commission: " & Module1.currencySymbol & FormatNumber(totalCommission, 2)
@@ -306,6 +315,7 @@ Public Class ProfitAndLossForm
 
         End Try
         PleaseWaitLabel.Visible = False
+        busy = False
     End Sub
 
     ''' <summary>
@@ -366,6 +376,11 @@ Public Class ProfitAndLossForm
             args(0) = retVal
             MainForm.Invoke(caller, args)
         Catch ex As Exception
+            marketTotals.Clear()
+            Try
+                MainForm.Invoke(New updateProfitAndLossCallBackDeleg(AddressOf updateProfitAndLossCallBack), New Object() {Nothing})
+            Catch
+            End Try
         End Try
     End Sub
 
@@ -393,8 +408,9 @@ Public Class ProfitAndLossForm
             PrintLine(1, "Date,Sport,Market,Net P&L")
             For Each dgr As DataGridViewRow In DataGridView1.Rows
                 ' Sport and Net P&L are quoted because FormatNumber can put thousands separators,
-                ' e.g. "1,234.50", into the amount. Rows are written in the grid's current order.
-                PrintLine(1, dgr.Cells("DateCol").Value & ",""" & dgr.Cells("SportCol").Value & """," & dgr.Cells("MarketCol").Value & ",""" & dgr.Cells("ProfitCol").Value & """")
+                ' e.g. "1,234.50", into the amount; Market is quoted because names may hold commas.
+                ' Rows are written in the grid's current order.
+                PrintLine(1, dgr.Cells("DateCol").Value & ",""" & dgr.Cells("SportCol").Value & """,""" & Replace(CStr(dgr.Cells("MarketCol").Value), """", """""") & """,""" & dgr.Cells("ProfitCol").Value & """")
             Next
             FileClose(1)
             If AutoOpenCB.Checked Then
