@@ -81,7 +81,7 @@ Public Class RaldadorMessage
     Private Sub RaldadorMessage_Click(sender As Object, e As EventArgs) Handles Me.Click
         'show the content of the message here
         Try
-            Dim gmb As New RaldadorMessageBox
+            Using gmb As New RaldadorMessageBox
             flashTimer.Enabled = False
             flash = False
             Me.Visible = False
@@ -96,6 +96,7 @@ Public Class RaldadorMessage
                 My.Settings.lastRaldadorMessageId = id
                 Me.Visible = False
             End If
+            End Using
 
         Catch ex As Exception
 
@@ -105,13 +106,14 @@ Public Class RaldadorMessage
 
     Private Sub RaldadorMessage_DrawItem(sender As Object, e As DrawItemEventArgs) Handles Me.DrawItem
         Try
-            Dim sf As New StringFormat
+            Using sf As New StringFormat
             Dim rnd As New Random
             sf.LineAlignment = StringAlignment.Center
             If flash Then
                 e.Graphics.FillRectangle(Brushes.DarkBlue, e.Bounds)
             End If
             e.Graphics.DrawString(Me.Text, MainForm.Font, Brushes.Red, e.Bounds, sf)
+            End Using
 
         Catch ex As Exception
 
