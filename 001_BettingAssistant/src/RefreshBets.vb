@@ -408,11 +408,11 @@ Public Class RefreshBets
                 logDiagnostic(Me.tb, "request next bets refresh")
                 Dim started As Boolean
                 Do
+                    waitForRefresh.Reset()
                     started = requestRefresh(True)
                     If Not started Then logDiagnostic(Nothing, "waiting for getBets() thread to start")
                     If Not started Then Thread.Sleep(10)
                 Loop Until started
-                waitForRefresh.Reset()
                 waitForRefresh.WaitOne()
                 logDiagnostic(Me.tb, "next bets refresh complete")
 
@@ -1043,9 +1043,9 @@ Public Class RefreshBets
                     unMatchedBet.size -= matchedStake
                     If fakeBetsList.Contains(id.ToString & "M") Then
                         Dim matchedBet As MUBet = fakeBetsList(id.ToString & "M")
-                        ' The new price blends the odds by stake. Example: 4 matched with the
-                        ' unmatched price at 3.0, plus 6 new at 2.5, gives (8 + 9) / 10 + 1 = 2.7.
-                        Dim oldStake As Decimal = matchedBet.size * (unMatchedBet.price - 1)
+                        ' The new price blends the odds by stake. Example: 4 matched at 3.0, plus
+                        ' 6 new at 2.5, gives (8 + 9) / 10 + 1 = 2.7.
+                        Dim oldStake As Decimal = matchedBet.size * (matchedBet.price - 1)
                         Dim newStake As Decimal = matchedStake * (matchedOdds - 1)
                         matchedBet.size += matchedStake
                         matchedBet.price = Math.Round(((oldStake + newStake) / matchedBet.size) + 1, 2)
@@ -1356,7 +1356,7 @@ Public Class RefreshBets
                     Else
                         bt = (oddsForLayOrderLiability - 1) * oddsForLayOrderStake * -1
                         wn = oddsForLayOrderStake
-                        newWin = win - Math.Round(bt, 2)
+                        newWin = win + Math.Round(bt, 2)
                         newLoss = ls + Math.Round(oddsForLayOrderStake, 2)
                     End If
                     ' pal starts from every runner's gross single-winner result. Each runner's
@@ -1435,45 +1435,49 @@ Public Class RefreshBets
                 MainForm.Invoke(d1)
             End If
 
-            If cloneTabs.Count <> 0 Then
+            Dim cloneTabsSnapshot As ArrayList
+            SyncLock cloneTabsSync
+                cloneTabsSnapshot = DirectCast(cloneTabs.Clone(), ArrayList)
+            End SyncLock
+            If cloneTabsSnapshot.Count <> 0 Then
                 Dim i As Integer
                 Dim pendingClonesExist As Boolean = False
-                For i = 0 To cloneTabs.Count - 1
-                    Dim d2 As New betsUpdated(AddressOf DirectCast(cloneTabs(i), betfairTabPage).UpdateMyBets)
+                For i = 0 To cloneTabsSnapshot.Count - 1
+                    Dim d2 As New betsUpdated(AddressOf DirectCast(cloneTabsSnapshot(i), betfairTabPage).UpdateMyBets)
 
                     ' Done under the clone's refreshSync so its own getBets cannot run mid-copy.
                     ' The clone receives the same arrays, not copies.
-                    SyncLock DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.refreshSync
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.timedOut = timedOut
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.lastUpdateFailed = lastUpdateFailed
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.currentBets = currentBets
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.currentBets1 = currentBets1
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.currentBetsOld = currentBetsOld
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.currentBets1Old = currentBets1Old
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.marketProfitAndLoss = marketProfitAndLoss
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.marketProfitAndLoss1 = marketProfitAndLoss1
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.marketProfitAndLossBySelecId = marketProfitAndLossBySelecId
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.betsChanged = betsChanged
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.lastMarketId = lastMarketId
-                        DirectCast(cloneTabs(i), betfairTabPage).commissionRate = tb.commissionRate
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsStartTime = refreshStartTime
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsActive = True
+                    SyncLock DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.refreshSync
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.timedOut = timedOut
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.lastUpdateFailed = lastUpdateFailed
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.currentBets = currentBets
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.currentBets1 = currentBets1
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.currentBetsOld = currentBetsOld
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.currentBets1Old = currentBets1Old
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.marketProfitAndLoss = marketProfitAndLoss
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.marketProfitAndLoss1 = marketProfitAndLoss1
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.marketProfitAndLossBySelecId = marketProfitAndLossBySelecId
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.betsChanged = betsChanged
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.lastMarketId = lastMarketId
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).commissionRate = tb.commissionRate
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsStartTime = refreshStartTime
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsActive = True
 
                         ' Clones that no longer match are not redrawn and are dropped below. A
                         ' clone with auto refresh off stays registered.
-                        If (DirectCast(cloneTabs(i), betfairTabPage).isDisposed = False) And _
-                                (DirectCast(cloneTabs(i), betfairTabPage).currentMarketId = currentMarketId) And _
-                                (DirectCast(cloneTabs(i), betfairTabPage).currentRefreshRate = tb.currentRefreshRate) And _
-                                (DirectCast(cloneTabs(i), betfairTabPage).showPlaceMarketSelected = tb.showPlaceMarketSelected) And _
-                                DirectCast(cloneTabs(i), betfairTabPage).autoRefresh Then
+                        If (DirectCast(cloneTabsSnapshot(i), betfairTabPage).isDisposed = False) And _
+                                (DirectCast(cloneTabsSnapshot(i), betfairTabPage).currentMarketId = currentMarketId) And _
+                                (DirectCast(cloneTabsSnapshot(i), betfairTabPage).currentRefreshRate = tb.currentRefreshRate) And _
+                                (DirectCast(cloneTabsSnapshot(i), betfairTabPage).showPlaceMarketSelected = tb.showPlaceMarketSelected) And _
+                                DirectCast(cloneTabsSnapshot(i), betfairTabPage).autoRefresh Then
 
-                            If DirectCast(cloneTabs(i), betfairTabPage).clonedTabFirstRefresh Then
-                                DirectCast(cloneTabs(i), betfairTabPage).clonedTabFirstRefresh = False
-                                DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.betsChanged = True
+                            If DirectCast(cloneTabsSnapshot(i), betfairTabPage).clonedTabFirstRefresh Then
+                                DirectCast(cloneTabsSnapshot(i), betfairTabPage).clonedTabFirstRefresh = False
+                                DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.betsChanged = True
                             End If
-                            DirectCast(cloneTabs(i), betfairTabPage).Invoke(d2)
+                            DirectCast(cloneTabsSnapshot(i), betfairTabPage).Invoke(d2)
                             ' Row count differences are only logged.
-                            If DirectCast(cloneTabs(i), betfairTabPage).BetsManData.Rows.Count <> cloneMarketSelecIds And betsChanged Then
+                            If DirectCast(cloneTabsSnapshot(i), betfairTabPage).BetsManData.Rows.Count <> cloneMarketSelecIds And betsChanged Then
                                 logDiagnostic(tb, "Bets manager not updated correctly on all tabs.")
                             End If
                         Else
@@ -1481,7 +1485,7 @@ Public Class RefreshBets
                         End If
 
                         ' Set in every case, so nothing waiting on a clone stalls.
-                        DirectCast(cloneTabs(i), betfairTabPage).refreshBetsObj.waitForRefresh.Set()
+                        DirectCast(cloneTabsSnapshot(i), betfairTabPage).refreshBetsObj.waitForRefresh.Set()
                     End SyncLock
 
                 Next
@@ -1489,20 +1493,22 @@ Public Class RefreshBets
                     Dim PreviousCloneCount As Integer
                     ' Removes one entry per pass and starts again, since removal shifts indexes,
                     ' until a pass removes nothing.
-                    Do
-                        PreviousCloneCount = cloneTabs.Count
-                        If cloneTabs.Count <> 0 Then
-                            For i = 0 To cloneTabs.Count - 1
-                                If cloneTabs(i).isDisposed _
-                                        Or cloneTabs(i).currentMarketId <> currentMarketId _
-                                        Or cloneTabs(i).currentRefreshRate <> tb.currentRefreshRate _
-                                        Or cloneTabs(i).showPlaceMarketSelected <> tb.showPlaceMarketSelected Then
-                                    cloneTabs.Remove(cloneTabs(i))
-                                    Exit For
-                                End If
-                            Next
-                        End If
-                    Loop Until PreviousCloneCount = cloneTabs.Count
+                    SyncLock cloneTabsSync
+                        Do
+                            PreviousCloneCount = cloneTabs.Count
+                            If cloneTabs.Count <> 0 Then
+                                For i = 0 To cloneTabs.Count - 1
+                                    If cloneTabs(i).isDisposed _
+                                            Or cloneTabs(i).currentMarketId <> currentMarketId _
+                                            Or cloneTabs(i).currentRefreshRate <> tb.currentRefreshRate _
+                                            Or cloneTabs(i).showPlaceMarketSelected <> tb.showPlaceMarketSelected Then
+                                        cloneTabs.Remove(cloneTabs(i))
+                                        Exit For
+                                    End If
+                                Next
+                            End If
+                        Loop Until PreviousCloneCount = cloneTabs.Count
+                    End SyncLock
                 End If
             End If
 
