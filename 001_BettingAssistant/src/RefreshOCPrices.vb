@@ -34,7 +34,7 @@ Public Class RefreshOCPrices
             httpReq.Timeout = 10000
             httpReq.ReadWriteTimeout = 10000
 
-            Dim httpResp As System.Net.HttpWebResponse = httpReq.GetResponse()
+            Using httpResp As System.Net.HttpWebResponse = httpReq.GetResponse()
             If httpResp.StatusCode = 200 Then
                 Dim sr As System.IO.StreamReader = New System.IO.StreamReader(httpResp.GetResponseStream())
                 getPage = sr.ReadToEnd()
@@ -43,6 +43,7 @@ Public Class RefreshOCPrices
                 getPage = ""
             End If
             httpResp.Close()
+            End Using
 
             ' check that the whole of the page has been returned
             If InStr(getPage, "</html>") = 0 Then
