@@ -246,10 +246,10 @@ Public Class RefreshPrices
         SyncLock waitForRefreshSync
             If requestRefreshWaitOtherTab() Then Exit Sub
             waitForRefresh.WaitOne()
+            waitForRefresh.Reset()
             While requestRefresh() = False
                 Thread.Sleep(10)
             End While
-            waitForRefresh.Reset()
             waitForRefresh.WaitOne()
         End SyncLock
     End Sub
@@ -324,7 +324,7 @@ Public Class RefreshPrices
                     If showPlaceMarketSelected And tb.betfairInterfaceType = 0 Then
                         Try
                             timedOut = False : sw.Reset() : sw.Start()
-                            If My.Settings.fullMarketDepth = False Then prices = exchAPI.getPrices(currentMarketId, ausMarket, includeMarketDepth, includeTradedVolume, tb, timeout, errMsg, 3, False)
+                            If My.Settings.fullMarketDepth = False Then prices = exchAPI.getPrices(placeMarketId, ausMarket, includeMarketDepth, includeTradedVolume, tb, timeout, errMsg, 3, False)
                             If errMsg = "API_ERROR" Then Throw New Exception(errMsg)
                         Catch ex As Exception
                             Throw ex
@@ -393,11 +393,18 @@ Public Class RefreshPrices
             Catch ex As Exception
                 timedOut = True
                 failedPriceRequestCount += 1
-                ' Each failure adds 50 ms to pricesTimeout, up to 20000 ms. Only pricesTimeout
-                ' grows here, even for Aus markets.
-                If My.Settings.autoAdjustPerformance = True And timedOut = True Then
-                    My.Settings.pricesTimeout += 50
-                    If My.Settings.pricesTimeout > 20000 Then My.Settings.pricesTimeout = 20000
+                ' Each failure adds 50 ms to the timeout in use, pricesTimeout or
+                ' pricesTimeoutAUS, up to 20000 ms.
+                If ausMarket = False Then
+                    If My.Settings.autoAdjustPerformance = True And timedOut = True Then
+                        My.Settings.pricesTimeout += 50
+                        If My.Settings.pricesTimeout > 20000 Then My.Settings.pricesTimeout = 20000
+                    End If
+                Else
+                    If My.Settings.autoAdjustPerformanceAUS = True And timedOut = True Then
+                        My.Settings.pricesTimeoutAUS += 50
+                        If My.Settings.pricesTimeoutAUS > 20000 Then My.Settings.pricesTimeoutAUS = 20000
+                    End If
                 End If
                 If verboseDiagnostic = True Then logDiagnostic(tb, "refresh prices: request refresh error, timeout=" & My.Settings.pricesTimeout & vbCrLf & ex.ToString, Nothing)
                 sw.Stop()
@@ -435,10 +442,14 @@ Public Class RefreshPrices
         Try
             Dim d As New pricesUpdated(AddressOf tb.pricesUpdated)
             MainForm.Invoke(d)
-            If cloneTabs.Count <> 0 Then
+            Dim cloneTabsSnapshot As ArrayList
+            SyncLock cloneTabsSync
+                cloneTabsSnapshot = DirectCast(cloneTabs.Clone(), ArrayList)
+            End SyncLock
+            If cloneTabsSnapshot.Count <> 0 Then
                 Dim i As Integer, cloneTab As betfairTabPage, notifycloneTabsbool As Boolean = False 'cannot notify within loop if we want to cleanup
-                For i = 0 To cloneTabs.Count - 1
-                    cloneTab = cloneTabs(i)
+                For i = 0 To cloneTabsSnapshot.Count - 1
+                    cloneTab = cloneTabsSnapshot(i)
                     Dim d2 As New pricesUpdated(AddressOf cloneTab.pricesUpdated)
                     cloneTab.refreshPricesObj.marketPricesDecomp = marketPricesDecomp
                     cloneTab.refreshPricesObj.placeMarketPricesDecomp = placeMarketPricesDecomp
@@ -459,6 +470,7 @@ Public Class RefreshPrices
                     ' Only one clone is removed per pass, and the scan then restarts because
                     ' removal shifts later indices. The loop stops when a full pass removes
                     ' nothing.
+                    SyncLock cloneTabsSync
                     Do
                         l = cloneTabs.Count
                         If cloneTabs.Count <> 0 Then
@@ -470,6 +482,7 @@ Public Class RefreshPrices
                             Next
                         End If
                     Loop Until l = cloneTabs.Count
+                    End SyncLock
                 End If
             End If
         Catch ex As Exception
@@ -485,9 +498,11 @@ Public Class RefreshPrices
         checkIncludeMarketDepth = True : ladderDepth = 3 : popUpChartVisible = False
         If tb.popUpCharts.Count <> 0 Then popUpChartVisible = True
         If popUpChartVisible = False Then
+            SyncLock cloneTabsSync
             For Each tb_ As betfairTabPage In cloneTabs
                 If tb_.popUpCharts.Count <> 0 Then popUpChartVisible = True
             Next
+            End SyncLock
         End If
         If popUpChartVisible = False Then
             If tb.betfairInterfaceType = 0 Then 'not very efficient in the case of MultiStake - the axtra depth won't be needed - to review in future versions.
