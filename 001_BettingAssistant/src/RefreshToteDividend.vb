@@ -66,7 +66,7 @@ Public Class RefreshToteDividend
                 getTotePoolInfo()
             Next
         Catch ex As Exception
-
+            getActiveMeetingsResp = Nothing
         End Try
 
     End Sub
@@ -207,7 +207,9 @@ Public Class RefreshToteDividend
                     If toteIdParentMarketId.ContainsKey(toteMeetingId(0)) Then
                         toteParentMarketId = toteIdParentMarketId(toteMeetingId(0))
                         eventNode0 = MainForm.selectMarketTreeFrm.selectMarketTree.getNodeByParentMarketIdAndTime(toteParentMarketId, toteMeetingId(2), True)
-                        toteIdVendorMarketId.Add(de.Key, eventNode0.bfEvent.eventId.ToString)
+                        If Not IsNothing(eventNode0) Then
+                            toteIdVendorMarketId.Add(de.Key, eventNode0.bfEvent.eventId.ToString)
+                        End If
                     End If
                 End If
             Next
@@ -216,9 +218,11 @@ Public Class RefreshToteDividend
             ' Re-keying happens only after both loops, because changing a Hashtable inside For
             ' Each over it throws.
             For Each de0 In toteIdVendorMarketId
-                parentMarketId = marketIds(de0.Key)
-                marketIds.Remove(de0.Key)
-                marketIds.Add(de0.Value, parentMarketId)
+                If Not marketIds.ContainsKey(de0.Value) Then
+                    parentMarketId = marketIds(de0.Key)
+                    marketIds.Remove(de0.Key)
+                    marketIds.Add(de0.Value, parentMarketId)
+                End If
             Next
         Catch ex As Exception
 
