@@ -20,7 +20,8 @@ Public Class Register
                 countryCodes.Add(parts(0), parts(1))
             Next
         Catch ex As Exception
-
+            logDiagnostic(Nothing, ex.ToString(), Nothing)
+            MsgBox("Could not load all registration details: " & ex.Message)
         End Try
 
 
