@@ -24,6 +24,7 @@ Partial Public Class RemoteLib
     Dim bf As New BetfairAPI(True)
 
     Dim exchAPI As New exchAPI
+    Private exchAPIResultSync As New Object
     Private startTimes As Hashtable
     Private turnInPlayFlags As Hashtable
     Private startTimesAUS As Hashtable
@@ -241,8 +242,10 @@ Partial Public Class RemoteLib
             If waitForResult Then
                 ' The tab's market id and AUS flag are each resolved through a UI-thread Invoke
                 ' before the request or the worker thread starts.
-                exchAPI.getPrices(marketId, isAusMarket(tabIndex), False, True, Nothing, 30000, _marketDepth, 3, waitForResult)
-                Return exchAPI.tradedVolumeString
+                SyncLock exchAPIResultSync
+                    exchAPI.getPrices(marketId, isAusMarket(tabIndex), False, True, Nothing, 30000, _marketDepth, 3, waitForResult)
+                    Return exchAPI.tradedVolumeString
+                End SyncLock
             Else
                 ' In non-waiting mode the method returns "" at once and the result is left to the
                 ' background thread. IsBackground keeps that thread from holding the process open
@@ -274,8 +277,10 @@ Partial Public Class RemoteLib
                 If My.Settings.streamPrices And streamPrices Then
                     Return exchAPI.bfStream.getMarketDepthString(CStr(marketId))
                 Else
-                    exchAPI.getPrices(marketId, isAusMarket(tabIndex), True, False, Nothing, 30000, _marketDepth, 3, False)
-                    Return exchAPI.marketDepthString
+                    SyncLock exchAPIResultSync
+                        exchAPI.getPrices(marketId, isAusMarket(tabIndex), True, False, Nothing, 30000, _marketDepth, 3, False)
+                        Return exchAPI.marketDepthString
+                    End SyncLock
                 End If
             Else
                 Dim t As New Thread(AddressOf getMarketDepthThread)
@@ -1085,7 +1090,7 @@ Partial Public Class RemoteLib
                 ' time.
                 Return res.bet.betId.ToString & "|" & res.bet.avgPrice & "|" & res.bet.betStatus.ToString & "|" & res.bet.betType.ToString & "|" & res.bet.betCategoryType.ToString & "|" & res.bet.matchedDate.ToLocalTime & "|" & res.bet.matchedSize & "|" & res.bet.price & "|" & res.bet.remainingSize & "|" & res.bet.requestedSize & "|" & res.bet.selectionId & "|" & res.bet.selectionName & "|" & res.bet.profitAndLoss & "|" & res.bet.marketId.ToString & "|" & res.errorCode.ToString
             Else
-                Return "||||||||||||" & res.errorCode.ToString
+                Return "||||||||||||||" & res.errorCode.ToString
             End If
         End SyncLock
     End Function
