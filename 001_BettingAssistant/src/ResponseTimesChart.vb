@@ -46,6 +46,9 @@ Public Class ResponseTimesChart
     Public Sub setChartType(ByVal chartType_ As ResponseTimesData.reqType,
                             ByVal respData_ As ResponseTimesData,
                             ByVal tb_ As betfairTabPage)
+        If Not IsNothing(tb) Then
+            RemoveHandler tb.marketLoaded, AddressOf marketLoaded
+        End If
         tb = tb_
         If Not IsNothing(tb) Then
             ' Keeps the title in step with the tab's market. The handler is removed in FormClosed.
@@ -79,7 +82,7 @@ Public Class ResponseTimesChart
 
     Private Sub PictureBox1_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
         e.Graphics.SmoothingMode = SmoothingMode.HighSpeed
-        drawChart(e.Graphics, e.ClipRectangle)
+        drawChart(e.Graphics, PictureBox1.ClientRectangle)
     End Sub
 
     Private Sub drawChart(ByVal g As Graphics, ByVal clipRectangle As Rectangle)
@@ -174,6 +177,7 @@ Public Class ResponseTimesChart
         minRespTime = 100000
 
         Do
+            If firstRecordedTime <= respData.responseTimes.Item(ind).reqTime Then
             If respData.responseTimes.Item(ind).responseTime > maxRespTime Then
                 maxRespTime = respData.responseTimes.Item(ind).responseTime
             End If
@@ -197,6 +201,7 @@ Public Class ResponseTimesChart
                 If respData.responseTimes.Item(ind).actualRefreshTime < minRespTime Then
                     minRespTime = respData.responseTimes.Item(ind).actualRefreshTime
                 End If
+            End If
             End If
 
 
@@ -690,7 +695,7 @@ Public Class ResponseTimesChart
                 MsgBox("Data exported to " & ofd.FileName)
             End If
         Catch ex As Exception
-
+            MsgBox("Export failed: " & ex.Message)
         End Try
 
     End Sub
@@ -734,7 +739,7 @@ Public Class ResponseTimesChart
                 MsgBox("Data exported to " & ofd.FileName)
             End If
         Catch ex As Exception
-
+            MsgBox("Export failed: " & ex.Message)
         End Try
 
     End Sub
