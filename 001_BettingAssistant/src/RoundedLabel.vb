@@ -100,6 +100,9 @@ Public Class RoundedLabel : Inherits Label
 
             brush = New SolidBrush(ForeColor)
             g.DrawString(Text, Font, brush, ClientRectangle, stringalign)
+            brush.Dispose()
+            stringalign.Dispose()
+            drawMe.Dispose()
 
         Catch ex As Exception
 
