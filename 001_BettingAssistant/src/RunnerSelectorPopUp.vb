@@ -3,7 +3,7 @@ Public Class RunnerSelectorPopUp
     ''' Starts at 0, so the first row draws highlighted until the mouse moves.
     ''' </summary>
     Private mouseOverIndex As Integer
-    Private prevMouseOverIndex As Integer = -1
+    Private prevMouseOverIndex As Integer = 0
     Private posX, posY As Integer
     Private showSilks As Boolean
 
@@ -84,6 +84,7 @@ Public Class RunnerSelectorPopUp
         If Me.ListBox1.Items(e.Index).lastPriceMatched <> 0D Then
             e.Graphics.DrawString(Format(Me.ListBox1.Items(e.Index).lastPriceMatched, "0.00"), Me.ListBox1.Font, Brushes.Black, oddsRect, drawFormat)
         End If
+        drawFormat.Dispose()
 
     End Sub
 
