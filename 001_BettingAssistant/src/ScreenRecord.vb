@@ -65,6 +65,9 @@ Public Class ScreenRecord
     ' the timer used
     Dim captureTimer As Threading.Timer
 
+    ' Serialises writes to the encoder's input.
+    Private Shared ReadOnly frameLock As New Object
+
     Public Shared bmpPicture As New Bitmap(1, 1)
 
     Public Shared strPath As String = "C:\"
@@ -110,13 +113,13 @@ Public Class ScreenRecord
             ' The arguments for the frames.
             ' This is the FFMPEG.exe settings
             prcFFMPGFrames.StartInfo.FileName = "C:\Captured\ffmpeg.exe"
-            ' -r before -i stamps each piped frame at intFPS. Frames arrive every 200 ms, so 10 s
-            ' of capture gives 50 frames, or 2 s of video. -g 1 makes every frame a keyframe.
+            ' -r before -i stamps each piped frame at 5 FPS, matching the 200 ms capture interval,
+            ' so 10 s of capture gives 10 s of video. -g 1 makes every frame a keyframe.
             prcFFMPGFrames.StartInfo.Arguments = _
             String.Format _
             (
                 "-f image2pipe " & _
-                "-r " & intFPS & " " & _
+                "-r " & (1000 \ 200) & " " & _
                 "-i pipe:.bmp " & _
                 "-pix_fmt yuv420p " & _
                 "-c:v libx264 " & _
@@ -143,6 +146,9 @@ Public Class ScreenRecord
 
         Catch ex As Exception
 
+            ' Show the error.
+            MsgBox(ex.ToString)
+
         End Try
 
     End Sub
@@ -154,11 +160,16 @@ Public Class ScreenRecord
     ''' </summary>
     Public Sub stopRecording()
 
+        ' Nothing to stop if the recording never started.
+        If captureTimer Is Nothing Then Return
+
         ' Stop the capture timer.
         captureTimer.Dispose()
 
-        ' Attempt to kill the process.
-        prcFFMPGFrames.Kill()
+        ' Close the input so ffmpeg finishes writing the file.
+        SyncLock frameLock
+            prcFFMPGFrames.StandardInput.Close()
+        End SyncLock
 
         ' Wait 10 seconds or until exited.
         prcFFMPGFrames.WaitForExit(10000)
@@ -180,7 +191,6 @@ Public Class ScreenRecord
                 "-async " & intFPS & " " & _
                 "-strict experimental " & _
                 "-map 0 " & _
-                "-map 1 " & _
                 "-y C:\Captured\Done.mp4"
             )
 
@@ -246,7 +256,9 @@ Public Class ScreenRecord
             ReleaseDC(hwnd, hdcSrc)
 
             ' Save the frame to the stream.
-            bmpBitmap.Save(standardStream.BaseStream, Imaging.ImageFormat.Bmp)
+            SyncLock frameLock
+                bmpBitmap.Save(standardStream.BaseStream, Imaging.ImageFormat.Bmp)
+            End SyncLock
 
             ' Release the memory.
             bmpBitmap.Dispose()
