@@ -204,6 +204,7 @@ Public Class SelectMarket
 
     Private Sub marketsTree_Click(sender As Object, e As EventArgs) Handles marketsTree.Click
         If clickHandled Then
+            clickHandled = False
             Return
         End If
         Dim mouse As MouseEventArgs = e
