@@ -84,14 +84,14 @@ Public Class SelectMarketTreeForm
 
     Private Sub selectMarketTree_MouseEnter(sender As Object, e As EventArgs) Handles selectMarketTree.MouseEnter
         Dim tp As betfairTabPage
-        tp = Module1.MainForm.TabControl1.SelectedTab
+        tp = TryCast(Module1.MainForm.TabControl1.SelectedTab, betfairTabPage)
         ' Paired with RemoveMessageFilter on MouseLeave.
         RedirectMessageFilter.AddMessageFilter(selectMarketTree.Handle)
     End Sub
 
     Private Sub selectMarketTree_MouseLeave(sender As Object, e As EventArgs) Handles selectMarketTree.MouseLeave
         Dim tp As betfairTabPage
-        tp = Module1.MainForm.TabControl1.SelectedTab
+        tp = TryCast(Module1.MainForm.TabControl1.SelectedTab, betfairTabPage)
         RedirectMessageFilter.RemoveMessageFilter()
     End Sub
 
@@ -107,7 +107,7 @@ Public Class SelectMarketTreeForm
         End If
         Dim tp As betfairTabPage
         Dim tn As TreeNode
-        tp = Module1.MainForm.TabControl1.SelectedTab
+        tp = TryCast(Module1.MainForm.TabControl1.SelectedTab, betfairTabPage)
         tn = selectMarketTree.GetNodeAt(e.X, e.Y)
         If IsNothing(tn) Then
             Return
