@@ -311,8 +311,8 @@ Public Class SelectionChart
       End If
       ' Redraws at most once every 5 seconds, and only when both the depth and the volume
       ' snapshots belong to the tab's current market. The redraw is marshalled to the UI thread.
-      If (DateDiff(DateInterval.Second, lastUpdatedTime, Now) >= 5) And
-   (tb.refreshPricesObj.exchAPI.lastMarketDepthMarketId = tb.currentMarketId) And
+      If (DateDiff(DateInterval.Second, lastUpdatedTime, Now) >= 5) AndAlso Not IsNothing(tb.refreshPricesObj) AndAlso
+   (tb.refreshPricesObj.exchAPI.lastMarketDepthMarketId = tb.currentMarketId) AndAlso
     (tb.refreshPricesObj.exchAPI.lastTradedVolumeMarketId = tb.currentMarketId) Then
         lastUpdatedTime = Now
         Dim deleg As New updateDisplayDeleg(AddressOf updateDisplay)
@@ -455,7 +455,7 @@ Public Class SelectionChart
           WebBrowser1.rowVisible(i) = False
         Next
       Else
-        setRowsAsianMarket(tradedVol, marketBook)
+        MainForm.Invoke(New Action(Of VolumeInfo(), AvailabilityInfo())(AddressOf setRowsAsianMarket), tradedVol, marketBook)
       End If
 
       ' Reset ladder 
@@ -560,6 +560,11 @@ Public Class SelectionChart
           tradedVolume.Rows.Add(row)
         End If
         tradedVolume.Rows(i)("Price") = a(i)
+        tradedVolume.Rows(i)("ToBack") = 0D
+        tradedVolume.Rows(i)("ToLay") = 0D
+        tradedVolume.Rows(i)("Traded") = 0D
+        tradedVolume.Rows(i)("BackersStake") = 0D
+        tradedVolume.Rows(i)("LayersLiability") = 0D
       Next
       ' Surplus rows are deleted from the end. If Delete only marks a row instead of removing it,
       ' the count stays the same and the loop stops rather than spinning.
@@ -625,7 +630,7 @@ Public Class SelectionChart
       idx = SelectionCombo.SelectedIndex
       ChartPanel.setSelection = idx
       placeMarketSelection = False
-      If Not tb.showPlaceMarketSelected Then
+      If Not (tb.showPlaceMarketSelected And tb.betfairInterfaceType = 0) Then
         selectionId = tb.marketDetails.runners(idx).selectionId
         handicap = tb.marketDetails.runners(idx).handicap
         currentMarketId = CInt(Val(tb.currentMarketId))
@@ -649,7 +654,8 @@ Public Class SelectionChart
       End If
       Me.Text = SelectionCombo.items(SelectionCombo.SelectedIndex).selecName
 
-      If Not placeMarketSelection Then
+      If IsNothing(tb.refreshPricesObj) Then
+      ElseIf Not placeMarketSelection Then
         If Not IsNothing(tb.refreshPricesObj.exchAPI.tradedVolumes) Then
           tradedVolumes = tb.refreshPricesObj.exchAPI.tradedVolumes
         End If
@@ -700,6 +706,7 @@ Public Class SelectionChart
     ' this form if its index no longer exists.
     getInitialDataFailed = True
     loadSelections()
+    If IsNothing(tb) Then Exit Sub
 
     If autoRefresh Then
       ChartPanel.updateBetfairChart()
