@@ -34,11 +34,10 @@ Public Class SelectionCombo
         End Get
         Set(value As Boolean)
             ' Raises the event only on a real change, so repeated hover events do not re-send the
-            ' tooltip. SelectedIndex must point at an item, since items(SelectedIndex) is read
-            ' here.
+            ' tooltip. items(SelectedIndex) is read only when SelectedIndex points at an item.
             If jockeyToolTipDisplayed_ <> value Then
                 jockeyToolTipDisplayed_ = value
-                If items(SelectedIndex).jockey <> "" Then
+                If SelectedIndex >= 0 AndAlso SelectedIndex < items.Count AndAlso items(SelectedIndex).jockey <> "" Then
                     RaiseEvent showJockeyToolTip(Me.Text & vbCrLf & items(SelectedIndex).jockey & "/" & items(SelectedIndex).trainer, selecNameRect.X, jockeyToolTipDisplayed_)
                 Else
                     RaiseEvent showJockeyToolTip(Me.Text, selecNameRect.X, jockeyToolTipDisplayed_)
@@ -109,11 +108,13 @@ Public Class SelectionCombo
         ' With SelectedIndex -1 or an empty list, items(SelectedIndex) throws. The catch then
         ' leaves only the background fill, with no text and no arrows.
         Try
-            Dim stringFormat As StringFormat = New StringFormat()
+            Using stringFormat As StringFormat = New StringFormat()
             stringFormat.Trimming = StringTrimming.EllipsisCharacter
 
             'fill back colour
-            e.Graphics.FillRectangle(New SolidBrush(Parent.BackColor), e.ClipRectangle)
+            Using backBrush As New SolidBrush(Parent.BackColor)
+                e.Graphics.FillRectangle(backBrush, e.ClipRectangle)
+            End Using
 
             'if there's an image, draw it
             If Not IsNothing(items(SelectedIndex).selecImage) Then
@@ -131,12 +132,13 @@ Public Class SelectionCombo
                     Dim clothRec As Rectangle
                     clothRec = New Rectangle(wd, 0, 20, Me.Height)
 
-                    Dim scFormat As New StringFormat
+                    Using scFormat As New StringFormat, clothFont As New Font("Courier", 8)
                     scFormat.Alignment = StringAlignment.Center
                     scFormat.LineAlignment = StringAlignment.Center
 
                     e.Graphics.FillRectangle(Brushes.Maroon, clothRec)
-                    e.Graphics.DrawString(items(SelectedIndex).raceCardNo, New Font("Courier", 8), Brushes.White, clothRec, scFormat)
+                    e.Graphics.DrawString(items(SelectedIndex).raceCardNo, clothFont, Brushes.White, clothRec, scFormat)
+                    End Using
 
                     ' Layout example with both boxes on: saddlecloth at 0-20, stall draw at 22-42,
                     ' silk at 44-71, name starting at 72.
@@ -149,12 +151,13 @@ Public Class SelectionCombo
                     Dim stallRec As Rectangle
                     stallRec = New Rectangle(wd, 0, 20, Me.Height)
 
-                    Dim scFormat As New StringFormat
+                    Using scFormat As New StringFormat, stallFont As New Font("Courier", 8)
                     scFormat.Alignment = StringAlignment.Center
                     scFormat.LineAlignment = StringAlignment.Center
 
                     e.Graphics.FillRectangle(Brushes.Black, stallRec)
-                    e.Graphics.DrawString(items(SelectedIndex).stallDraw, New Font("Courier", 8), Brushes.White, stallRec, scFormat)
+                    e.Graphics.DrawString(items(SelectedIndex).stallDraw, stallFont, Brushes.White, stallRec, scFormat)
+                    End Using
 
                     wd = stallRec.Right + spacing
 
@@ -172,7 +175,9 @@ Public Class SelectionCombo
                 If My.Settings.ladderDisplayJockey Then
                     If items(SelectedIndex).jockey <> "" Then
                         jckey = items(SelectedIndex).jockey & "/" & items(SelectedIndex).trainer
-                        e.Graphics.DrawString(jckey, New Font("Courier", 7), Brushes.Gray, jockeyRect, stringFormat)
+                        Using jockeyFont As New Font("Courier", 7)
+                            e.Graphics.DrawString(jckey, jockeyFont, Brushes.Gray, jockeyRect, stringFormat)
+                        End Using
                     End If
                 End If
 
@@ -192,12 +197,16 @@ Public Class SelectionCombo
                 e.Graphics.DrawString(Me.Text, Me.Font, Brushes.Black, selecNameRect, stringFormat)
                 If My.Settings.ladderDisplayJockey Then
                     If items(SelectedIndex).jockey <> "" Then
-                        e.Graphics.DrawString(items(SelectedIndex).jockey & "/" & items(SelectedIndex).trainer, New Font("Courier", 7), Brushes.Gray, jockeyRect, stringFormat)
+                        Using jockeyFont As New Font("Courier", 7)
+                            e.Graphics.DrawString(items(SelectedIndex).jockey & "/" & items(SelectedIndex).trainer, jockeyFont, Brushes.Gray, jockeyRect, stringFormat)
+                        End Using
                     End If
                 End If
                 'doing football scores
                 If soccerScore <> "" Then
-                    e.Graphics.DrawString("Score: " & soccerScore, New Font("Courier", 7), Brushes.Blue, 0, 11)
+                    Using scoreFont As New Font("Courier", 7)
+                        e.Graphics.DrawString("Score: " & soccerScore, scoreFont, Brushes.Blue, 0, 11)
+                    End Using
                 End If
 
             End If
@@ -208,6 +217,7 @@ Public Class SelectionCombo
             ' The arrows are stretched to the full height at the right edge. The same strip width
             ' decides the click test below.
             e.Graphics.DrawImage(Me.upDownArrowImg, activeRec)
+            End Using
 
         Catch ex As Exception
 
