@@ -97,7 +97,12 @@ Public Class SpinEditCell
         End Get
     End Property
     Public Overrides Function Clone() As Object
-        Return MyBase.Clone()
+        Dim c As SpinEditCell = CType(MyBase.Clone(), SpinEditCell)
+        c.min = min
+        c.max = max
+        c.decimalPlaces = decimalPlaces
+        c.increment = increment
+        Return c
     End Function
     ''' <summary>
     ''' Any exception is swallowed. The white fill comes first, so a failing cell (e.g. an
@@ -105,26 +110,30 @@ Public Class SpinEditCell
     ''' </summary>
     Protected Overrides Sub Paint(ByVal graphics As System.Drawing.Graphics, ByVal clipBounds As System.Drawing.Rectangle, ByVal cellBounds As System.Drawing.Rectangle, ByVal rowIndex As Integer, ByVal cellState As System.Windows.Forms.DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, ByVal errorText As String, ByVal cellStyle As System.Windows.Forms.DataGridViewCellStyle, ByVal advancedBorderStyle As System.Windows.Forms.DataGridViewAdvancedBorderStyle, ByVal paintParts As System.Windows.Forms.DataGridViewPaintParts)
         Try
-            Dim fmt As New StringFormat
-            fmt.LineAlignment = StringAlignment.Center
-            graphics.FillRectangle(Brushes.White, cellBounds)
-            ctl.Width = cellBounds.Width
-            ctl.Height = cellBounds.Height
-            ctl.Increment = increment
-            ctl.Minimum = min
-            ctl.Maximum = max
-            ctl.DecimalPlaces = decimalPlaces
-            ctl.Value = CDec(value)
-            Dim bmp As New Bitmap(cellBounds.Width, cellBounds.Height)
-            '' Draw the  UpDown control to bitmap bmp     
-            ctl.DrawToBitmap(bmp, New Rectangle(0, 0, cellBounds.Width, cellBounds.Height))
-            '' Draw the bmp to the real canvas     
-            graphics.DrawImage(bmp, cellBounds.X, cellBounds.Y)
-            ' The inset keeps the 1 px border, and the 21 px cut leaves the spin arrows from the
-            ' bitmap visible. For a 100x22 cell the text box is 79x18.
-            Dim rect As New Rectangle(cellBounds.X + 1, cellBounds.Y + 1, cellBounds.Width - 21, cellBounds.Height - 4)
-            graphics.FillRectangle(Brushes.White, rect)
-            graphics.DrawString(ctl.Text, ctl.Font, New SolidBrush(ctl.ForeColor), rect, fmt)
+            Using fmt As New StringFormat
+                fmt.LineAlignment = StringAlignment.Center
+                graphics.FillRectangle(Brushes.White, cellBounds)
+                ctl.Width = cellBounds.Width
+                ctl.Height = cellBounds.Height
+                ctl.Increment = increment
+                ctl.Minimum = min
+                ctl.Maximum = max
+                ctl.DecimalPlaces = decimalPlaces
+                ctl.Value = CDec(value)
+                Using bmp As New Bitmap(cellBounds.Width, cellBounds.Height)
+                    '' Draw the  UpDown control to bitmap bmp     
+                    ctl.DrawToBitmap(bmp, New Rectangle(0, 0, cellBounds.Width, cellBounds.Height))
+                    '' Draw the bmp to the real canvas     
+                    graphics.DrawImage(bmp, cellBounds.X, cellBounds.Y)
+                End Using
+                ' The inset keeps the 1 px border, and the 21 px cut leaves the spin arrows from the
+                ' bitmap visible. For a 100x22 cell the text box is 79x18.
+                Dim rect As New Rectangle(cellBounds.X + 1, cellBounds.Y + 1, cellBounds.Width - 21, cellBounds.Height - 4)
+                graphics.FillRectangle(Brushes.White, rect)
+                Using textBrush As New SolidBrush(ctl.ForeColor)
+                    graphics.DrawString(ctl.Text, ctl.Font, textBrush, rect, fmt)
+                End Using
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -151,14 +160,14 @@ Class DataGridViewUpDown
     Public Property EditingControlFormattedValue() As Object Implements IDataGridViewEditingControl.EditingControlFormattedValue
         Get
             ' FormatNumber output uses regional settings; the setter reads it back with CDec.
-            Return FormatNumber(Me.Value)
+            Return FormatNumber(Me.Value, Me.DecimalPlaces)
         End Get
         Set(ByVal Value As Object)
             Me.Value = CDec(Value)
         End Set
     End Property
     Public Function GetEditingControlFormattedValue(ByVal context As DataGridViewDataErrorContexts) As Object Implements IDataGridViewEditingControl.GetEditingControlFormattedValue
-        Return FormatNumber(Me.Value)
+        Return FormatNumber(Me.Value, Me.DecimalPlaces)
     End Function
     Public Property EditingControlRowIndex() As Integer Implements IDataGridViewEditingControl.EditingControlRowIndex
         Get
