@@ -266,10 +266,26 @@ Class backOddsCell
             ' The red border is inset 2 px so it sits inside the bevel.
             If hilite_ Then
                 rect = New Rectangle(rect.X + 2, rect.Y + 2, rect.Width - 3, rect.Height - 3)
-                graphics.DrawRectangle(New Pen(Color.Red, 2), rect)
+                Using hilitePen As New Pen(Color.Red, 2)
+                    graphics.DrawRectangle(hilitePen, rect)
+                End Using
             End If
             ' The grid line is drawn last so nothing painted above can cover it.
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridLinePen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridLinePen, cellBounds)
+            End Using
+            solidBrush.Dispose()
+            cbPen.Dispose()
+            gridPen.Dispose()
+            grGridBrush1.Dispose()
+            grGridBrush2.Dispose()
+            backGridBrush1.Dispose()
+            backGridBrush2.Dispose()
+            backBrush1.Dispose()
+            layBrush1.Dispose()
+            smallFont.Dispose()
+            largerFont.Dispose()
+            stringFormat.Dispose()
         Catch ex As Exception
             logDiagnostic(Nothing, ex.ToString, Nothing)
         End Try
@@ -511,9 +527,25 @@ Class layOddsCell
             End If
             If hilite_ Then
                 rect = New Rectangle(rect.X + 2, rect.Y + 2, rect.Width - 3, rect.Height - 3)
-                graphics.DrawRectangle(New Pen(Color.Red, 2), rect)
+                Using hilitePen As New Pen(Color.Red, 2)
+                    graphics.DrawRectangle(hilitePen, rect)
+                End Using
             End If
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridLinePen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridLinePen, cellBounds)
+            End Using
+            solidBrush.Dispose()
+            cbPen.Dispose()
+            gridPen.Dispose()
+            grGridBrush1.Dispose()
+            grGridBrush2.Dispose()
+            backGridBrush1.Dispose()
+            backGridBrush2.Dispose()
+            backBrush1.Dispose()
+            layBrush1.Dispose()
+            smallFont.Dispose()
+            largerFont.Dispose()
+            stringFormat.Dispose()
         Catch ex As Exception
             logDiagnostic(Nothing, ex.ToString, Nothing)
         End Try
@@ -574,7 +606,13 @@ Class autoBetCell
         graphics.FillRectangle(backBrush, cellBounds)
         graphics.FillEllipse(foreBrush, smallRectangle)
         graphics.DrawString("A", textFont, backBrush, cellBounds, stringFormat)
-        graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+        Using gridLinePen As New Pen(DataGridView.GridColor)
+            graphics.DrawRectangle(gridLinePen, cellBounds)
+        End Using
+        backBrush.Dispose()
+        foreBrush.Dispose()
+        textFont.Dispose()
+        stringFormat.Dispose()
     End Sub
 End Class
 
@@ -639,12 +677,18 @@ Class conditionalBetCell
                 If Not stopLActive Then
                     graphics.FillRectangle(Brushes.White, cellBounds)
                 Else
-                    graphics.FillRectangle(New Drawing.SolidBrush(My.Settings.selecBackColor), cellBounds)
+                    Using selBrush As New Drawing.SolidBrush(My.Settings.selecBackColor)
+                        graphics.FillRectangle(selBrush, cellBounds)
+                    End Using
                 End If
                 graphics.FillEllipse(Brushes.Red, smallRectangle)
                 graphics.DrawString("C", textFont, Brushes.White, cellBounds, stringFormat)
-                graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+                Using gridLinePen As New Pen(DataGridView.GridColor)
+                    graphics.DrawRectangle(gridLinePen, cellBounds)
+                End Using
             End With
+            textFont.Dispose()
+            stringFormat.Dispose()
         Catch ex As Exception
 
         End Try
