@@ -115,7 +115,7 @@ Partial Public Class MyTreeView : Inherits TreeView
                     ' Menu text shows a single "&" as "&&", so it is collapsed back before
                     ' comparing with the stored name. Both fields are compared ignoring case, and
                     ' every matching entry is dropped, not just the first.
-                    If vCouponVals(0).ToUpper = vCouponName.ToUpper And vCouponVals(1).ToUpper = Replace(couponName.ToUpper, "&&", "&") Then
+                    If (vCouponVals(0).ToUpper = vCouponName.ToUpper Or vCouponVals(0).ToUpper = "*" & vCouponName.ToUpper) And vCouponVals(1).ToUpper = Replace(couponName.ToUpper, "&&", "&") Then
                         isMatched = True
                     Else
                         isMatched = False
