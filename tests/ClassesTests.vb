@@ -48,6 +48,26 @@ Public Class ClassesTests
         Assert.Same(kemptonNode, list.Items(1))
     End Sub
 
+    ' The quick pick list's "Set as default action" on a custom coupon marks it as its meeting's
+    ' default ("*" before the meeting) and unmarks the meeting's other coupons; another meeting's
+    ' default stays.
+    <Fact>
+    Public Sub SettingACouponAsDefaultKeepsOtherMeetingsDefaults()
+        Dim s = Betting_Assistant.My.MySettings.Default
+        Dim old = s.customTreeCoupons
+        Try
+            s.customTreeCoupons = "*Ascot|Early|1~2#*Kempton|Win|3#Kempton|Place|4"
+            Dim coupon As New MenuItem("Place")
+            coupon.Tag = "Kempton|4"
+            Using list As New MyListBox
+                GetType(MyListBox).GetMethod("setCouponMenuItemAsDefaultAction", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {coupon})
+            End Using
+            Assert.Equal("*Ascot|Early|1~2#Kempton|Win|3#*Kempton|Place|4", s.customTreeCoupons)
+        Finally
+            s.customTreeCoupons = old
+        End Try
+    End Sub
+
     ' A conditional bet is armed for its selection once it has a stake, the tab then reports
     ' conditional bets, and the placed result disarms it.
     <Fact>
