@@ -26,6 +26,20 @@ Public Class PricesTests
         Assert.Equal("3000102 Silver Arrow 1.4/1.41", shownPrices(second))
     End Sub
 
+    ' Cross-matching (DecompressedMarketPrices): a virtual back price on one runner is made by laying
+    ' every other runner, so a runner with no lay offers leaves the others without one, and still gets
+    ' its own from the others' lays (1 / (1 - 1/2.0 - 1/2.4) = 12).
+    <Fact>
+    Public Sub NoVirtualBackPriceWhileARunnerHasNoLayOffers()
+        Dim prices As New DecompressedMarketPrices
+        prices.decompressMarketPrices("1~GBP~ACTIVE~0~1~~false~1~0~~N" &
+            ":11~0~0~~0~0~false~0~0~|1.5~100~L~1|2.0~100~B~1" &
+            ":12~1~0~~0~0~false~0~0~|2.2~100~L~1|2.4~100~B~1" &
+            ":13~2~0~~0~0~false~0~0~|8~50~L~1|", Nothing, False)
+        Assert.Equal(1.5D, CDec(prices.runnerVTable("11_0").backOdds(0)))
+        Assert.Equal(12D, CDec(prices.runnerVTable("13_0").backOdds(0)))
+    End Sub
+
     ' The best back / lay prices of the tab's first grid row, once the row shows in the tab's prices
     ' area (not hidden behind the bets manager).
     Private Function shownPrices(ByVal tb As betfairTabPage) As String
