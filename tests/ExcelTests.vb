@@ -76,6 +76,30 @@ Public Class ExcelTests
         Assert.Equal(BetTypeEnum.B, placed(0).bet.betType)
     End Sub
 
+    ' A trigger with an auto-level offset whose win percentage is one digit at the end ("BACK-TL3IFW5":
+    ' 3 ticks, level at 5% won) places its bet too. At odds 1000 it stays unmatched and is cancelled after.
+    <Fact>
+    Public Sub TriggerEndingInAOneDigitWinPercentPlacesABet()
+        Betting_Assistant.My.MySettings.Default.excelBetsAsync = False
+        Dim book = newWorkbook()
+        Dim tb = linkedTab(book, True)
+        refresh(tb)
+        refresh(tb)
+        Using p As New ExcelPackage(New FileInfo(book))
+            Dim ws = p.Workbook.Worksheets("Prices")
+            ws.Cells("Q5").Value = "BACK-TL3IFW5"
+            ws.Cells("R5").Value = 1000.0
+            ws.Cells("S5").Value = 2.0
+            p.Save()
+        End Using
+        refresh(tb)
+
+        Dim ref = Val(sheetCell(book, "T5"))
+        Assert.True(ref > 0, "no bet ref in T5: " & sheetCell(book, "T5"))
+        Dim api As New exchAPI()
+        api.cancelOrders(marketId, False, {New CancelBets With {.betId = CLng(ref)}}, 30000)
+    End Sub
+
     ' Quick Link restores its saved rows (the profile's file in My Documents); Start logging links the
     ' row's workbook sheet to the window's first tab, whose prices then fill the sheet.
     <Fact>
