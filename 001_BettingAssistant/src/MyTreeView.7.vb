@@ -29,7 +29,7 @@ Partial Public Class MyTreeView
         End If
 
         ' Window example: a run at 15:30 on the 5th gives 00:00 on the 5th to 00:00 on the 6th.
-        ' Both ends are kept by the >= and <= test below.
+        ' Both ends are kept by the >= and <= test below; for "T" there is no upper end.
         Dim startToday As New DateTime(Now.Year, Now.Month, Now.Day, 0, 0, 0)
         Dim endTomorrow As DateTime = DateAdd(DateInterval.Day, 1, startToday)
 
@@ -66,7 +66,7 @@ Partial Public Class MyTreeView
             ' while "Horse Racing" is a plain substring test. VB And does not short-circuit, so
             ' every part of this condition runs for every node.
             If InStr(foundNode.path, "Horse Racing") <> 0 And InStr(foundNode.path, "\UK Racing\") <> 0 And Mid(foundNode.bfEvent.eventName, 1, eventRoot.Length).Equals(eventRoot) = True And Not IsNothing(foundNode.bfEvent.startTime) Then
-                If foundNode.bfEvent.startTime >= startToday And foundNode.bfEvent.startTime <= endTomorrow Then
+                If foundNode.bfEvent.startTime >= startToday And (options = "T" Or foundNode.bfEvent.startTime <= endTomorrow) Then
                     Dim useMe As Boolean = False
 
                     ' "A" selects the node whatever the today-only setting says, because the next
@@ -173,7 +173,7 @@ Partial Public Class MyTreeView
             Dim parts As String() = Split(foundNode.path, "\")
             ' Exact equality here, unlike the prefix match used for UK and Australian markets.
             If InStr(foundNode.path, "Horse Racing") <> 0 And InStr(foundNode.path, "\Irish Racing\") <> 0 And foundNode.bfEvent.eventName = eventRoot And Not IsNothing(foundNode.bfEvent.startTime) Then
-                If foundNode.bfEvent.startTime >= startToday And foundNode.bfEvent.startTime <= endTomorrow Then
+                If foundNode.bfEvent.startTime >= startToday And (options = "T" Or foundNode.bfEvent.startTime <= endTomorrow) Then
                     Dim useMe As Boolean = False
 
                     If options = "A" Then
@@ -269,7 +269,7 @@ Partial Public Class MyTreeView
             Dim parts As String() = Split(foundNode.path, "\")
             ' Exact market-name equality, as in the Irish version.
             If InStr(foundNode.path, "Horse Racing") <> 0 And InStr(foundNode.path, "\French Racing\") <> 0 And foundNode.bfEvent.eventName = eventRoot And Not IsNothing(foundNode.bfEvent.startTime) Then
-                If foundNode.bfEvent.startTime >= startToday And foundNode.bfEvent.startTime <= endTomorrow Then
+                If foundNode.bfEvent.startTime >= startToday And (options = "T" Or foundNode.bfEvent.startTime <= endTomorrow) Then
                     Dim useMe As Boolean = False
 
                     If options = "A" Then
@@ -364,7 +364,7 @@ Partial Public Class MyTreeView
             Dim parts As String() = Split(foundNode.path, "\")
             ' Prefix match on the market name, as in the UK version.
             If InStr(foundNode.path, "Horse Racing") <> 0 And InStr(foundNode.path, "\Australian Racing\") <> 0 And Mid(foundNode.bfEvent.eventName, 1, eventRoot.Length).Equals(eventRoot) = True And Not IsNothing(foundNode.bfEvent.startTime) Then
-                If foundNode.bfEvent.startTime >= startToday And foundNode.bfEvent.startTime <= endTomorrow Then
+                If foundNode.bfEvent.startTime >= startToday And (options = "T" Or foundNode.bfEvent.startTime <= endTomorrow) Then
                     Dim useMe As Boolean = False
 
                     If options = "A" Then
