@@ -58,12 +58,12 @@ Partial Public Class MyTreeView
                     InStr(oneNode.path, "\FRA\") <> 0 And
                     pathParts.Length = 4 And
                     InStr(oneNode.Text.ToUpper, "TO BE PLACED") = 0 And
-                    Not IsNothing(oneNode.bfEvent.startTime) AndAlso (InStr(pathParts(3), todayDay) <> 0 Or
-                    (InStr(pathParts(3), todayDay) <> 0 Or
-                    InStr(pathParts(3), tomorrowDay2) <> 0 Or
-                    InStr(pathParts(3), yesterdayDay) <> 0 Or
-                    InStr(pathParts(3), in2Days) <> 0 Or
-                    InStr(pathParts(3), in3Days) <> 0)) Then
+                    Not IsNothing(oneNode.bfEvent.startTime) AndAlso (hasDayNumber(pathParts(3), todayDay) Or
+                    (hasDayNumber(pathParts(3), todayDay) Or
+                    hasDayNumber(pathParts(3), tomorrowDay2) Or
+                    hasDayNumber(pathParts(3), yesterdayDay) Or
+                    hasDayNumber(pathParts(3), in2Days) Or
+                    hasDayNumber(pathParts(3), in3Days))) Then
 
                 '' all Horse Racing
 
@@ -167,12 +167,12 @@ Partial Public Class MyTreeView
                     InStr(oneNode.path, "\FRA\") <> 0 And
                     pathParts.Length = 4 And
                     InStr(oneNode.Text.ToUpper, "TO BE PLACED") <> 0 And
-                    Not IsNothing(oneNode.bfEvent.startTime) AndAlso (InStr(pathParts(3), todayDay) <> 0 Or
-                    (InStr(pathParts(3), todayDay) <> 0 Or
-                     InStr(pathParts(3), tomorrowDay2) <> 0 Or
-                     InStr(pathParts(3), yesterdayDay) <> 0 Or
-                     InStr(pathParts(3), in2Days) <> 0 Or
-                     InStr(pathParts(3), in3Days) <> 0)) Then
+                    Not IsNothing(oneNode.bfEvent.startTime) AndAlso (hasDayNumber(pathParts(3), todayDay) Or
+                    (hasDayNumber(pathParts(3), todayDay) Or
+                     hasDayNumber(pathParts(3), tomorrowDay2) Or
+                     hasDayNumber(pathParts(3), yesterdayDay) Or
+                     hasDayNumber(pathParts(3), in2Days) Or
+                     hasDayNumber(pathParts(3), in3Days))) Then
 
                 '' all Horse Racing
 
@@ -249,12 +249,12 @@ Partial Public Class MyTreeView
                     InStr(oneNode.path, "\GER\") <> 0 And
                     pathParts.Length = 4 And
                     InStr(oneNode.Text.ToUpper, "TO BE PLACED") = 0 And
-                    Not IsNothing(oneNode.bfEvent.startTime) AndAlso (InStr(pathParts(3), todayDay) <> 0 Or
-                    (InStr(pathParts(3), todayDay) <> 0 Or
-                    InStr(pathParts(3), tomorrowDay2) <> 0 Or
-                    InStr(pathParts(3), yesterdayDay) <> 0 Or
-                    InStr(pathParts(3), in2Days) <> 0 Or
-                    InStr(pathParts(3), in3Days) <> 0)) Then
+                    Not IsNothing(oneNode.bfEvent.startTime) AndAlso (hasDayNumber(pathParts(3), todayDay) Or
+                    (hasDayNumber(pathParts(3), todayDay) Or
+                    hasDayNumber(pathParts(3), tomorrowDay2) Or
+                    hasDayNumber(pathParts(3), yesterdayDay) Or
+                    hasDayNumber(pathParts(3), in2Days) Or
+                    hasDayNumber(pathParts(3), in3Days))) Then
 
                 '' all Horse Racing
 
@@ -326,17 +326,17 @@ Partial Public Class MyTreeView
             oneNode = kvp.Value
             pathParts = Split(oneNode.path, "\")
             ' Only German names containing "TO BE PLACED", in any case, are kept. Day numbers are
-            ' matched without leading zeros as a substring of the fourth segment.
+            ' matched without leading zeros as whole numbers in the fourth segment.
             If InStr(oneNode.path, "Horse Racing") <> 0 And
                     InStr(oneNode.path, "\GER\") <> 0 And
                     pathParts.Length = 4 And
                     InStr(oneNode.Text.ToUpper, "TO BE PLACED") <> 0 And
-                    Not IsNothing(oneNode.bfEvent.startTime) AndAlso (InStr(pathParts(3), todayDay) <> 0 Or
-                    (InStr(pathParts(3), todayDay) <> 0 Or
-                     InStr(pathParts(3), tomorrowDay2) <> 0 Or
-                     InStr(pathParts(3), yesterdayDay) <> 0 Or
-                     InStr(pathParts(3), in2Days) <> 0 Or
-                     InStr(pathParts(3), in3Days) <> 0)) Then
+                    Not IsNothing(oneNode.bfEvent.startTime) AndAlso (hasDayNumber(pathParts(3), todayDay) Or
+                    (hasDayNumber(pathParts(3), todayDay) Or
+                     hasDayNumber(pathParts(3), tomorrowDay2) Or
+                     hasDayNumber(pathParts(3), yesterdayDay) Or
+                     hasDayNumber(pathParts(3), in2Days) Or
+                     hasDayNumber(pathParts(3), in3Days))) Then
 
                 '' all Horse Racing
 
