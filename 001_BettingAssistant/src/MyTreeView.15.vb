@@ -58,10 +58,10 @@ Partial Public Class MyTreeView
             ' nodes whose text lacks "TO BE PLACED".
             If InStr(thisNode.path.ToUpper, "GREYHOUND RACING") <> 0 And InStr(thisNode.path.ToUpper, "AUS") <> 0 And ourNodesPath.Length = 4 And InStr(thisNode.Text.ToUpper, "TO BE PLACED") = 0 And Not IsNothing(thisNode.bfEvent.startTime) Then
 
-                ' The day strings are matched as substrings of the fourth path segment. Together
+                ' The day strings are matched as whole numbers in the fourth path segment. Together
                 ' they cover yesterday through three days ahead. ourNodesPath(3) is only read
                 ' here, after the length is known to be 4.
-                If InStr(ourNodesPath(3), theDay1) <> 0 Or InStr(ourNodesPath(3), theDay1) <> 0 Or InStr(ourNodesPath(3), theDay2) <> 0 Or InStr(ourNodesPath(3), theDay3) <> 0 Or InStr(ourNodesPath(3), theDay4) <> 0 Or InStr(ourNodesPath(3), theDay5) <> 0 Then
+                If hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay2) Or hasDayNumber(ourNodesPath(3), theDay3) Or hasDayNumber(ourNodesPath(3), theDay4) Or hasDayNumber(ourNodesPath(3), theDay5) Then
                     Dim addIt As Boolean = False
 
                     ' "A" sets addIt, but the settings check below can also set it. The "T" branch
@@ -148,7 +148,7 @@ Partial Public Class MyTreeView
             ' Win markets only: the node text must not contain "TO BE PLACED".
             If InStr(thisNode.path.ToUpper, "GREYHOUND RACING") <> 0 And InStr(thisNode.path.ToUpper, "NZL") <> 0 And ourNodesPath.Length = 4 And InStr(thisNode.Text.ToUpper, "TO BE PLACED") = 0 And Not IsNothing(thisNode.bfEvent.startTime) Then
 
-                If InStr(ourNodesPath(3), theDay1) <> 0 Or InStr(ourNodesPath(3), theDay1) <> 0 Or InStr(ourNodesPath(3), theDay2) <> 0 Or InStr(ourNodesPath(3), theDay3) <> 0 Or InStr(ourNodesPath(3), theDay4) <> 0 Or InStr(ourNodesPath(3), theDay5) <> 0 Then
+                If hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay2) Or hasDayNumber(ourNodesPath(3), theDay3) Or hasDayNumber(ourNodesPath(3), theDay4) Or hasDayNumber(ourNodesPath(3), theDay5) Then
                     Dim addIt As Boolean = False
 
                     If options = "A" Then
@@ -248,7 +248,7 @@ Partial Public Class MyTreeView
             ' "TO BE PLACED".
             If InStr(thisNode.path.ToUpper, "GREYHOUND RACING") <> 0 And InStr(thisNode.path.ToUpper, "AUS") <> 0 And ourNodesPath.Length = 4 And InStr(thisNode.Text.ToUpper, "TO BE PLACED") <> 0 And Not IsNothing(thisNode.bfEvent.startTime) Then
 
-                If InStr(ourNodesPath(3), theDay1) <> 0 Or InStr(ourNodesPath(3), theDay1) <> 0 Or InStr(ourNodesPath(3), theDay2) <> 0 Or InStr(ourNodesPath(3), theDay3) <> 0 Or InStr(ourNodesPath(3), theDay4) <> 0 Or InStr(ourNodesPath(3), theDay5) <> 0 Then
+                If hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay2) Or hasDayNumber(ourNodesPath(3), theDay3) Or hasDayNumber(ourNodesPath(3), theDay4) Or hasDayNumber(ourNodesPath(3), theDay5) Then
                     Dim addIt As Boolean = False
                     If options = "A" Then
                         addIt = True
@@ -327,7 +327,7 @@ Partial Public Class MyTreeView
             ' The four-segment check guarantees ourNodesPath(3) exists for the day match below.
             If InStr(thisNode.path.ToUpper, "GREYHOUND RACING") <> 0 And InStr(thisNode.path.ToUpper, "NZL") <> 0 And ourNodesPath.Length = 4 And InStr(thisNode.Text.ToUpper, "TO BE PLACED") <> 0 And Not IsNothing(thisNode.bfEvent.startTime) Then
 
-                If InStr(ourNodesPath(3), theDay1) <> 0 Or InStr(ourNodesPath(3), theDay1) <> 0 Or InStr(ourNodesPath(3), theDay2) <> 0 Or InStr(ourNodesPath(3), theDay3) <> 0 Or InStr(ourNodesPath(3), theDay4) <> 0 Or InStr(ourNodesPath(3), theDay5) <> 0 Then
+                If hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay2) Or hasDayNumber(ourNodesPath(3), theDay3) Or hasDayNumber(ourNodesPath(3), theDay4) Or hasDayNumber(ourNodesPath(3), theDay5) Then
                     Dim addIt As Boolean = False
                     If options = "A" Then
                         addIt = True
