@@ -247,6 +247,51 @@ Public Class MenusTests
         Assert.Equal(today({3000102, 3000104, 3000106}), listed("UK PLACE"))
     End Sub
 
+    ' The preferences store the quick pick exclusion box one line an entry, so a box ending in a
+    ' newline stores an empty entry; that entry excludes no market.
+    <Fact>
+    Public Sub QuickPickIgnoresABlankLineInTheExclusionList()
+        Dim tree = w.Window.selectMarketTreeFrm.selectMarketTree
+        Dim saved = Betting_Assistant.My.MySettings.Default.quickPickExcludeText
+        Dim excl As New System.Collections.Specialized.StringCollection
+        excl.AddRange({"Kempton", ""})
+        Betting_Assistant.My.MySettings.Default.quickPickExcludeText = excl
+        Try
+            Dim today = w.OnUi(Function() {3000101, 3000103, 3000105}.Where(Function(id) tree.getNodeByMarketId(id, False).bfEvent.startTime >= Date.Today And tree.getNodeByMarketId(id, False).bfEvent.startTime <= Date.Today.AddDays(1)).Select(Function(id) id.ToString()).ToArray())
+            Dim tb = w.NewEmptyTab()
+            w.OnUi(Sub() tb.addMarkets("UK WIN", False))
+            Assert.Equal(today, w.OnUi(Function() tb.quickPickList.Items.Cast(Of eventTreeNode)().Select(Function(n) n.bfEvent.eventId).ToArray()))
+        Finally
+            Betting_Assistant.My.MySettings.Default.quickPickExcludeText = saved
+        End Try
+    End Sub
+
+    ' The first custom coupon, added while there is none, is stored alone and can then be edited.
+    <Fact>
+    Public Sub FirstCustomCouponCanBeEdited()
+        Dim saved = Betting_Assistant.My.MySettings.Default.customTreeCoupons
+        Try
+            Dim stored = w.OnUi(Function()
+                                    Betting_Assistant.My.MySettings.Default.customTreeCoupons = ""
+                                    Dim add As New EditCustomCouponMenu
+                                    add.Show()
+                                    add.editMenuItems("Soccer", "", "")
+                                    add.TitleTB.Text = "Goals"
+                                    add.MarketsTB.Text = "Total Goals"
+                                    add.Button1.PerformClick()
+                                    Dim edit As New EditCustomCouponMenu
+                                    edit.Show()
+                                    edit.editMenuItems("Soccer", "Goals", "Total Goals")
+                                    edit.TitleTB.Text = "More goals"
+                                    edit.Button1.PerformClick()
+                                    Return Betting_Assistant.My.MySettings.Default.customTreeCoupons
+                                End Function)
+            Assert.Equal("Soccer|More goals|Total Goals", stored)
+        Finally
+            Betting_Assistant.My.MySettings.Default.customTreeCoupons = saved
+        End Try
+    End Sub
+
     ' The quick pick auto-select items set the flags the selected tab's selectMarketTimer reads:
     ' 29 = wait until the scheduled off, 59 = wait until the actual off; the two exclude each other.
     <Fact>
