@@ -1562,7 +1562,9 @@ Public Class StandardGrid
                             rect = GetCellDisplayRectangle(c, r, False)
                             ' One pixel larger each way so the gridlines are covered too.
                             rect = New Rectangle(rect.X, rect.Y, rect.Width + 1, rect.Height + 1)
-                            e.Graphics.FillRectangle(New SolidBrush(BackgroundColor), rect)
+                            Dim backBrush As New SolidBrush(BackgroundColor)
+                            e.Graphics.FillRectangle(backBrush, rect)
+                            backBrush.Dispose()
                         End If
                     Next
                 Next
@@ -1599,13 +1601,17 @@ Public Class StandardGrid
             Else
                 Dim f As New Font("Courier", 40)
                 Dim b As New SolidBrush(Color.Blue)
-                e.Graphics.FillRectangle(New SolidBrush(BackgroundColor), e.ClipRectangle)
+                Dim backBrush As New SolidBrush(BackgroundColor)
+                e.Graphics.FillRectangle(backBrush, e.ClipRectangle)
                 If tb.marketChanging And Not marketLoading Then
                     e.Graphics.DrawString("Market Loading (req's pending)", f, b, 50, 0)
                 Else
                     e.Graphics.DrawString("Market Loading", f, b, 50, 0)
 
                 End If
+                backBrush.Dispose()
+                b.Dispose()
+                f.Dispose()
 
 
             End If
@@ -1636,11 +1642,15 @@ Public Class StandardGrid
         g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
 
-        g.FillPath(New SolidBrush(c), gp)
-        g.DrawPath(New Pen(c), gp)
+        Dim br As New SolidBrush(c)
+        Dim pn As New Pen(c)
+        g.FillPath(br, gp)
+        g.DrawPath(pn, gp)
         ' Reset so later painting is not transformed.
         g.ResetTransform()
         gp.Dispose()
+        pn.Dispose()
+        br.Dispose()
         sf.Dispose()
         f.Dispose()
     End Sub
