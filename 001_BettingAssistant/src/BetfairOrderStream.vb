@@ -122,8 +122,12 @@ Public Class BetfairOrderStream
                     readThread.IsBackground = True
                     readThread.Start()
                     connectingToSecureStream = True
+                Else
+                    connecting.Set()
+                    Exit Do
                 End If
             Catch ex As Exception
+                If clientSocket IsNot Nothing Then clientSocket.Close()
                 ' The first 59 failed attempts retry after 5 seconds and later ones after 30. The
                 ' counter does not reset within one call.
                 connectionAttempt += 1
@@ -369,6 +373,7 @@ Public Class BetfairOrderStream
                     Loop
                 Else
                     logDiagnostic(Nothing, "no more data from socket. Retrying in 5 seconds.", Nothing)
+                    sb.Clear()
                     clientSocket.Close()
                     connected = False
                     requestId = 0
