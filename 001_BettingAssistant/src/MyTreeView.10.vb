@@ -1,7 +1,6 @@
 Imports System.IO.IsolatedStorage.IsolatedStorageFile
 Imports EO.WebBrowser.DOM
 Imports IRWebService
-Imports System.Text.RegularExpressions
 
 Partial Public Class MyTreeView
     Inherits TreeView
@@ -48,10 +47,10 @@ Partial Public Class MyTreeView
 
                 ' A node is kept if the last path segment contains any of five day numbers, from
                 ' yesterday through three days ahead.
-                If isDayNumberIn(path(3), todayDate) Or _
-                    (isDayNumberIn(path(3), todayDate) Or isDayNumberIn(path(3), nextDay) Or _
-                       isDayNumberIn(path(3), yesterdayDate) Or isDayNumberIn(path(3), dayAfterTomorrow) Or _
-                    isDayNumberIn(path(3), day3AfterTomorrow)) Then
+                If hasDayNumber(path(3), todayDate) Or _
+                    (hasDayNumber(path(3), todayDate) Or hasDayNumber(path(3), nextDay) Or _
+                       hasDayNumber(path(3), yesterdayDate) Or hasDayNumber(path(3), dayAfterTomorrow) Or _
+                    hasDayNumber(path(3), day3AfterTomorrow)) Then
 
                     Dim include As Boolean = False
 
@@ -195,10 +194,10 @@ Partial Public Class MyTreeView
                 InStr(node.Text.ToUpper, "TROT") = 0 And InStr(node.Text.ToUpper, "PACE") = 0 And _
                 Not IsNothing(node.bfEvent.startTime) Then
 
-                If isDayNumberIn(path(3), todayDate) Or _
-                    (isDayNumberIn(path(3), todayDate) Or isDayNumberIn(path(3), nextDay) Or _
-                       isDayNumberIn(path(3), yesterdayDate) Or isDayNumberIn(path(3), dayAfterTomorrow) Or _
-                    isDayNumberIn(path(3), day3AfterTomorrow)) Then
+                If hasDayNumber(path(3), todayDate) Or _
+                    (hasDayNumber(path(3), todayDate) Or hasDayNumber(path(3), nextDay) Or _
+                       hasDayNumber(path(3), yesterdayDate) Or hasDayNumber(path(3), dayAfterTomorrow) Or _
+                    hasDayNumber(path(3), day3AfterTomorrow)) Then
 
                     Dim include As Boolean = False
 
@@ -268,10 +267,10 @@ Partial Public Class MyTreeView
                 (InStr(node.Text.ToUpper, "TROT") <> 0 Or InStr(node.Text.ToUpper, "PACE") <> 0) And _
                 Not IsNothing(node.bfEvent.startTime) Then
 
-                If isDayNumberIn(path(3), todayDate) Or _
-                    (isDayNumberIn(path(3), todayDate) Or isDayNumberIn(path(3), nextDay) Or _
-                       isDayNumberIn(path(3), yesterdayDate) Or isDayNumberIn(path(3), dayAfterTomorrow) Or _
-                    isDayNumberIn(path(3), day3AfterTomorrow)) Then
+                If hasDayNumber(path(3), todayDate) Or _
+                    (hasDayNumber(path(3), todayDate) Or hasDayNumber(path(3), nextDay) Or _
+                       hasDayNumber(path(3), yesterdayDate) Or hasDayNumber(path(3), dayAfterTomorrow) Or _
+                    hasDayNumber(path(3), day3AfterTomorrow)) Then
 
                     Dim include As Boolean = False
 
@@ -346,10 +345,10 @@ Partial Public Class MyTreeView
                         path.Length = 4 And _
                      Not IsNothing(node.bfEvent.startTime) Then
 
-                        If isDayNumberIn(path(3), todayDate) Or _
-                            (isDayNumberIn(path(3), todayDate) Or isDayNumberIn(path(3), nextDay) Or _
-                               isDayNumberIn(path(3), yesterdayDate) Or isDayNumberIn(path(3), dayAfterTomorrow) Or _
-                               isDayNumberIn(path(3), day3AfterTomorrow)) Then
+                        If hasDayNumber(path(3), todayDate) Or _
+                            (hasDayNumber(path(3), todayDate) Or hasDayNumber(path(3), nextDay) Or _
+                               hasDayNumber(path(3), yesterdayDate) Or hasDayNumber(path(3), dayAfterTomorrow) Or _
+                               hasDayNumber(path(3), day3AfterTomorrow)) Then
                             Dim include As Boolean = False
 
                             If options = "A" Then
@@ -408,9 +407,5 @@ Partial Public Class MyTreeView
             Case Else
                 Return Nothing
         End Select
-    End Function
-
-    Private Function isDayNumberIn(ByVal segment As String, ByVal dayNumber As String) As Boolean
-        Return Regex.IsMatch(segment, "(?<!\d)" & dayNumber & "(?!\d)")
     End Function
 End Class

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Text.RegularExpressions
 Imports Newtonsoft
 Imports Betting_Assistant.HorseRacing_BzApi
 Imports Betting_Assistant.HorseRacing_PuntingForm
@@ -79,7 +78,7 @@ Partial Public Class MyTreeView
                 ' Matching is a whole-number test on the fourth path segment, not a date parse.
                 ' Day 5 becomes "5", which must stand alone as a number, so "15" or "25" do not match. The first operand
                 ' repeats inside the brackets, so only the five day checks decide.
-                If segmentHasDayNumber(nodesplit(3), todayDayIs) Or (segmentHasDayNumber(nodesplit(3), todayDayIs) Or segmentHasDayNumber(nodesplit(3), tomorrowDayIs) Or segmentHasDayNumber(nodesplit(3), yesterdayDayIs) Or segmentHasDayNumber(nodesplit(3), twoDaysHenceDayIs) Or segmentHasDayNumber(nodesplit(3), threeDaysHenceDayIs)) Then
+                If hasDayNumber(nodesplit(3), todayDayIs) Or (hasDayNumber(nodesplit(3), todayDayIs) Or hasDayNumber(nodesplit(3), tomorrowDayIs) Or hasDayNumber(nodesplit(3), yesterdayDayIs) Or hasDayNumber(nodesplit(3), twoDaysHenceDayIs) Or hasDayNumber(nodesplit(3), threeDaysHenceDayIs)) Then
                     '-----------------------------------------------------------------
 
                     Dim foundDate As Boolean = False
@@ -138,11 +137,6 @@ Partial Public Class MyTreeView
         ' reduced list.
         Return apiObj.filterByMarketType(listOfMarketsFiltered, marketType, country)
 
-    End Function
-
-    Private Function segmentHasDayNumber(segment As String, dayIs As String) As Boolean
-        If segment Is Nothing Then Return False
-        Return Regex.IsMatch(segment, "(?<!\d)0?" & Regex.Escape(dayIs) & "(?!\d)")
     End Function
 
     ''' <summary>

@@ -1,6 +1,5 @@
 Imports System.Net.NetworkInformation
 Imports System.IO
-Imports System.Text.RegularExpressions
 Imports System.Web
 Imports System.Data.SqlClient
 Imports System.Threading.Timer
@@ -74,7 +73,7 @@ Partial Public Class MyTreeView
             ' segments keeps pathNodes(3), the last segment, in range below.
             If (InStr(valObj.path.ToUpper, "GREYHOUND RACING") <> 0) And ((InStr(valObj.path.ToUpper, "TRP") <> 0) Or (InStr(valObj.path.ToUpper, "RPGTV") <> 0)) And pathNodes.Length = 4 And Not IsNothing(valObj.bfEvent.startTime) Then
                 'is a UK Greyhounds market
-                If containsDayNumber(pathNodes(3), day) Or (containsDayNumber(pathNodes(3), day) Or containsDayNumber(pathNodes(3), nextDay) Or containsDayNumber(pathNodes(3), lastDay) Or containsDayNumber(pathNodes(3), nextNextDay) Or containsDayNumber(pathNodes(3), nextNextNextDay)) Then
+                If hasDayNumber(pathNodes(3), day) Or (hasDayNumber(pathNodes(3), day) Or hasDayNumber(pathNodes(3), nextDay) Or hasDayNumber(pathNodes(3), lastDay) Or hasDayNumber(pathNodes(3), nextNextDay) Or hasDayNumber(pathNodes(3), nextNextNextDay)) Then
                     Dim addThis As Boolean = False
                     If options = "A" Then addThis = True
                     ' Neither this test nor the "A" check ever sets addThis back to False. So with
@@ -157,7 +156,7 @@ Partial Public Class MyTreeView
             If (InStr(valObj.path.ToUpper, "GREYHOUND RACING") <> 0) And (InStr(valObj.path.ToUpper, "EVENING CARDS") <> 0) And pathNodes.Length = 4 And Not IsNothing(valObj.bfEvent.startTime) Then
                 'is a UK Greyhounds market
 
-                If containsDayNumber(pathNodes(3), day) Or (containsDayNumber(pathNodes(3), day) Or containsDayNumber(pathNodes(3), nextDay) Or containsDayNumber(pathNodes(3), lastDay) Or containsDayNumber(pathNodes(3), nextNextDay) Or containsDayNumber(pathNodes(3), nextNextNextDay)) Then
+                If hasDayNumber(pathNodes(3), day) Or (hasDayNumber(pathNodes(3), day) Or hasDayNumber(pathNodes(3), nextDay) Or hasDayNumber(pathNodes(3), lastDay) Or hasDayNumber(pathNodes(3), nextNextDay) Or hasDayNumber(pathNodes(3), nextNextNextDay)) Then
                     Dim addThis As Boolean = False
                     If options = "A" Then addThis = True
                     ' As in getAllUKGreyhoundsWinBags, "A" and this setting can only turn addThis
@@ -232,7 +231,7 @@ Partial Public Class MyTreeView
             pathNodes = Split(valObj.path, "\")
             If (InStr(valObj.path.ToUpper, "GREYHOUND RACING") <> 0) And (InStr(valObj.path.ToUpper, "MORNING CARDS") <> 0) And pathNodes.Length = 4 And Not IsNothing(valObj.bfEvent.startTime) Then
                 'is a UK Greyhounds market
-                If containsDayNumber(pathNodes(3), day) Or (containsDayNumber(pathNodes(3), day) Or containsDayNumber(pathNodes(3), nextDay) Or containsDayNumber(pathNodes(3), lastDay) Or containsDayNumber(pathNodes(3), nextNextDay) Or containsDayNumber(pathNodes(3), nextNextNextDay)) Then
+                If hasDayNumber(pathNodes(3), day) Or (hasDayNumber(pathNodes(3), day) Or hasDayNumber(pathNodes(3), nextDay) Or hasDayNumber(pathNodes(3), lastDay) Or hasDayNumber(pathNodes(3), nextNextDay) Or hasDayNumber(pathNodes(3), nextNextNextDay)) Then
                     Dim addThis As Boolean = False
                     If options = "A" Then addThis = True
                     ' As in getAllUKGreyhoundsWinBags, "A" and this setting can only turn addThis
@@ -305,7 +304,7 @@ Partial Public Class MyTreeView
             pathNodes = Split(valObj.path, "\")
             If (InStr(valObj.path.ToUpper, "GREYHOUND RACING") <> 0) And (InStr(valObj.path.ToUpper, "AFTERNOON CARDS") <> 0) And pathNodes.Length = 4 And Not IsNothing(valObj.bfEvent.startTime) Then
                 'is a UK Greyhounds market
-                If containsDayNumber(pathNodes(3), day) Or (containsDayNumber(pathNodes(3), day) Or containsDayNumber(pathNodes(3), nextDay) Or containsDayNumber(pathNodes(3), lastDay) Or containsDayNumber(pathNodes(3), nextNextDay) Or containsDayNumber(pathNodes(3), nextNextNextDay)) Then
+                If hasDayNumber(pathNodes(3), day) Or (hasDayNumber(pathNodes(3), day) Or hasDayNumber(pathNodes(3), nextDay) Or hasDayNumber(pathNodes(3), lastDay) Or hasDayNumber(pathNodes(3), nextNextDay) Or hasDayNumber(pathNodes(3), nextNextNextDay)) Then
                     Dim addThis As Boolean = False
                     If options = "A" Then addThis = True
                     ' As in getAllUKGreyhoundsWinBags, "A" and this setting can only turn addThis
@@ -329,10 +328,6 @@ Partial Public Class MyTreeView
             End If
         Next
         Return apiObj.filterByMarketType(returnNode, Chr(34) & "WIN" & Chr(34), Chr(34) & "GB" & Chr(34))
-    End Function
-
-    Private Function containsDayNumber(ByVal text As String, ByVal dayNum As String) As Boolean
-        Return Regex.IsMatch(text, "(?<!\d)0?" & Regex.Escape(dayNum) & "(?!\d)")
     End Function
 
 End Class
