@@ -144,36 +144,7 @@ Partial Public Class Excel
     Public Sub excelLogBackground(action As String, errorMsg As String)
         Dim t As New Thread(Sub() excelLog(action, errorMsg))
         t.IsBackground = True
-        excelLogAction = action
-        excelLogMsg = errorMsg
         t.Start()
-    End Sub
-    Private Sub excelLogThread()
-        Try
-            SyncLock tb.excelLogTable
-                If tb.excelLogTable.Columns.Count = 0 Then
-                    tb.excelLogTable.Columns.Add("time", GetType(DateTime))
-                    tb.excelLogTable.Columns.Add("action")
-                    tb.excelLogTable.Columns.Add("errorMsg")
-                End If
-                Dim trace As Boolean = False
-                If IsNothing(lastExcelLogTime) Then
-                    trace = True
-                ElseIf DateDiff(DateInterval.Second, lastExcelLogTime, Now) >= 10 Then
-                    trace = True
-                End If
-                If trace Then
-                    Dim xx(2) As Object
-                    xx(0) = Now
-                    lastExcelLogTime = Now
-                    xx(1) = excelLogAction
-                    xx(2) = excelLogMsg
-                    tb.excelLogTable.Rows.Add(xx)
-                    If tb.excelLogTable.Rows.Count > 10000 Then tb.excelLogTable.Rows(0).Delete()
-                End If
-            End SyncLock
-        Catch ex As Exception
-        End Try
     End Sub
     ''' <summary>
     ''' Retries forever, 500 ms apart, while Excel reports it is busy. Any other error is logged as

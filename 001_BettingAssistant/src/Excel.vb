@@ -49,9 +49,6 @@ Partial Public Class Excel
 
     Dim exchAPI As New exchAPI
 
-    Private excelLogAction As String
-    Private excelLogMsg As String
-
     Private shouldChangeQuickPickWS As Boolean = True
 
     Private pricesData As New ArrayList
