@@ -118,7 +118,14 @@ Class spCell
             graphics.DrawString(Me.projectedSP, font1, Brushes.Black, cellBounds, stringFormat1)
 
             'grid lines: 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+
+            backBrush.Dispose()
+            layBrush.Dispose()
+            font1.Dispose()
+            stringFormat1.Dispose()
 
         Catch ex As Exception
         End Try
@@ -155,6 +162,7 @@ Class profitCell
     Private prevNumberOfWinners As Integer = -1
 
     Private lineMarket As Boolean
+    Private prevLineMarket As Boolean
 
     Public Sub New()
     End Sub
@@ -189,7 +197,7 @@ Class profitCell
 
         ' Compared before the prev fields are overwritten below. Swapping the two blocks would
         ' stop every repaint.
-        If (unmatched <> prevUnmatched) Or (showPlaceMarketSelected <> prevShowPlaceMarketSelected) Or (liab <> prevLiab) Or (gridProfit <> prevGridProfit) Or (gridLiability <> prevGridLiability) Or (numberOfWinners <> prevNumberOfWinners) Then
+        If (unmatched <> prevUnmatched) Or (showPlaceMarketSelected <> prevShowPlaceMarketSelected) Or (liab <> prevLiab) Or (gridProfit <> prevGridProfit) Or (gridLiability <> prevGridLiability) Or (numberOfWinners <> prevNumberOfWinners) Or (lineMarket <> prevLineMarket) Then
             DataGridView.InvalidateCell(Me)
         End If
 
@@ -199,6 +207,7 @@ Class profitCell
         prevGridProfit = gridProfit
         prevGridLiability = gridLiability
         prevNumberOfWinners = numberOfWinners
+        prevLineMarket = lineMarket
 
     End Sub
 
@@ -267,7 +276,13 @@ Class profitCell
             End If
 
             'grid lines: 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+
+            font1.Dispose()
+            font2.Dispose()
+            stringFormat1.Dispose()
 
         Catch ex As Exception
         End Try
@@ -385,12 +400,14 @@ Class levelProfitCell
                     ' Y=100 with height 20 it spans 108 to 121. It is drawn after the centred
                     ' total, so it overlaps that text.
                     Dim levelProfitBounds As New Rectangle(cellBounds.X, cellBounds.Bottom - 12, cellBounds.Width, 13)
+                    Dim font3 As New Font("Courier", 7)
 
                     If getVal(profit2) >= 0 Then
-                        graphics.DrawString(FormatNumber(getVal(profit2)), New Font("Courier", 7), Brushes.Black, levelProfitBounds, alignStringFormat1)
+                        graphics.DrawString(FormatNumber(getVal(profit2)), font3, Brushes.Black, levelProfitBounds, alignStringFormat1)
                     Else
-                        graphics.DrawString(FormatNumber(getVal(profit2)), New Font("Courier", 7), Brushes.Red, levelProfitBounds, alignStringFormat1)
+                        graphics.DrawString(FormatNumber(getVal(profit2)), font3, Brushes.Red, levelProfitBounds, alignStringFormat1)
                     End If
+                    font3.Dispose()
 
                 End If
 
@@ -401,11 +418,19 @@ Class levelProfitCell
                 ' Inset by 2 pixels for a 2-pixel pen. A cell at (0,0) sized 80x20 gives an
                 ' outline rectangle at (2,2) sized 77x17.
                 Dim bounds1 As New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, cellBounds.Width - 3, cellBounds.Height - 3)
-                graphics.DrawRectangle(New Pen(Color.Red, 2), bounds1)
+                Using hilitePen As New Pen(Color.Red, 2)
+                    graphics.DrawRectangle(hilitePen, bounds1)
+                End Using
             End If
 
             'grid lines: 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+
+            font1.Dispose()
+            stringFormat1.Dispose()
+            alignStringFormat1.Dispose()
 
         Catch ex As Exception
         End Try
@@ -516,12 +541,14 @@ Class altLevelProfitCell
 
                 If showIndividualProfit Then
                     Dim levelProfitBounds As New Rectangle(cellBounds.X, cellBounds.Bottom - 12, cellBounds.Width, 13)
+                    Dim font3 As New Font("Courier", 7)
 
                     If getVal(profit2) >= 0 Then
-                        graphics.DrawString(FormatNumber(getVal(profit2)), New Font("Courier", 7), Brushes.Black, levelProfitBounds, alignStringFormat1)
+                        graphics.DrawString(FormatNumber(getVal(profit2)), font3, Brushes.Black, levelProfitBounds, alignStringFormat1)
                     Else
-                        graphics.DrawString(FormatNumber(getVal(profit2)), New Font("Courier", 7), Brushes.Red, levelProfitBounds, alignStringFormat1)
+                        graphics.DrawString(FormatNumber(getVal(profit2)), font3, Brushes.Red, levelProfitBounds, alignStringFormat1)
                     End If
+                    font3.Dispose()
                 End If
 
             End If
@@ -529,11 +556,19 @@ Class altLevelProfitCell
             '############################################## HILITE ####################################################
             If hilite_ Then
                 Dim bounds1 As New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, cellBounds.Width - 3, cellBounds.Height - 3)
-                graphics.DrawRectangle(New Pen(Color.Red, 2), bounds1)
+                Using hilitePen As New Pen(Color.Red, 2)
+                    graphics.DrawRectangle(hilitePen, bounds1)
+                End Using
             End If
 
             'grid lines: 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+
+            font1.Dispose()
+            stringFormat1.Dispose()
+            alignStringFormat1.Dispose()
 
         Catch ex As Exception
         End Try
@@ -583,11 +618,18 @@ Class lay1000Cell
             '############################################## HILITE ####################################################
             If hilite_ Then
                 Dim bounds1 As New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, cellBounds.Width - 3, cellBounds.Height - 3)
-                graphics.DrawRectangle(New Pen(Color.Red, 2), bounds1)
+                Using hilitePen As New Pen(Color.Red, 2)
+                    graphics.DrawRectangle(hilitePen, bounds1)
+                End Using
             End If
 
             'grid lines: 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+
+            font2.Dispose()
+            stringFormat1.Dispose()
 
         Catch ex As Exception
         End Try
@@ -638,11 +680,18 @@ Class altLayStakeCell
             '############################################## HILITE ####################################################
             If hilite_ Then
                 Dim bounds1 As New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, cellBounds.Width - 3, cellBounds.Height - 3)
-                graphics.DrawRectangle(New Pen(Color.Red, 2), bounds1)
+                Using hilitePen As New Pen(Color.Red, 2)
+                    graphics.DrawRectangle(hilitePen, bounds1)
+                End Using
             End If
 
             'grid lines: 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+
+            font2.Dispose()
+            stringFormat1.Dispose()
 
         Catch ex As Exception
         End Try
@@ -705,7 +754,12 @@ Class reductionFactorCell
             ' FormatNumber with no digit count uses the regional default number of decimals.
             graphics.DrawString(FormatNumber(getVal(reductionFactor)), font1, Brushes.Black, cellBounds, stringFormat1)
 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+
+            font1.Dispose()
+            stringFormat1.Dispose()
 
         Catch ex As Exception
         End Try
