@@ -43,13 +43,14 @@ Class horseNotesCell
 
             graphics.FillRectangle(backBrush, cellBounds)
 
-            Dim f As New StringFormat
-            f.Alignment = StringAlignment.Center
-            f.LineAlignment = StringAlignment.Center
+            Using f As New StringFormat, fnt As New Font("Arial", 10), gridPen As New Pen(DataGridView.GridColor)
+                f.Alignment = StringAlignment.Center
+                f.LineAlignment = StringAlignment.Center
 
-            graphics.DrawString(notes, New Font("Arial", 10), Brushes.Black, cellBounds, f)
+                graphics.DrawString(notes, fnt, Brushes.Black, cellBounds, f)
 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -109,6 +110,8 @@ Class toteDividendCell
             Dim foreBrush As SolidBrush = Brushes.Black
             Dim backBrush2 As SolidBrush = Brushes.White
             Dim foreBrush2 As SolidBrush = Brushes.Black
+            Dim ourIndex As Integer = rowIndex
+            If tb.gridSortOrder.SelectedIndex <> 0 Then ourIndex = CInt(Val(tb.BetsData.DefaultView.Item(rowIndex)("index").ToString))
 
             ' The cell is split into three equal columns. For example, a width of 100 gives 33
             ' each, placed at X, X+33 and X+66.
@@ -130,10 +133,10 @@ Class toteDividendCell
                     ' Place rankings are checked after win rankings, so a place top-two highlight
                     ' overrides a win highlight. Red marks the first entry and orange the second,
                     ' and the Count guards cover races with fewer than two dividends.
-                    If tb.sortedDividends.Count > 0 AndAlso tb.sortedDividends(0).oddsIndex = rowIndex Then backBrush = Brushes.Red
-                    If tb.sortedDividends.Count > 1 AndAlso tb.sortedDividends(1).oddsIndex = rowIndex Then backBrush = Brushes.Orange
-                    If tb.sortedDividendsPlace.Count > 0 AndAlso tb.sortedDividendsPlace(0).oddsIndex = rowIndex Then backBrush = Brushes.Red
-                    If tb.sortedDividendsPlace.Count > 1 AndAlso tb.sortedDividendsPlace(1).oddsIndex = rowIndex Then backBrush = Brushes.Orange
+                    If tb.sortedDividends.Count > 0 AndAlso tb.sortedDividends(0).oddsIndex = ourIndex Then backBrush = Brushes.Red
+                    If tb.sortedDividends.Count > 1 AndAlso tb.sortedDividends(1).oddsIndex = ourIndex Then backBrush = Brushes.Orange
+                    If tb.sortedDividendsPlace.Count > 0 AndAlso tb.sortedDividendsPlace(0).oddsIndex = ourIndex Then backBrush = Brushes.Red
+                    If tb.sortedDividendsPlace.Count > 1 AndAlso tb.sortedDividendsPlace(1).oddsIndex = ourIndex Then backBrush = Brushes.Orange
 
                     ' Status 2 gets white text and status 3 gets blue. Both share the same
                     ' background rules above.
@@ -155,10 +158,10 @@ Class toteDividendCell
                 Case 2, 3 ' winner settled
                     backBrush2 = Brushes.Pink
 
-                    If tb.sortedDividends2.Count > 0 AndAlso tb.sortedDividends2(0).oddsIndex = rowIndex Then backBrush2 = Brushes.Red
-                    If tb.sortedDividends2.Count > 1 AndAlso tb.sortedDividends2(1).oddsIndex = rowIndex Then backBrush2 = Brushes.Orange
-                    If tb.sortedDividendsPlace2.Count > 0 AndAlso tb.sortedDividendsPlace2(0).oddsIndex = rowIndex Then backBrush2 = Brushes.Red
-                    If tb.sortedDividendsPlace2.Count > 1 AndAlso tb.sortedDividendsPlace2(1).oddsIndex = rowIndex Then backBrush2 = Brushes.Orange
+                    If tb.sortedDividends2.Count > 0 AndAlso tb.sortedDividends2(0).oddsIndex = ourIndex Then backBrush2 = Brushes.Red
+                    If tb.sortedDividends2.Count > 1 AndAlso tb.sortedDividends2(1).oddsIndex = ourIndex Then backBrush2 = Brushes.Orange
+                    If tb.sortedDividendsPlace2.Count > 0 AndAlso tb.sortedDividendsPlace2(0).oddsIndex = ourIndex Then backBrush2 = Brushes.Red
+                    If tb.sortedDividendsPlace2.Count > 1 AndAlso tb.sortedDividendsPlace2(1).oddsIndex = ourIndex Then backBrush2 = Brushes.Orange
 
                     If dividendStatus2 = 2 Then
                         foreBrush2 = Brushes.White
@@ -169,22 +172,23 @@ Class toteDividendCell
             End Select
             graphics.FillRectangle(backBrush2, r2)
 
-            Dim f As New StringFormat
-            f.Alignment = StringAlignment.Center
-            f.LineAlignment = StringAlignment.Center
+            Using f As New StringFormat, fnt As New Font("Arial", 10), gridPen As New Pen(DataGridView.GridColor)
+                f.Alignment = StringAlignment.Center
+                f.LineAlignment = StringAlignment.Center
 
-            graphics.DrawString(FormatNumber(dividend, 2), New Font("Arial", 10), Brushes.Black, r, f)
-            ' The second and third amounts are drawn only once their status is 2 or 3. Before
-            ' that, the coloured background shows alone.
-            If dividendStatus = 2 Or dividendStatus = 3 Then
-                graphics.DrawString(FormatNumber(dividend1, 3), New Font("Arial", 10), foreBrush, r1, f)
-            End If
-            If dividendStatus2 = 2 Or dividendStatus2 = 3 Then
-                graphics.DrawString(FormatNumber(dividend2, 3), New Font("Arial", 10), foreBrush2, r2, f)
-            End If
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), r)
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), r1)
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), r2)
+                graphics.DrawString(FormatNumber(dividend, 2), fnt, Brushes.Black, r, f)
+                ' The second and third amounts are drawn only once their status is 2 or 3. Before
+                ' that, the coloured background shows alone.
+                If dividendStatus = 2 Or dividendStatus = 3 Then
+                    graphics.DrawString(FormatNumber(dividend1, 3), fnt, foreBrush, r1, f)
+                End If
+                If dividendStatus2 = 2 Or dividendStatus2 = 3 Then
+                    graphics.DrawString(FormatNumber(dividend2, 3), fnt, foreBrush2, r2, f)
+                End If
+                graphics.DrawRectangle(gridPen, r)
+                graphics.DrawRectangle(gridPen, r1)
+                graphics.DrawRectangle(gridPen, r2)
+            End Using
         Catch ex As Exception
         End Try
     End Sub
