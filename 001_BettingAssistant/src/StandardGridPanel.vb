@@ -369,7 +369,7 @@ Public Class StandardGridPanel
             runnersWinnersLabel.BackColor = topPanel.BackColor
             runnersWinnersLabel.ForeColor = marketLabel.ForeColor
             marketLabel.marketName = tb.currentMarket
-            soccerScore = ""
+            If IsNothing(soccerScore) Then soccerScore = ""
             If soccerScoreTime <> 0 Then
                 marketLabel.soccerScore = soccerScore & " " & soccerScoreTime.ToString & """" & soccerScorePeriod.ToString & " " & soccerScorer
             Else
@@ -756,15 +756,18 @@ Public Class StandardGridPanel
             req.CookieContainer.Add(cookies)
             req.Timeout = timeOut
             req.ReadWriteTimeout = timeOut
-            Dim resp As Net.HttpWebResponse = req.GetResponse
-            Dim stream As New IO.StreamReader(resp.GetResponseStream)
-            Dim ret As String = stream.ReadToEnd
-            stream.Close()
-            resp.Close()
-            Return ret
+            Using resp As Net.HttpWebResponse = req.GetResponse
+                Using stream As New IO.StreamReader(resp.GetResponseStream)
+                    Dim ret As String = stream.ReadToEnd
+                    stream.Close()
+                    resp.Close()
+                    Return ret
+                End Using
+            End Using
         Catch ex As Net.WebException
             ' Web failures are logged and return an empty string. Other exceptions reach the
             ' caller.
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             logDiagnostic(Nothing, ex.ToString, Nothing)
             Return ""
         End Try
