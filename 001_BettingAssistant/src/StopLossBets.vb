@@ -90,12 +90,12 @@ Public Class StopLossBets
         Dim nextOdds As Decimal = lastPriceMatched(bet.selecIdx)
         Dim i As Integer
         If bet.offset > 0 Then
-            For i = 0 To bet.offset
+            For i = 1 To bet.offset
                 nextOdds = getNextOdds(nextOdds, tb.binaryMarket, tb.asianMarket)
             Next
         End If
         If bet.offset < 0 Then
-            For i = 0 To Math.Abs(bet.offset)
+            For i = 1 To Math.Abs(bet.offset)
                 nextOdds = getPrevOdds(nextOdds, tb.binaryMarket, tb.asianMarket)
             Next
         End If
