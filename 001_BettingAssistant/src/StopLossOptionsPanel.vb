@@ -234,9 +234,13 @@ Public Class StopLossOptionsPanel
             If Not IsNothing(tb_) Then
 
                 If IsNothing(tb_.parentTabPage) Then
-                    ' In odds mode this still shows the tick count, because stopLoss reads Ticks.
+                    ' In odds mode this shows the odds level instead of the tick count.
                     If tb_.stopLossOptionsPanel.stopLoss <> 0 Then
-                        MainForm.StatusBarPanel5.Text = "Stop loss: " & tb_.stopLossOptionsPanel.stopLoss
+                        If tb_.stopLossOptionsPanel.RadioButton2.Checked = True Then
+                            MainForm.StatusBarPanel5.Text = "Stop loss: " & tb_.stopLossOptionsPanel.stopLossOdds
+                        Else
+                            MainForm.StatusBarPanel5.Text = "Stop loss: " & tb_.stopLossOptionsPanel.stopLoss
+                        End If
                     Else
                         MainForm.StatusBarPanel5.Text = "Stop loss: off"
                     End If
