@@ -58,8 +58,8 @@ Public Class TraceExtension
         Dim bytes As Byte() = New Byte(1024) {}
         Dim byteCount As Integer = 0
 
-        ' Copying always starts at position 0, so the source must be seekable.
-        fromStream.Position = 0
+        ' A seekable source is copied from position 0; a network stream is read from where it is.
+        If fromStream.CanSeek Then fromStream.Position = 0
         Do
             byteCount = fromStream.Read(bytes, 0, bytes.Length)
             If byteCount > 0 Then
