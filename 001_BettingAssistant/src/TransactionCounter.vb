@@ -91,13 +91,13 @@ Public Class TransactionCounter
             Dim transVal As Integer = 0
 
             Dim day As DateTime = Now
-            Dim placeResp As PlaceBetsResp = Nothing
-            Dim updateResp As UpdateBetsResp = Nothing
+            Dim placeResp As PlaceBetsResp = TryCast(reqResp, PlaceBetsResp)
+            Dim updateResp As UpdateBetsResp = TryCast(reqResp, UpdateBetsResp)
 
-            If IsNothing(betDescription) And Not IsNothing(placeResp) Then
+            If IsNothing(betDescription) AndAlso Not IsNothing(placeResp) AndAlso Not IsNothing(placeResp.betResults) Then
                 ReDim betDescription(placeResp.betResults.Length - 1)
             End If
-            If IsNothing(betDescription) And Not IsNothing(updateResp) Then
+            If IsNothing(betDescription) AndAlso Not IsNothing(updateResp) AndAlso Not IsNothing(updateResp.betResults) Then
                 ReDim betDescription(updateResp.betResults.Length - 1)
             End If
 
@@ -113,14 +113,15 @@ Public Class TransactionCounter
                             id = "N/A"
                         End If
                         ' betDescription must have at least as many entries as there are results.
-                        ' A Nothing or short array throws, leaving the rows already added and
-                        ' skipping the count update.
+                        ' A short array throws, leaving the rows already added and skipping the
+                        ' count update.
                         addTransLog(0, Now, id, betDescription(count), placeResp.betResults(count).resultCode.ToString, responseTime)
                     Next
                 Else 'we had an error
                     ' With no per-bet results, every element of the request is logged and counted
                     ' against the response's single error code.
                     If Not IsNothing(req) Then
+                        If IsNothing(betDescription) Then ReDim betDescription(req.Length - 1)
                         transVal += req.Length
                         For count = 0 To req.Length - 1
                             addTransLog(0, Now, "N/A", betDescription(count), placeResp.errorCode.ToString, responseTime)
