@@ -207,6 +207,10 @@ Public Class Turftrax
         AddHandler tb.marketLoaded, AddressOf marketLoaded
     End Sub
 
+    Private Sub Turftrax_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        RemoveHandler tb.marketLoaded, AddressOf marketLoaded
+    End Sub
+
     Private Sub marketLoaded()
         Me.Text = tb.currentMarket
     End Sub
