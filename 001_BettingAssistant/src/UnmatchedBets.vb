@@ -19,6 +19,7 @@ Public Class UnmatchedBets
     Private stakesSav() As Decimal 'stake values recorded when form is first shown, then updated when bets are updated.
     Private odds() As myNumericUpdown
     Private oddsSav() As Decimal
+    Private oddsOld() As Decimal 'last odds value seen by oddsChanged for each row
     Private profit() As Label
     Private oldValue As Decimal
     Private tb As betfairTabPage
@@ -58,8 +59,8 @@ Public Class UnmatchedBets
             If Not IsNothing(cancelButtons) Then
 
 
-                ' Disposing each control also removes it from Panel4, and the array slots are
-                ' overwritten from index 0 below.
+                ' Disposing each control also removes it from Panel4, and the arrays are then
+                ' emptied and refilled from index 0 below.
                 For i = 0 To cancelButtons.Length - 1
                     cancelButtons(i).Dispose()
                     betRefs(i).Dispose()
@@ -68,6 +69,12 @@ Public Class UnmatchedBets
                     profit(i).Dispose()
                     noLabels = False
                 Next
+                noLabels = False
+                ReDim cancelButtons(-1)
+                ReDim betRefs(-1)
+                ReDim stakes(-1)
+                ReDim odds(-1)
+                ReDim profit(-1)
             End If
             ' Each listed row becomes one line of controls. j is its index in all five arrays and
             ' the suffix of its control names, and -1 means no row was listed.
@@ -94,6 +101,7 @@ Public Class UnmatchedBets
                     ReDim Preserve stakes(j)
                     ReDim Preserve odds(j)
                     ReDim Preserve profit(j)
+                    ReDim Preserve oddsOld(j)
 
 
                     cancelButtons(j) = New Label
@@ -216,6 +224,7 @@ Public Class UnmatchedBets
                         End If
                         .Value = getVal(tb.BetsManData.Rows(i).Item("Odds").ToString)
                         oldValue = getVal(tb.BetsManData.Rows(i).Item("Odds").ToString)
+                        oddsOld(j) = oldValue
                         If Not tb.binaryMarket Then
                             If Not tb.asianMarket And Not tb.lineMarket Then
                                 ' The increment follows the price band of the current odds, e.g.
@@ -397,6 +406,7 @@ Public Class UnmatchedBets
         Dim nameWords() As String = Split(myNum.Name, "_")
         ' The row index is the number after "_" in the control name set in showBets.
         Dim index As Integer = CInt(Val(nameWords(1)))
+        oldValue = oddsOld(index)
 
         If Not tb.binaryMarket Then
             If Not tb.asianMarket And Not tb.lineMarket Then
@@ -464,9 +474,10 @@ Public Class UnmatchedBets
             myNum.Increment = 0.1D
         End If
 
-        ' oldValue is one field for the whole form. It holds the value this handler last left or,
-        ' after a rebuild, the last listed row's odds.
+        ' oldValue is loaded from this row's entry in oddsOld, which holds the value this handler
+        ' last left for the row or, after a rebuild, the row's odds.
         oldValue = CDec(myNum.Value)
+        oddsOld(index) = oldValue
         If Not tb.binaryMarket Then
             profit(index).Text = Format(getVal(stakes(index).Text) * (myNum.Value - 1), "0.00")
         Else
