@@ -8,6 +8,7 @@ Public Class UpdateRaceDetails
     Public Sub requestRefresh(ByVal marketId As String)
         Try
             If Not updating Then
+                updating = True
                 Dim thr As New Threading.Thread(AddressOf listRaceDetailsThread)
                 thr.IsBackground = True
                 thr.Start(marketId)
@@ -29,6 +30,7 @@ Public Class UpdateRaceDetails
             ' failed, status is an empty string.
             MainForm.Invoke(d, New String() {marketId, resp})
         Catch ex As Exception
+            updating = False
         End Try
     End Sub
 
