@@ -6,12 +6,12 @@ Public Class VolumeInfo
     Public totalBspLiabilityMatchedAmount As Decimal
 
     ''' <summary>
-    ''' Sorts by odds; anything other than myVolumeInfo is compared directly against odds, such as a
+    ''' Sorts by odds; anything other than VolumeInfo is compared directly against odds, such as a
     ''' plain Decimal.
     ''' </summary>
     Public Function CompareTo(ByVal obj As Object) As Integer Implements IComparable.CompareTo
-        If TypeOf obj Is myVolumeInfo Then
-            Return odds.CompareTo(obj.odds)
+        If TypeOf obj Is VolumeInfo Then
+            Return odds.CompareTo(DirectCast(obj, VolumeInfo).odds)
         Else
             Return odds.CompareTo(obj)
         End If
