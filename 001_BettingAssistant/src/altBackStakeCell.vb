@@ -22,18 +22,22 @@ Class altBackStakeCell
     Protected Overrides Sub Paint(graphics As Graphics, clipBounds As Rectangle, cellBounds As Rectangle, rowIndex As Integer, cellState As DataGridViewElementStates, value As Object, formattedValue As Object, errorText As String, cellStyle As DataGridViewCellStyle, advancedBorderStyle As DataGridViewAdvancedBorderStyle, paintParts As DataGridViewPaintParts)
 
         Try
-            Dim f As New Font("Arial", 10)
-            Dim s As New StringFormat
-            s.Alignment = StringAlignment.Center
-            s.LineAlignment = StringAlignment.Center
-            graphics.FillRectangle(Brushes.Blue, cellBounds)
-            graphics.DrawString(My.Settings.altBackStake.ToString(), f, Brushes.White, cellBounds, s)
+            Using f As New Font("Arial", 10), s As New StringFormat
+                s.Alignment = StringAlignment.Center
+                s.LineAlignment = StringAlignment.Center
+                graphics.FillRectangle(Brushes.Blue, cellBounds)
+                graphics.DrawString(My.Settings.altBackStake.ToString(), f, Brushes.White, cellBounds, s)
+            End Using
             If hilite_ Then
                 ' Inset 2 px so the 2 px pen stays inside the grid line drawn afterwards.
                 Dim r As New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, cellBounds.Width - 3, cellBounds.Height - 3)
-                graphics.DrawRectangle(New Pen(Color.Red, 2), r)
+                Using redPen As New Pen(Color.Red, 2)
+                    graphics.DrawRectangle(redPen, r)
+                End Using
             End If
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
 
         Catch ex As Exception
 
