@@ -51,8 +51,7 @@ Class avgLastPriceCell
 
         Try
 
-            Dim font As New Font("Arial", 8)
-            Dim s As New StringFormat()
+            Using font As New Font("Arial", 8), s As New StringFormat()
             s.Alignment = StringAlignment.Center
             s.LineAlignment = StringAlignment.Center
 
@@ -62,7 +61,10 @@ Class avgLastPriceCell
 
             'Draw text and border of cell.
             graphics.DrawString(FormatNumber(getVal(lastPrice), -1), font, Brushes.Black, cellBounds, s)
-            graphics.DrawRectangle(New Pen(Me.DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(Me.DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+            End Using
 
         Catch ex As Exception
 
