@@ -35,13 +35,13 @@ Class backStakeCell
     Protected Overrides Sub Paint(graphics As Graphics, clipBounds As Rectangle, cellBounds As Rectangle, rowIndex As Integer, cellState As DataGridViewElementStates, value As Object, formattedValue As Object, errorText As String, cellStyle As DataGridViewCellStyle, advancedBorderStyle As DataGridViewAdvancedBorderStyle, paintParts As DataGridViewPaintParts)
 
         Try
-            Dim f As New Font("Arial", 8)
-            Dim s As New StringFormat
-            s.Alignment = StringAlignment.Center
-            s.LineAlignment = StringAlignment.Center
-            graphics.FillRectangle(Brushes.White, cellBounds)
-            graphics.DrawString(stake, f, Brushes.Blue, cellBounds, s)
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using f As New Font("Arial", 8), s As New StringFormat, p As New Pen(DataGridView.GridColor)
+                s.Alignment = StringAlignment.Center
+                s.LineAlignment = StringAlignment.Center
+                graphics.FillRectangle(Brushes.White, cellBounds)
+                graphics.DrawString(stake, f, Brushes.Blue, cellBounds, s)
+                graphics.DrawRectangle(p, cellBounds)
+            End Using
 
         Catch ex As Exception
 
