@@ -76,6 +76,7 @@ Public Class BetdaqStream
 			' never gives up.
 			Do
 				keepTrying = False
+				If betdaqSocket IsNot Nothing Then betdaqSocket.Dispose()
 				betdaqSocket = New ClientWebSocket()
 
 				cancelToken = New CancellationToken()
@@ -153,11 +154,13 @@ Public Class BetdaqStream
 
 			Dim buffer = New Byte(8191) {}
 			Dim arrayBuff As New ArraySegment(Of Byte)(buffer)
+			Dim utf8Dec As Decoder = Encoding.UTF8.GetDecoder()
 			Do
 				result = betdaqSocket.ReceiveAsync(arrayBuff, cancelToken)
 				result.Wait()
-				Dim rStr As String = System.Text.Encoding.UTF8.GetString(buffer, 0, result.Result.Count)
-				l = rStr.Length
+				Dim rChars As Char() = New Char(Encoding.UTF8.GetMaxCharCount(result.Result.Count)) {}
+				Dim rStr As String = New String(rChars, 0, utf8Dec.GetChars(buffer, 0, result.Result.Count, rChars, 0, result.Result.EndOfMessage))
+				l = result.Result.Count
 				' A message is complete only when EndOfMessage is set. Earlier fragments collect
 				' in sb until then. A receive with zero bytes ends the loop.
 				If l > 0 And result.Result.EndOfMessage Then
@@ -443,11 +446,15 @@ Public Class BetdaqStream
 								Case "1"
 									selectionId = priceStrs(1)
 									If messageType = "T" Then
-										selection = New AAPI_Selection
-										selection.selectionId = selectionId
+										If prices.selections.ContainsKey(selectionId) Then
+											selection = prices.selections(selectionId)
+										Else
+											selection = New AAPI_Selection
+											selection.selectionId = selectionId
+											prices.selections.Add(selectionId, selection)
+										End If
 										selection.backOdds.Clear()
 										selection.layOdds.Clear()
-										prices.selections.Add(selectionId, selection)
 									Else
 										If prices.selections.ContainsKey(selectionId) Then
 											selection = prices.selections(selectionId)
@@ -627,9 +634,10 @@ Public Class BetdaqStream
 					Case "2"
 						rPeriod = Val(splits(1))
 						If rPeriod <> 0 Then
-							' This dialog runs on the input thread while it holds marketCacheSync.
-							' All message processing and cache readers wait until it is dismissed.
-							MsgBox("Data will not be pushed instantly. The refresh period is " & rPeriod & " ms", MsgBoxStyle.Exclamation)
+							' This dialog is posted to the UI thread, so the input thread does not
+							' wait for it to be dismissed.
+							Dim rMsg As String = "Data will not be pushed instantly. The refresh period is " & rPeriod & " ms"
+							MainForm.BeginInvoke(Sub() MsgBox(rMsg, MsgBoxStyle.Exclamation))
 						End If
 				End Select
 			Next
@@ -658,6 +666,7 @@ Public Class BetdaqStream
 					Else
 						prices = New AAPI_MarketPrices
 						prices.marketId = marketId
+						marketCache.Add(marketId, prices)
 					End If
 					prices.infoLoaded = True
 				Else
@@ -734,6 +743,7 @@ Public Class BetdaqStream
 					Else
 						prices = New AAPI_MarketPrices
 						prices.marketId = marketId
+						marketCache.Add(marketId, prices)
 					End If
 				Else
 					prices = marketCache.Item(marketId)
@@ -804,6 +814,7 @@ Public Class BetdaqStream
 				Else
 					prices = New AAPI_MarketPrices
 					prices.marketId = marketId
+					marketCache.Add(marketId, prices)
 				End If
 			Else
 				prices = marketCache.Item(marketId)
@@ -868,6 +879,7 @@ Public Class BetdaqStream
 					Else
 						prices = New AAPI_MarketPrices
 						prices.marketId = marketId
+						marketCache.Add(marketId, prices)
 					End If
 				Else
 					prices = marketCache.Item(marketId)
@@ -959,7 +971,8 @@ Public Class BetdaqStream
 							userName = ""
 							password = ""
 							betdaqSocket.CloseAsync(WebSocketCloseStatus.NormalClosure, "", CancellationToken.None)
-							MsgBox("Response: " & errorString, MsgBoxStyle.OkOnly, "Betdaq Stream Logon Error.")
+							Dim logonMsg As String = "Response: " & errorString
+							MainForm.BeginInvoke(Sub() MsgBox(logonMsg, MsgBoxStyle.OkOnly, "Betdaq Stream Logon Error."))
 						End If
 				End Select
 			Next
@@ -975,12 +988,12 @@ Public Class BetdaqStream
 				My.Settings.streamPrices = False
 				Exit Sub
 			End If
+			If userName = "" Or password = "" Then
+				' The dialog must run on the UI thread. This thread waits for it before it takes
+				' marketCacheSync.
+				MainForm.Invoke(Sub() showLoginDialog())
+			End If
 			SyncLock marketCacheSync
-				If userName = "" Or password = "" Then
-					' The dialog must run on the UI thread. This thread waits for it while still
-					' holding marketCacheSync.
-					MainForm.Invoke(Sub() showLoginDialog())
-				End If
 				If userName <> "" And password <> "" Then
 					Dim message As String = initBetdaqMessage(2, "")
 					message = addRecordToBetdaqMessage(message, 4, userName)
@@ -1115,10 +1128,14 @@ Public Class BetdaqStream
 				' This drops the trailing "~".
 				marketIds = Mid(marketIds, 1, Len(marketIds) - 1)
 				If connected.WaitOne(0) = False Then
-					If connecting = False Then
-						connecting = True
-						connect()
-					End If
+					Dim startConnect As Boolean = False
+					SyncLock marketCacheSync
+						If connecting = False Then
+							connecting = True
+							startConnect = True
+						End If
+					End SyncLock
+					If startConnect Then connect()
 					connected.WaitOne()
 				End If
 
@@ -1214,10 +1231,14 @@ Public Class BetdaqStream
 			Next
 			If m <> "" Then
 				If connected.WaitOne(0) = False Then
-					If connecting = False Then
-						connecting = True
-						connect()
-					End If
+					Dim startConnect As Boolean = False
+					SyncLock marketCacheSync
+						If connecting = False Then
+							connecting = True
+							startConnect = True
+						End If
+					End SyncLock
+					If startConnect Then connect()
 					connected.WaitOne()
 				End If
 
@@ -1261,14 +1282,16 @@ Public Class BetdaqStream
 		' The id is incremented before use, so after connect sets it to -1 the logon message gets
 		' 0. Only commands 9, 10, 14 and 20 are kept in requests, keyed by the id as a string,
 		' because only their responses are looked up by correlation id.
-		correlationId += 1
-		request.correlationId = correlationId
-		request.commandId = commandId
-		request.marketId = marketId
-		If commandId = 9 Or commandId = 10 Or commandId = 14 Or commandId = 20 Then
-			requests.Add(correlationId.ToString, request)
-		End If
-		Return addRecordToBetdaqMessage(r, 0, correlationId.ToString)
+		SyncLock marketCacheSync
+			correlationId += 1
+			request.correlationId = correlationId
+			request.commandId = commandId
+			request.marketId = marketId
+			If commandId = 9 Or commandId = 10 Or commandId = 14 Or commandId = 20 Then
+				requests.Add(correlationId.ToString, request)
+			End If
+			Return addRecordToBetdaqMessage(r, 0, correlationId.ToString)
+		End SyncLock
 	End Function
 	Private Function addRecordToBetdaqMessage(ByVal m As String, ByVal ordinal As Integer, ByVal v As String) As String
 		' Each record is SOH, the ordinal, STX, then the value. With correlationId at 4,
@@ -1447,7 +1470,7 @@ Public Class BetdaqStream
 												' own odds and the third prints 10. Amounts still
 												' held when the list ends are not printed.
 												If totalMatched < rollUpStakes Then
-													backStk = backStk + totalMatched
+													backStk = totalMatched
 												Else
 													backStk = 0
 													oddsCount = oddsCount + 1
@@ -1478,7 +1501,7 @@ Public Class BetdaqStream
 											totalMatched = layPrices(j).amount + layStk
 											If rStakesActive Then
 												If totalMatched < rollUpStakes Then
-													layStk = layStk + totalMatched
+													layStk = totalMatched
 												Else
 													layStk = 0
 													oddsCount = oddsCount + 1
