@@ -208,7 +208,9 @@ Partial Public Class betfairTabPage
                             If Not fieldBetEnableFillOrKill.Checked Then
                                 mb_fillKillDelay = Nothing
                             End If
-                            multiBet(mb_TickOffsetOriginRef, mb_market, mb_subMarket, mb_selec, mb_selecName, mb_betType, mb_Odds, mb_Stake, Nothing, mb_keepInPlay, mb_tickOffloadStopTrigger, mb_tickOffload_stopLoss, mb_tickOffloadStopLoss_stopLossOdds, mb_fillKillDelay, Nothing, "Last action: Layed field @ odds " & oddsInput.Text & " for " & currencySymbol & stakeInput.Text, True, Nothing, Nothing, runInBackground, False, Nothing, False)
+                            If c > 0 Then
+                                multiBet(mb_TickOffsetOriginRef, mb_market, mb_subMarket, mb_selec, mb_selecName, mb_betType, mb_Odds, mb_Stake, Nothing, mb_keepInPlay, mb_tickOffloadStopTrigger, mb_tickOffload_stopLoss, mb_tickOffloadStopLoss_stopLossOdds, mb_fillKillDelay, Nothing, "Last action: Layed field @ odds " & oddsInput.Text & " for " & currencySymbol & stakeInput.Text, True, Nothing, Nothing, runInBackground, False, Nothing, False)
+                            End If
                         Next
                     Else
                         'Use ladders information
@@ -515,7 +517,7 @@ Partial Public Class betfairTabPage
                 End If
             Next
         Catch ex As Exception
-
+            MsgBox("Dutch bet could not be placed: " & ex.Message, MsgBoxStyle.Exclamation, "Dutch bet")
         End Try
     End Sub
 
