@@ -18,8 +18,8 @@ Partial Public Class betfairTabPage
         Dim bError As Boolean = True
         Try
             Dim closedMarketIds As New ArrayList
-            If testExport Then closeExportFiles()
             If MainForm.TabControl1.TabCount > 1 Then
+                If testExport Then closeExportFiles()
                 closing = True
 
                 ' Raised after closing is set and before any page is disposed, so handlers still
@@ -285,18 +285,20 @@ Partial Public Class betfairTabPage
             sLine = aReader.ReadToEnd
             s.WriteLine(sLine)
 
-            s.Close()
+            aReader.Close()
 
         End If
+        s.Close()
+        objClient.Dispose()
     End Sub
 
     ''' <summary>
     ''' The value goes straight into Timer.Interval, so it is in milliseconds, not seconds.
-    ''' Timer.Interval must be above zero. The interval in force before the call is saved so the
-    ''' next tick can restore it.
+    ''' Timer.Interval must be above zero. The interval in force before the first call since the
+    ''' last restore is saved so the next tick can restore it.
     ''' </summary>
     Public Sub adjustRefresh(ByVal sec As Integer)
-        Me.refreshAdjusting = refreshTimer.Interval
+        If Me.refreshAdjusting = 0 Then Me.refreshAdjusting = refreshTimer.Interval
         refreshTimer.Stop()
         refreshTimer.Interval = sec
         refreshTimer.Start()
