@@ -12,7 +12,7 @@ Partial Public Class betfairTabPage
     ''' <summary>
     ''' Turns a click on a price cell into one bet. Reverse bet, a right click or Alt flips the
     ''' side, so a back column places a lay and a lay column places a back. Any exception ends the
-    ''' click silently, with no bet and no message.
+    ''' click with no bet and shows the error message.
     ''' </summary>
     Sub ClickPrices(ByVal colName As String, ByVal r As Integer, ByVal rightClick As Boolean)
         Try
@@ -298,7 +298,7 @@ Partial Public Class betfairTabPage
 
 
         Catch ex As Exception
-
+            MsgBox("The bet could not be placed: " & ex.Message)
         End Try
     End Sub
 
@@ -340,6 +340,7 @@ Partial Public Class betfairTabPage
             masterCol = My.Settings.customColMasterCol(colNum - 1)
 
             For x = 1 To My.Settings.customColMasterCol.Count
+                Try
 
                 ' XX is the 1-based column number. A master column of "0", or one that is not
                 ' numeric, forms no group, so only the clicked column fires.
@@ -519,11 +520,14 @@ Partial Public Class betfairTabPage
                     End If
                 End If
 
+                Catch exCol As Exception
+                    MsgBox("Custom column " & x & " could not be processed: " & exCol.Message)
+                End Try
             Next
 
 
         Catch ex As Exception
-
+            MsgBox("Custom column click could not be processed: " & ex.Message)
         End Try
     End Sub
 
