@@ -162,6 +162,8 @@ Partial Public Class betfairTabPage
                 End If
             End If
         Catch ex As Exception
+            logDiagnostic(Me, ex.ToString, Nothing)
+            updateActionLabel("Bet not placed, an error occurred.", Color.Red)
         End Try
     End Sub
 
