@@ -143,7 +143,7 @@ Partial Public Class betfairTabPage
                     'if the market isn't available then the market object is empty and getMarketresp.marketId is populated
                     'with the correct marketid.  The market position object contains the position which needs to be invoked 
                     'here again
-                    If Not IsNothing(nde) Then
+                    If Not IsNothing(nde) AndAlso Not IsNothing(marketDetails) Then
                         marketDetails.parentEventId = nde.bfEvent.parentId
                     End If
                     If IsNothing(marketDetails) Then
