@@ -146,7 +146,11 @@ Partial Public Class betfairTabPage
                             Else
                                 layOdds = addTicks(layOdds, Math.Abs(My.Settings.altLevelProfitTickOffset), False)
                             End If
-                            stake = Math.Round((liability + Math.Abs(biggestLoss)) / layOdds, 2)
+                            If biggestLoss <> 0 Then
+                                stake = Math.Round((liability + Math.Abs(biggestLoss)) / layOdds, 2)
+                            Else
+                                stake = Math.Round((liability - lowestProfit) / layOdds, 2)
+                            End If
                             BetsData.Rows(rowIndex)("AltLevelProfitStake") = stake
                             BetsData.Rows(rowIndex)("AltLevelProfitOdds") = layOdds.ToString()
                             BetsData.Rows(rowIndex)("AltLevelProfitBetType") = "L"
