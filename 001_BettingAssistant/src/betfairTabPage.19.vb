@@ -26,7 +26,7 @@ Partial Public Class betfairTabPage
                 BetsData.Rows(i).Item("AltLevelProfitBetType") = ""
 
                 'this for loop retrieves the betfair profit and loss value for the market selection (which is unique by its selection id and handicap value)
-                Dim ifWin, ifLose As Decimal
+                Dim ifWin As Decimal = 0, ifLose As Decimal = 0
                 For a = 0 To refreshBetsObj.marketProfitAndLoss.Length - 1
 
                     ' A runner is identified by selection id plus handicap, compared as text
@@ -143,6 +143,10 @@ Partial Public Class betfairTabPage
 
                         BetsData.Rows(i).Item("LevelProfitClosed") = Format(profitClosed, "0.00")
 
+                    Else
+
+                        BetsData.Rows(i).Item("LevelProfitClosed") = "0"
+
                     End If
 
                     'alternative level stake
@@ -241,7 +245,7 @@ Partial Public Class betfairTabPage
                                 betType = betType & "|" & j.ToString & "L"
                                 betOdds = getVal(My.Settings.customColOddsArray(j - 1))
                                 odds = odds & "|" & betOdds.ToString
-                                altStakeVal = subDiff / betOdds
+                                If betOdds <> 0 Then altStakeVal = subDiff / betOdds Else altStakeVal = 0
 
                                 If altStakeVal >= 0.01D Then
                                     altStakeVal = Math.Round(altStakeVal, 2)
@@ -342,6 +346,10 @@ Partial Public Class betfairTabPage
 
                         BetsData.Rows(i).Item("LevelProfitClosed") = Format(profitClosed, "0.00")
 
+                    Else
+
+                        BetsData.Rows(i).Item("LevelProfitClosed") = "0"
+
                     End If
 
                     'alternative level stake
@@ -439,7 +447,7 @@ Partial Public Class betfairTabPage
                                 betType = betType & "|" & j.ToString & "B"
                                 betOdds = getVal(My.Settings.customColOddsArray(j - 1))
                                 odds = odds & "|" & betOdds.ToString
-                                altStakeVal = subDiff / betOdds
+                                If betOdds <> 0 Then altStakeVal = subDiff / betOdds Else altStakeVal = 0
 
                                 If altStakeVal >= 0.01D Then
                                     altStakeVal = Math.Round(altStakeVal, 2)
