@@ -15,6 +15,7 @@ Partial Public Class betfairTabPage
     ''' then balances hedged rows to break even and updates the shared bet button.
     ''' </summary>
     Private Sub calculateDutchBackStakes()
+        Dim btn As Button = Nothing
         Try
             'calculate odds
 
@@ -62,8 +63,6 @@ Partial Public Class betfairTabPage
                     End If
                 End If
             Next i
-
-            Dim btn As Button
 
             ' The button lives on this page for row 0 and on the parent page otherwise.
             If tempCurrentLayoutRow = 0 Then
@@ -292,7 +291,7 @@ Partial Public Class betfairTabPage
                                 If BetsData.Rows(i).Item("Dutch") And Not dutchHedge(i) Then
                                     ' Dividing every stake by (first non-hedged P/L ÷ target)
                                     ' brings that selection's profit to the target. A target of
-                                    ' zero throws, and the Try leaves the button as it was.
+                                    ' zero throws, and the button then shows the dutch as not possible.
                                     scale = dutchPL(i) / getVal(betslipPointer.dutchProfitInput.Text)
                                     Exit For
                                 End If
@@ -348,7 +347,11 @@ Partial Public Class betfairTabPage
                 btn.Text = "Dutch bet"
             End If
         Catch ex As Exception
-
+            If Not IsNothing(btn) Then
+                btn.Enabled = False
+                btn.BackColor = Color.LightGray
+                btn.Text = "Dutch bet (not possible)"
+            End If
         End Try
     End Sub
 
@@ -357,6 +360,7 @@ Partial Public Class betfairTabPage
     ''' liability otherwise, and the button shows total stake and worst loss.
     ''' </summary>
     Private Sub calculateDutchLayStakes()
+        Dim btn As Button = Nothing
         Try
 
             'calculate odds
@@ -367,8 +371,6 @@ Partial Public Class betfairTabPage
             Dim lastProfit2 As Decimal, barlayStake As Decimal
             Dim backStake, totalLayPayout As Decimal, lowestOdds As Decimal
             dutchSelections = 0
-
-            Dim btn As Button
 
             Dim tempCurrentLayoutRow As Integer
             Dim betslipPointer As betfairTabPage
@@ -574,7 +576,11 @@ Partial Public Class betfairTabPage
                 btn.Text = "Dutch bet"
             End If
         Catch ex As Exception
-
+            If Not IsNothing(btn) Then
+                btn.Enabled = False
+                btn.BackColor = Color.LightGray
+                btn.Text = "Dutch bet (not possible)"
+            End If
         End Try
     End Sub
 
