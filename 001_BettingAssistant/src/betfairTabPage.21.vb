@@ -219,10 +219,10 @@ Partial Public Class betfairTabPage
         Try
             Dim backOff As Integer = getVal(BetsData.Rows(r)("backOddsOffset").ToString)
             Dim layOff As Integer = getVal(BetsData.Rows(r)("layOddsOffset").ToString)
-            Dim sBackPrice1 As String = getVal(BetsData.Rows(r)("Back Odds 1").ToString)
+            Dim sBackPrice1 As String = BetsData.Rows(r)("Back Odds 1").ToString
             If sBackPrice1 = "" Then sBackPrice1 = "1000"
             Dim backPrice1 As Decimal = getOdds(sBackPrice1)
-            Dim sLayPrice1 As String = getVal(BetsData.Rows(r)("Lay Odds 1").ToString)
+            Dim sLayPrice1 As String = BetsData.Rows(r)("Lay Odds 1").ToString
             If sLayPrice1 = "" Then sLayPrice1 = "1.01"
             Dim layPrice1 As Decimal = getOdds(sLayPrice1)
             Select Case direction
@@ -242,8 +242,8 @@ Partial Public Class betfairTabPage
                         BetsData.Rows(r)("Back Odds 3") = getVal(roundOdds(backPrice1))
                     End If
                     ' Keeps the lowest back level at the 1.01 floor, with level 2 one tick above
-                    ' it.
-                    If BetsData.Rows(r)("Back Odds 3") < 1.01 Then
+                    ' it, outside binary markets.
+                    If Not binaryMarket AndAlso BetsData.Rows(r)("Back Odds 3") < 1.01 Then
                         BetsData.Rows(r)("Back Odds 3") = "1.01"
                         BetsData.Rows(r)("Back Odds 2") = "1.02"
                     End If
@@ -297,8 +297,9 @@ Partial Public Class betfairTabPage
                         layPrice1 = getNextOdds(layPrice1, binaryMarket, asianMarket)
                         BetsData.Rows(r)("Lay Odds 3") = getVal(roundOdds(layPrice1))
                     End If
-                    ' Keeps lay level 2 at the 1.01 floor, with level 3 one tick above it.
-                    If BetsData.Rows(r)("Lay Odds 2") < 1.01 Then
+                    ' Keeps lay level 2 at the 1.01 floor, with level 3 one tick above it, outside binary
+                    ' markets.
+                    If Not binaryMarket AndAlso BetsData.Rows(r)("Lay Odds 2") < 1.01 Then
                         BetsData.Rows(r)("Lay Odds 2") = "1.01"
                         BetsData.Rows(r)("Lay Odds 3") = "1.02"
                     End If
