@@ -23,6 +23,7 @@ Partial Public Class betfairTabPage
 
         Dim insertRow As DataRow
         Dim sw As New System.Diagnostics.Stopwatch
+        Dim sort As String = Nothing
 
         Try
 
@@ -59,7 +60,6 @@ Partial Public Class betfairTabPage
 
             ' The view sort is cleared while rows are added and edited, and is put back near the
             ' end of the Try block.
-            Dim sort As String
             sort = BetsManData.DefaultView.Sort
             BetsManData.DefaultView.Sort = ""
 
@@ -100,6 +100,7 @@ Partial Public Class betfairTabPage
             If IsNothing(refreshBetsObj.currentBets) = False Then
                 For i = 0 To refreshBetsObj.currentBets.Length - 1
                     If refreshBetsObj.currentBets(i).betStatus = BetStatusEnum.U Then
+                        selection = ""
                         If betfairInterfaceType = ENUMbetfairInterfaceType.COM Then
                             For j = 0 To BetsData.Rows.Count - 1
                                 If BetsData.Rows(j).Item("SelectionId").ToString = refreshBetsObj.currentBets(i).selectionId And BetsData.Rows(j).Item("SubMarket").ToString = refreshBetsObj.currentBets(i).handicap Then
@@ -255,6 +256,7 @@ Partial Public Class betfairTabPage
                         If aggregate = True Then
 
                             ' this is matched order
+                            selection = ""
                             If betfairInterfaceType = ENUMbetfairInterfaceType.COM Then  'had to change simultaneously from grid controls to datatable :-(
                                 For j = 0 To BetsData.Rows.Count - 1
                                     If BetsData.Rows(j).Item("SelectionId").ToString = refreshBetsObj.currentBets(i).selectionId And BetsData.Rows(j).Item("SubMarket").ToString = refreshBetsObj.currentBets(i).handicap Then
@@ -383,6 +385,7 @@ Partial Public Class betfairTabPage
                 If IsNothing(refreshBetsObj.currentBets1) = False Then
                     For i = 0 To refreshBetsObj.currentBets1.Length - 1
                         If refreshBetsObj.currentBets1(i).betStatus = BetStatusEnum.U Then
+                            selection = ""
                             For j = 0 To BetsData.Rows.Count - 1
                                 ' SubMarket is compared with the number 1 here and with the string
                                 ' "1" in the matched loop. Both rely on Option Strict Off
@@ -503,6 +506,7 @@ Partial Public Class betfairTabPage
                             End If
                             If aggregate = True Then
                                 ' this is matched order
+                                selection = ""
                                 For j = 0 To BetsData.Rows.Count - 1
                                     If BetsData.Rows(j).Item("SelectionId").ToString = refreshBetsObj.currentBets1(i).selectionId And BetsData.Rows(j).Item("SubMarket").ToString = "1" Then
                                         selection = BetsData.Rows(j).Item("Selection").ToString
@@ -628,6 +632,9 @@ Partial Public Class betfairTabPage
             ' False. Painting is resumed here so the grid does not stay frozen.
             logDiagnostic(Me, "Update my bets error:" & ex.ToString, Nothing)
             updateMyBetsFailed = True
+            If IsNothing(sort) = False Then
+                BetsManData.DefaultView.Sort = sort
+            End If
             betsManGrid.suspendPaint = False
 
         Finally
