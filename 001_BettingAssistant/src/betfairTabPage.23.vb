@@ -91,9 +91,11 @@ Partial Public Class betfairTabPage
                             ' the same array slots rather than appending to them.
                             selecCount = 0
                             For runnerCount = 0 To BetsData.Rows.Count - 1
-                                ' Only rows of the current market are backed, and non-runners
-                                ' marked "(NR)" in their selection text are skipped.
-                                If BetsData.Rows(runnerCount)("MarketId") = currentMarketId And InStr(BetsData.Rows(runnerCount)("Selection").ToString, "(NR)") = 0 Then
+                                ' The first pass backs the win rows of the current market and the
+                                ' second pass backs the rows whose selection text ends in
+                                ' " (place)". Non-runners marked "(NR)" in their selection text
+                                ' are skipped.
+                                If ((i = 1 And BetsData.Rows(runnerCount)("MarketId") = currentMarketId And Not BetsData.Rows(runnerCount)("Selection").ToString.EndsWith(" (place)")) Or (i = 2 And BetsData.Rows(runnerCount)("Selection").ToString.EndsWith(" (place)"))) And InStr(BetsData.Rows(runnerCount)("Selection").ToString, "(NR)") = 0 Then
                                     selecCount = selecCount + 1
                                     ReDim Preserve marketIds(selecCount)
                                     ReDim Preserve marketTypes(selecCount)
@@ -139,7 +141,7 @@ Partial Public Class betfairTabPage
                                         comtypes(selecCount - 1) += ", fill or kill:" & fillKillDelay.Value.ToString & " sec(s)"
                                     End If
 
-                                    marketIds(selecCount) = currentMarketId
+                                    marketIds(selecCount) = BetsData.Rows(runnerCount)("MarketId").ToString
                                     marketTypes(selecCount) = BetsData.Rows(runnerCount)("SubMarket")
                                     selectionIds(selecCount) = BetsData.Rows(runnerCount)("SelectionId")
                                     selectionNames(selecCount) = BetsData.Rows(runnerCount)("Selection")
@@ -184,10 +186,10 @@ Partial Public Class betfairTabPage
                             End If
 
                             ' The last-action text reports whichever odds and stake were actually
-                            ' used.
-                            If odds1 = 0 Then
+                            ' used. A pass that found no rows (no place rows) places nothing.
+                            If selecCount > 0 And odds1 = 0 Then
                                 multiBet(comtypes, marketIds, marketTypes, selectionIds, selectionNames, betTypes, odds, stakes, Nothing, Nothing, multiBetTickOffsets, multiBetStopLossOffsets, multiBetStopLossOdds, multiBetFillKillDelay, Nothing, "Last action: Backed field @ odds " & backOddsInput.Text & " for " & currencySymbol & stakeInput.Text, False, Nothing, Nothing, runInBackground, False, Nothing, False)
-                            Else
+                            ElseIf selecCount > 0 Then
                                 multiBet(comtypes, marketIds, marketTypes, selectionIds, selectionNames, betTypes, odds, stakes, Nothing, Nothing, multiBetTickOffsets, multiBetStopLossOffsets, multiBetStopLossOdds, multiBetFillKillDelay, Nothing, "Last action: Backed field @ odds " & odds1 & " for " & currencySymbol & stake1, False, Nothing, Nothing, runInBackground, False, Nothing, False)
                             End If
 
@@ -336,7 +338,7 @@ Partial Public Class betfairTabPage
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Back the field")
         End Try
 
     End Sub
@@ -608,7 +610,7 @@ Partial Public Class betfairTabPage
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Hedge all ladder bets")
             End Try
 
         End Sub
