@@ -187,6 +187,7 @@ Partial Public Class betfairTabPage
 
             ' Marks the reload and reconnect as a quick-pick update while it runs.
             excelUpdatingQuickPick = True
+            Try
             autoLoadMarkets(separateTabs_, My.Settings.autoLoadMarketsList, altMarketStr)
             ' Tab at index N gets saved entry N-1, so saved links must stay in original tab order.
             ' Example: 3 saved links and 5 tabs means tabs 1 to 3 are reconnected and tab 4 is
@@ -207,7 +208,9 @@ Partial Public Class betfairTabPage
                     End If
                 Next
             End If
-            excelUpdatingQuickPick = False
+            Finally
+                excelUpdatingQuickPick = False
+            End Try
 
         Catch ex As Exception
             logDiagnostic(Me, "completeRefreshMarkets1() error: " & ex.ToString(), Nothing)
