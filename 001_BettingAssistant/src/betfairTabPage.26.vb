@@ -301,8 +301,8 @@ Partial Public Class betfairTabPage
             ' This runs after either branch, so the highlight sees the rebuilt list or the
             ' reloaded and re-sorted one. It is skipped only when an earlier step throws.
             checkQuickPickList(currentMarketId)
-        Catch
-
+        Catch ex As Exception
+            logDiagnostic(Me, "autoLoadMarkets() error: " & ex.ToString(), Nothing)
         End Try
 
     End Sub
