@@ -510,6 +510,8 @@ Partial Public Class betfairTabPage : Inherits TabPage
 
                     Dim xVal As Integer = CType((CType(e.Graphics.VisibleClipBounds.Width, Single) / 2 - stringSize.Width / 2), Integer)
                     Dim yVal As Integer = CType((CType(e.Graphics.VisibleClipBounds.Height, Single) / 2 - stringSize.Height / 2), Integer)
+                    drawFont.Dispose()
+                    drawFontFamily.Dispose()
 
                 End If
             End If
