@@ -141,6 +141,9 @@ Partial Public Class betfairTabPage
                     Exit For
                 End If
             Next
+            If selectionId = 0 Then
+                Exit Sub
+            End If
             Dim betType As Byte
             If stopLossComp.Text = ">" Then
                 betType = 0
@@ -204,15 +207,16 @@ Partial Public Class betfairTabPage
         End If
     End Sub
     Private Sub myBetsOptionsToolStripButton_Click(sender As Object, e As EventArgs) Handles myBetsOptionsToolStripButton.Click
-        Dim MBTO As New MyBetsOptions()
-        If MBTO.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ' The bets panel is reloaded only when it is shown and the dialog reports a refresh is
-            ' needed.
-            If betsManagerDisplayed And MBTO.refreshRequired Then
-                betsManagerPanel.clearBets(True)
-                betsManagerPanel.updateMyBetsManager(0, 0, 0)
+        Using MBTO As New MyBetsOptions()
+            If MBTO.ShowDialog = Windows.Forms.DialogResult.OK Then
+                ' The bets panel is reloaded only when it is shown and the dialog reports a refresh is
+                ' needed.
+                If betsManagerDisplayed And MBTO.refreshRequired Then
+                    betsManagerPanel.clearBets(True)
+                    betsManagerPanel.updateMyBetsManager(0, 0, 0)
+                End If
             End If
-        End If
+        End Using
     End Sub
 
     Private Sub tickOffsetDelay_ValueChanged(sender As Object, e As EventArgs) Handles tickOffsetDelay.ValueChanged
@@ -478,7 +482,9 @@ Partial Public Class betfairTabPage
         ' the options background fill, and every tab's text is drawn in black.
         Dim r As New Rectangle(e.Bounds.X + 4, e.Bounds.Y + 2, e.Bounds.Width - 6, e.Bounds.Height - 2)
         If masterTopRightPanel.SelectedIndex = e.Index Then
-            e.Graphics.FillRectangle(New SolidBrush(My.Settings.bettingOptionsBackColor), r)
+            Using backBrush As New SolidBrush(My.Settings.bettingOptionsBackColor)
+                e.Graphics.FillRectangle(backBrush, r)
+            End Using
 
             e.Graphics.DrawString(masterTopRightPanel.TabPages(e.Index).Text, e.Font, Brushes.Black, r)
         Else
@@ -543,7 +549,7 @@ Partial Public Class betfairTabPage
                     If timeTillStart.TotalMilliseconds > 0 Then
                         ' This is a one-shot timer because the period is Timeout.Infinite. Its
                         ' callback runs on a thread-pool thread, not the UI thread.
-                        primaryBetTabPage.autoCloseTimer = New Timer(CB, Nothing, CInt(timeTillStart.TotalMilliseconds), Timeout.Infinite)
+                        primaryBetTabPage.autoCloseTimer = New Timer(CB, Nothing, CInt(Math.Min(timeTillStart.TotalMilliseconds, Integer.MaxValue)), Timeout.Infinite)
                     Else
                         ' A time already in the past schedules nothing. The countdown controls are
                         ' hidden again so they don't show a close that will not happen.
@@ -592,6 +598,11 @@ Partial Public Class betfairTabPage
             ' The timer is one-shot, so it is disposed as soon as it fires. A retry creates a new
             ' one.
             autoCloseTimer.Dispose()
+            Dim timeTillClose As TimeSpan = autoCloseTime.Subtract(Now)
+            If timeTillClose.TotalMilliseconds > 0 Then
+                autoCloseTimer = New Timer(AddressOf autoCloseAll, Nothing, CInt(Math.Min(timeTillClose.TotalMilliseconds, Integer.MaxValue)), Timeout.Infinite)
+                Return
+            End If
             cancelUnmatched(True, "", "", False)
             ' Waiting for the order stream to report no unmatched bets only happens when streamed
             ' orders are enabled.
