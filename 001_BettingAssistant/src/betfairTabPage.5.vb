@@ -165,7 +165,7 @@ Partial Class betfairTabPage
                 stake = stake + 0.01D
             Loop Until stake = 1.99D
         Catch ex As Exception
-
+            logDiagnostic(Nothing, "Min stake test stopped: " & ex.Message, Nothing)
         End Try
 
     End Sub
