@@ -249,6 +249,7 @@ Partial Public Class betfairTabPage
             End If
 
         Catch ex As Exception
+            logDiagnostic(Me, "backLaySelectionLadder error: " & ex.ToString, Nothing)
         End Try
     End Function
 
