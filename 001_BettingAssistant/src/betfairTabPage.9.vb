@@ -282,7 +282,8 @@ Partial Public Class betfairTabPage
                         ReDim Preserve layBets.multiKeys(actualLayBetCount - 1)
                     End If
 
-                    layBets.multiBetDescription(actualLayBetCount - 1) = desc(actualLayBetCount - 1)
+                    ' desc(s - 1) describes bet s; a shorter desc (one text for all bets) gives its last text.
+                    layBets.multiBetDescription(actualLayBetCount - 1) = desc(Math.Min(s, desc.Length) - 1)
                     layBets.multiSelec(actualLayBetCount) = selec(s)
                     layBets.multiSelecName(actualLayBetCount) = selecName(s)
                     layBets.multiSubMarket(actualLayBetCount) = subMarket(s)
@@ -465,7 +466,7 @@ Partial Public Class betfairTabPage
                     If Not IsNothing(keys) Then
                         ReDim Preserve backBets.multiKeys(actualBackBetCount - 1)
                     End If
-                    backBets.multiBetDescription(actualBackBetCount - 1) = desc(actualBackBetCount - 1)
+                    backBets.multiBetDescription(actualBackBetCount - 1) = desc(Math.Min(s, desc.Length) - 1)
 
                     backBets.multiSelec(actualBackBetCount) = selec(s)
                     backBets.multiSelecName(actualBackBetCount) = selecName(s)
@@ -552,8 +553,10 @@ Partial Public Class betfairTabPage
 
                     backBets.betsDataRowCount = BetsData.Rows.Count
                     backBets.betsManDataRowCount = BetsManData.Rows.Count
+                    backBets.betPlacedMessage = betPlacedMessage
                     backBets.excelApplyTickOffset = excelApplyTickOffset
                     backBets.tickOffsetValue = tickOffset.Value
+                    backBets.tickOffsetFillPerc = tickOffsetFillPerc.Value
                     backBets.fillKillCheckBoxChecked = fillKillCheckBox.Checked
                     backBets.fillKillDelayValue = fillKillDelay.Value
                     backBets.cancelAfterMatched = cancelAfterMatchCheckBox.Checked
@@ -561,6 +564,7 @@ Partial Public Class betfairTabPage
                     backBets.autoLevel = AutoGreenCB.Checked
                     backBets.tradingMode = tradingModeCheckBox.Checked
                     backBets.fieldBetNr = fieldBetId
+                    backBets.multiBetCallBack = callBack
                     backBets.resubmitOnSuspended = resubmitOnSuspend
 
 
