@@ -142,13 +142,14 @@ Public Class betsTextBoxColumn
             If bfTab.binaryMarket = False Then
 
                 graph.FillRectangle(BackColorBrush, rectbounds)
-                Dim format = New StringFormat
+                Using format As New StringFormat
                 format.Alignment = StringAlignment.Near
                 format.LineAlignment = StringAlignment.Center
                 format.Trimming = StringTrimming.EllipsisCharacter
                 format.FormatFlags = StringFormatFlags.LineLimit
 
                 graph.DrawString(columnValue, dg.Font, ForeColorBrush, rectbounds, format)
+                End Using
 
             Else
 
@@ -163,8 +164,9 @@ Public Class betsTextBoxColumn
                     ' colour, the right shows matchedProfit on the lay colour.
                     Dim sourceRect As New Rectangle(rectbounds.X, rectbounds.Y, CInt(rectbounds.Width / 2), rectbounds.Height)
                     Dim sourceRect2 As New Rectangle(CInt(rectbounds.X + (rectbounds.Width / 2)), rectbounds.Y, CInt(rectbounds.Width / 2), rectbounds.Height)
-                    graph.FillRectangle(New SolidBrush(My.Settings.backOddsColor), sourceRect)
-                    graph.FillRectangle(New SolidBrush(My.Settings.layOddsColor), sourceRect2)
+                    Using backBrush As New SolidBrush(My.Settings.backOddsColor), layBrush As New SolidBrush(My.Settings.layOddsColor), cellFont As New Font("Arial", 8)
+                    graph.FillRectangle(backBrush, sourceRect)
+                    graph.FillRectangle(layBrush, sourceRect2)
 
                     ' Negative amounts are drawn in red.
                     If potentialLoss < 0 Then
@@ -172,13 +174,14 @@ Public Class betsTextBoxColumn
                     Else
                         ForeColorBrush = Brushes.Black
                     End If
-                    graph.DrawString(Microsoft.VisualBasic.Strings.Format(potentialLoss, "0.00"), New Font("Arial", 8), ForeColorBrush, sourceRect)
+                    graph.DrawString(Microsoft.VisualBasic.Strings.Format(potentialLoss, "0.00"), cellFont, ForeColorBrush, sourceRect)
                     If matchedProfit < 0 Then
                         ForeColorBrush = Brushes.Red
                     Else
                         ForeColorBrush = Brushes.Black
                     End If
-                    graph.DrawString(Microsoft.VisualBasic.Strings.Format(matchedProfit, "0.00"), New Font("Arial", 8), ForeColorBrush, sourceRect2)
+                    graph.DrawString(Microsoft.VisualBasic.Strings.Format(matchedProfit, "0.00"), cellFont, ForeColorBrush, sourceRect2)
+                    End Using
 
                 End If
             End If
