@@ -92,6 +92,7 @@ Partial Public Class Chart
     ''' </summary>
     Private Sub setChartImage(ByVal memStream As System.IO.MemoryStream)
         Try
+            memStream.Position = 0
             Dim bm As Image = System.Drawing.Bitmap.FromStream(memStream)
             If graphType = 0 Then
                 If Not IsNothing(selecChart) Then
