@@ -7,6 +7,8 @@ Class customColumnCell
     Inherits DataGridViewTextBoxCell
 
     Public customColNr As Integer
+    ' A missing setting fails every paint of the column, so only the first failure is logged.
+    Private Shared paintErrorLogged As Boolean
     Dim customColOdds, customColStake, prevCustomColOdds, prevCustomColStake As Decimal
     ReadOnly Property betType As String
         Get
@@ -151,16 +153,12 @@ Class customColumnCell
         Try
 
 
-            Dim font As New Font("Arial", 10)
-            Dim font2 As New Font("Arial", 8)
-            Dim font3 = New Font("Courier", 7)
+            Using font As New Font("Arial", 10), font2 As New Font("Arial", 8), font3 As New Font("Courier", 7), s As New StringFormat(), s2 As New StringFormat()
 
-            Dim s As New StringFormat()
-            Dim s2 As New StringFormat()
             s.Alignment = StringAlignment.Center
             s.LineAlignment = StringAlignment.Center
             s2.Alignment = StringAlignment.Far
-            s.LineAlignment = StringAlignment.Center
+            s2.LineAlignment = StringAlignment.Center
 
             ' Calculate the area in which to draw the string.
             Dim r1 As New Rectangle(cellBounds.X, cellBounds.Y, cellBounds.Width, cellBounds.Height / 2)
@@ -170,7 +168,9 @@ Class customColumnCell
             Dim r3 As New Rectangle(cellBounds.X, cellBounds.Bottom - 12, cellBounds.Width, 13)
 
             'Erase cell's background.
-            graphics.FillRectangle(New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(My.Settings.customColColorArray(customColNr - 1))), cellBounds)
+            Using bgBrush As New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(My.Settings.customColColorArray(customColNr - 1)))
+                graphics.FillRectangle(bgBrush, cellBounds)
+            End Using
 
             'Draw text of cell.
             If Not greenUp Then
@@ -200,13 +200,22 @@ Class customColumnCell
 
             If hilite_ Then
                 Dim rec As New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, cellBounds.Width - 3, cellBounds.Height - 3)
-                graphics.DrawRectangle(New Pen(Color.Red, 2), rec)
+                Using hilitePen As New Pen(Color.Red, 2)
+                    graphics.DrawRectangle(hilitePen, rec)
+                End Using
             End If
 
-            graphics.DrawRectangle(New Pen(Me.DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(Me.DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+
+            End Using
 
         Catch ex As Exception
-
+            If Not paintErrorLogged Then
+                paintErrorLogged = True
+                logDiagnostic(Nothing, "customColumnCell paint failed: " & ex.ToString, Nothing)
+            End If
         End Try
 
     End Sub
