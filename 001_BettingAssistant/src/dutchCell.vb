@@ -49,9 +49,11 @@ Class dutchCell
     Protected Overrides Sub Paint(graphics As Graphics, clipBounds As Rectangle, cellBounds As Rectangle, rowIndex As Integer, cellState As DataGridViewElementStates, value As Object, formattedValue As Object, errorText As String, cellStyle As DataGridViewCellStyle, advancedBorderStyle As DataGridViewAdvancedBorderStyle, paintParts As DataGridViewPaintParts)
 
         Try
-            Dim f As New Font("Arial", 7)
+            Using f As New Font("Arial", 7)
             Dim arect As Rectangle, bRect As Rectangle
-            graphics.FillRectangle(New SolidBrush(cellStyle.BackColor), cellBounds)
+            Using backBrush As New SolidBrush(cellStyle.BackColor)
+                graphics.FillRectangle(backBrush, cellBounds)
+            End Using
 
             ' If not ticked, the box uses the whole cell. If ticked, the right 70 px hold the
             ' profit or loss text. A 150 px cell leaves 80 px for the box and a 70x15 text area at
@@ -71,10 +73,11 @@ Class dutchCell
             graphics.DrawRectangle(Pens.Black, arect.X + 10, arect.Y + 10, arect.Width - 20, arect.Height - 20)
 
             If dutch Then
-                Dim p As New Pen(Color.Green)
+                Using p As New Pen(Color.Green)
                 p.Width = 3
                 graphics.DrawLine(p, arect.X + 10, arect.Y + 15, arect.X + 15, arect.Y + 20)
                 graphics.DrawLine(p, arect.X + 15, arect.Y + 20, arect.X + arect.Width - 7, arect.Y + 7)
+                End Using
             End If
 
             ' bRect is only set in the ticked branch, which this condition requires. A zero profit
@@ -87,7 +90,10 @@ Class dutchCell
                 End If
             End If
 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+            End Using
 
         Catch ex As Exception
 
