@@ -574,7 +574,7 @@ Partial Public Class exchAPI
 
     ''' <summary>
     ''' A failed GetAccountBalances call leaves the response Nothing, so no field is filled and
-    ''' errorCode keeps its default. API_ERROR is only set if something else in the block throws.
+    ''' errorCode is set to API_ERROR, as it is if something else in the block throws.
     ''' </summary>
     Public Function getAccountFundsBetdaq() As GetAccountFundsResp
         getAccountFundsBetdaq = New GetAccountFundsResp
@@ -588,6 +588,7 @@ Partial Public Class exchAPI
                 betdaqGetAccBalsResp = betdaqExchSecure.GetAccountBalances(betdaqGetAccBalsReq)
             Catch ex As Exception
                 betdaqGetAccBalsResp = Nothing
+                getAccountFundsBetdaq.errorCode = GetAccountFundsErrorEnum.API_ERROR
             End Try
             ' Updated whether or not the call succeeded.
             SyncLock respCounter
