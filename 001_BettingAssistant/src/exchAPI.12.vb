@@ -10,6 +10,7 @@ Partial Public Class exchAPI
                                        Optional ByVal locale As String = "", Optional ByVal timeout As Integer = 0) As GetMarketResp()
         Dim mrArr(marketId.Length - 1) As GetMarketResp
         Dim pd As String = ""
+        Dim r As Integer = -1
         Try
             Dim response0 As String
             Dim runnerAttrCol As New Hashtable()
@@ -19,7 +20,7 @@ Partial Public Class exchAPI
             Dim marketCatalogue As ArrayList
             Dim ctr, ctr1 As Integer
             Dim tFiltr As String
-            Dim r, r1 As Integer
+            Dim r1 As Integer
             Dim rArr() As Runner
             Dim rrArr() As Runner
             Dim selections As String
@@ -267,10 +268,12 @@ Partial Public Class exchAPI
                 mrArr(0).market.removedRunners = rrArr
             End If
         Catch ex As Exception
-            ' Only slot 0 is replaced, with no market attached. Slots already filled before the
-            ' failure keep their data, so callers must check errorCode before reading market.
-            mrArr(0) = New GetMarketResp
-            mrArr(0).errorCode = GetMarketErrorEnum.API_ERROR
+            ' Only the slot being filled (slot 0 if none was started) is replaced, with no market
+            ' attached. Slots already filled before the failure keep their data, so callers must
+            ' check errorCode before reading market.
+            Dim failIdx As Integer = If(r >= 0, r, 0)
+            mrArr(failIdx) = New GetMarketResp
+            mrArr(failIdx).errorCode = GetMarketErrorEnum.API_ERROR
             logDiagnostic(Nothing, "getMarket error: " & ex.ToString, Nothing)
             logDiagnostic(Nothing, "JSON response: " & pd, Nothing)
         End Try
