@@ -472,10 +472,11 @@ Partial Public Class exchAPI
                         removedRunners(removedRunnerCount) = New Runner
                         removedRunners(removedRunnerCount).handicap = 0
                         removedRunners(removedRunnerCount).name = Trim(marketInfo.Markets(0).Selections(j).Name)
-                        ' Withdrawn runners are looked up by selection id as a string, unlike
-                        ' active runners, which are looked up by name.
-                        If metaData.ContainsKey(marketInfo.Markets(0).Selections(j).Id.ToString) Then
-                            removedRunners(removedRunnerCount).metaData = metaData.Item(marketInfo.Markets(0).Selections(j).Id.ToString)
+                        ' Withdrawn runners are looked up by their normalised name, the same key
+                        ' active runners use.
+                        name = normaliseHorseName(removedRunners(removedRunnerCount).name)
+                        If metaData.ContainsKey(name) Then
+                            removedRunners(removedRunnerCount).metaData = metaData.Item(name)
                             If removedRunners(removedRunnerCount).metaData.ContainsKey("COLOURS_FILENAME") Then
                                 market.hasSilks = True
                                 runnerName = removedRunners(removedRunnerCount).name
