@@ -25,7 +25,7 @@ Partial Public Class exchAPI
         Dim nonDoglegName As String
 
         ' Every slot is created up front so callers always get an object per requested id, even
-        ' when the lookup fails or the Catch swallows an exception part way.
+        ' when the lookup fails or the Catch ends it part way.
         For i = 0 To (res.Length - 1) Step 1
             res(i) = New GetMarketResp()
         Next
@@ -47,21 +47,23 @@ Partial Public Class exchAPI
             If IsNothing(betdaqMarketInfo) Then
                 ' (probably) connection error
                 For i = 0 To res.Length - 1 Step 1
-                    ' API_ERROR is set only when no response came back at all. The If below is
-                    ' then false and execution falls through to endOfLookup.
+                    ' No response came back at all. The If below is then false and execution
+                    ' falls through to endOfLookup.
                     res(i).errorCode = GetMarketErrorEnum.API_ERROR
                 Next
             End If
             If Not IsNothing(betdaqMarketInfo) Then
                 ' Only "Success" fills full market data and "MarketDoesNotExist" fills the closed
-                ' stub. Any other status jumps past both and leaves every entry at its default
-                ' with no error code set.
+                ' stub. Any other status marks every entry API_ERROR and jumps past both.
                 Select Case betdaqMarketInfo.ReturnStatus.Description
                     Case "Success"
                         ' data
                     Case "MarketDoesNotExist"
                         GoTo getBetdaqNonRunnerData
                     Case Else
+                        For i = 0 To res.Length - 1 Step 1
+                            res(i).errorCode = GetMarketErrorEnum.API_ERROR
+                        Next
                         GoTo endOfLookup
                 End Select
 
@@ -79,6 +81,7 @@ Partial Public Class exchAPI
                     If Not mIdIndex = -1 Then
                         marketData = New Market()
                         ' if race table market, then we 'fake' it by reporting name 'Place Market' for the Outrights from market-finder
+                        nonTG = False
                         If betdaqMarketInfo.Markets(k).Name = "Place Market" And Not IsNothing(betdaqMarketInfo.Markets(k).RaceGrade) Then
                             nonTG = True
                         End If
@@ -253,6 +256,9 @@ getBetdaqNonRunnerData:
             Next
 endOfLookup:
         Catch ex As Exception
+            For i = 0 To res.Length - 1 Step 1
+                res(i).errorCode = GetMarketErrorEnum.API_ERROR
+            Next
         End Try
         Return res
 
@@ -304,6 +310,9 @@ endOfLookup:
                     Case "MarketDoesNotExist"
                         GoTo getBetdaqNonRunnerData
                     Case Else
+                        For i = 0 To res.Length - 1 Step 1
+                            res(i).errorCode = GetMarketErrorEnum.API_ERROR
+                        Next
                         GoTo endOfLookup
                 End Select
 
@@ -319,6 +328,7 @@ endOfLookup:
                     If Not mIdIndex = -1 Then
                         marketData = New Market()
                         ' if race table market, then we 'fake' it by reporting name 'Place Market' for the Outrights from market-finder
+                        nonTG = False
                         If valreniaMarketInfo.Markets(k).Name = "Place Market" And Not IsNothing(valreniaMarketInfo.Markets(k).RaceGrade) Then
                             nonTG = True
                         End If
@@ -468,6 +478,9 @@ getBetdaqNonRunnerData:
             Next
 endOfLookup:
         Catch ex As Exception
+            For i = 0 To res.Length - 1 Step 1
+                res(i).errorCode = GetMarketErrorEnum.API_ERROR
+            Next
         End Try
         Return res
 
