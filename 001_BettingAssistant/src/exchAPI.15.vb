@@ -313,8 +313,8 @@ Partial Public Class exchAPI
     End Function
 
     Private Function getBetsBetdaq(ByVal betIds() As String) As GetBetResp()
-        ' Every slot gets a GetBetResp up front, so the array has no Nothing entries even if the
-        ' refresh below fails part way.
+        ' Every slot gets a GetBetResp up front, so the array has no Nothing entries. If the
+        ' refresh below fails, Nothing is returned instead of a partial array.
         Dim betResps(betIds.Length - 1) As GetBetResp
         Dim i As Integer
         For i = 0 To betIds.Length - 1
@@ -330,6 +330,8 @@ Partial Public Class exchAPI
                 Next
             End SyncLock
         Catch ex As Exception
+            logDiagnostic(Nothing, "getBetsBetdaq error: " & ex.ToString, Nothing)
+            Return Nothing
         End Try
         Return betResps
     End Function
