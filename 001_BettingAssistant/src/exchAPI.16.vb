@@ -94,7 +94,7 @@ Partial Public Class exchAPI
                         Case "LIMIT_ON_CLOSE"
                             muBet.betCategoryType = BetCategoryTypeEnum.L
                             muBet.betPersistenceType = BetPersistenceTypeEnum.NONE
-                            If sizeUnMatched = 0 Then
+                            If sizeUnMatched = sizeRemaining Then
                                 muBet.betStatus = BetStatusEnum.U
                             Else
                                 muBet.betStatus = BetStatusEnum.M
@@ -102,7 +102,7 @@ Partial Public Class exchAPI
                         Case "MARKET_ON_CLOSE"
                             muBet.betCategoryType = BetCategoryTypeEnum.M
                             muBet.betPersistenceType = BetPersistenceTypeEnum.NONE
-                            If sizeUnMatched = 0 Then
+                            If sizeUnMatched = sizeRemaining Then
                                 muBet.betStatus = BetStatusEnum.U
                             Else
                                 muBet.betStatus = BetStatusEnum.M
