@@ -78,6 +78,7 @@ Partial Public Class exchAPI
                             Else
                                 layPrice = 0
                             End If
+                            jackPot = 0
                             If Not IsNothing(currentPriceSize("actualSP")) Then
                                 jackPot = Math.Round(getVal(currentPriceSize("actualSP")), 2)
                                 currentPricesAvailableTaken = currentPriceSize("backStakeTaken")
@@ -121,7 +122,7 @@ Partial Public Class exchAPI
                                 ' is output with 12 at position 1. A small remainder at the end of
                                 ' the ladder is never output.
                                 If totalStake < rollUpStakes Then
-                                    rollUpStkBack = rollUpStkBack + totalStake
+                                    rollUpStkBack = totalStake
                                 Else
                                     rollUpStkBack = 0
                                     cbPos = cbPos + 1
@@ -146,7 +147,7 @@ Partial Public Class exchAPI
                                 ' This uses the same roll-up rule as the back side, with its own
                                 ' carry that starts at zero for each runner.
                                 If totalStake < rollUpStakes Then
-                                    rollUpstkLay = rollUpstkLay + totalStake
+                                    rollUpstkLay = totalStake
                                 Else
                                     rollUpstkLay = 0
                                     cbPos = cbPos + 1
@@ -298,7 +299,7 @@ Partial Public Class exchAPI
                                 curSizetaken = selectionPricesAvailable(indexPrice).Stake + rollUpStakesBack
                                 If rollUpFlag Then
                                     If curSizetaken < rollUpStakes Then
-                                        rollUpStakesBack = rollUpStakesBack + curSizetaken
+                                        rollUpStakesBack = curSizetaken
                                     Else
                                         rollUpStakesBack = 0
                                         totalSizeTaken = totalSizeTaken + 1
@@ -322,7 +323,7 @@ Partial Public Class exchAPI
                             curSizetaken = selectionPricesBooked(indexPrice).Stake + rollUpStakesBack
                             If rollUpFlag Then
                                 If curSizetaken < rollUpStakes Then
-                                    rollUpStakesBack = rollUpStakesBack + curSizetaken
+                                    rollUpStakesBack = curSizetaken
                                 Else
                                     rollUpStakesBack = 0
                                     totalSizeTaken = totalSizeTaken + 1
