@@ -217,7 +217,7 @@ Partial Public Class exchAPI
                 Dim selectionsString As String
                 selectionsString = Mid(prices, i + 1, Len(prices) - i)
                 Dim selections() As String
-                selections = Split(selectionsString, ":")
+                If i = 0 Then selections = New String() {} Else selections = Split(selectionsString, ":")
                 For j = 0 To selections.Length - 1
                     marketTriple = selections(j).Split("|")
                     marketInfo = marketTriple(0).Split("~")
@@ -242,7 +242,7 @@ Partial Public Class exchAPI
                     tempMarket.selecId = marketInfo(0)
                     ' The Length checks let a short final group through. Missing fields keep the
                     ' AvailabilityInfo defaults.
-                    For i = 0 To marketInfoTriple.Length - 1 Step 5
+                    For i = 0 To marketInfoTriple.Length - 2 Step 5
                         infoCount += 1
                         ' The array is only ever grown. Entries beyond infoCount from an earlier,
                         ' longer ladder for the same selection remain.
@@ -491,8 +491,8 @@ Partial Public Class exchAPI
 
     Public Sub clearRecentTradedVolumes()
         tradedVolumesHistory.Clear()
-        ' recentTradedVolumes may be the live tradedVolumes table, so this can clear it as well.
-        recentTradedVolumes.Clear()
+        ' recentTradedVolumes may be the live tradedVolumes table, which is left as it is.
+        If recentTradedVolumes IsNot tradedVolumes Then recentTradedVolumes.Clear()
     End Sub
 
     Private Function getSecsTicks(dte As Date) As Long
