@@ -159,8 +159,8 @@ Partial Public Class exchAPI
                     resp.betResults(n).sizeCancelled = report("sizeCancelled")
                 Next
             Else
-                ' When the whole request failed, every order gets the same resultCode. errorCode
-                ' starts as OK, so a code missing from this list leaves the response reporting OK.
+                ' When the whole request failed, every order gets the same resultCode. A code
+                ' missing from this list is reported as API_ERROR.
                 Dim resultCode = CancelBetsResultEnum.OK
                 resp.errorCode = CancelBetsErrorEnum.OK
                 ReDim resp.betResults(orders.Length - 1)
@@ -207,6 +207,9 @@ Partial Public Class exchAPI
                             resp.errorCode = CancelBetsErrorEnum.BBM_DAEMON_NOT_AVAILABLE
                         Case "REJECTED_BY_REGULATOR"
                             resp.errorCode = CancelBetsErrorEnum.API_ERROR
+                        Case Else
+                            resp.errorCode = CancelBetsErrorEnum.API_ERROR
+                            resultCode = CancelBetsResultEnum.UNKNOWN_ERROR
                     End Select
                 Else
                     ' With no errorCode field, the error can only be found by matching the message
