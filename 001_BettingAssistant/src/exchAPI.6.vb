@@ -29,7 +29,10 @@ Partial Public Class exchAPI
                 ' last slice sent. Slices sent before a failing one have already been applied, and
                 ' response items from the failing slice on stay Nothing.
                 updateOrdersResp.ReturnStatus = smallBetOrderResp.ReturnStatus
-                If smallBetOrderResp.ReturnStatus.Description <> "Success" Then
+                If smallBetOrderResp.ReturnStatus.Description = "OrderAPIInProgress" Then
+                    Threading.Thread.Sleep(100)
+                    Continue Do
+                ElseIf smallBetOrderResp.ReturnStatus.Description <> "Success" Then
                     Exit Do
                 Else
                     ' Results are copied to offset i, so response item k always belongs to request
@@ -68,7 +71,10 @@ Partial Public Class exchAPI
 
                 Dim smallBetOrderResp As valrenia.UpdateOrdersNoReceiptResponse = valreniaExchSecure.UpdateOrdersNoReceipt(smallBetOrderReq)
                 updateOrdersResp.ReturnStatus = smallBetOrderResp.ReturnStatus
-                If smallBetOrderResp.ReturnStatus.Description <> "Success" Then
+                If smallBetOrderResp.ReturnStatus.Description = "OrderAPIInProgress" Then
+                    Threading.Thread.Sleep(100)
+                    Continue Do
+                ElseIf smallBetOrderResp.ReturnStatus.Description <> "Success" Then
                     Exit Do
                 Else
                     Array.Copy(smallBetOrderResp.Orders, 0, updateOrdersResp.Orders, i, j - i + 1)
@@ -196,9 +202,8 @@ Partial Public Class exchAPI
             stopWatch.Reset()
             stopWatch.Start()
             Try
-                ' Each pass sends the whole request again from the first batch, not only the batch
-                ' that reported OrderAPIInProgress, and it repeats until some other status comes
-                ' back.
+                ' A batch that reports OrderAPIInProgress is sent again on its own inside
+                ' updateOrdersNoReceiptBatch, so batches already applied are not sent twice.
                 Do
                     betdaqUpdOrdersResp = updateOrdersNoReceiptBatch(betdaqUpdOrdersReq)
                     ' Only the first order's type is checked here, and only the first request item
@@ -246,10 +251,12 @@ Partial Public Class exchAPI
 
                     Case Else
 
-                        updBetResp.betResults(i).betId = betdaqUpdOrdersResp.Orders(i).BetId
-                        updBetResp.betResults(i).newBetId = betdaqUpdOrdersResp.Orders(i).BetId
-                        updBetResp.betResults(i).resultCode = UpdateBetsResultEnum.OK
-                        updBetResp.betResults(i).success = True
+                        ' Only slices before the failing one were applied, and only they have items.
+                        updBetResp.betResults(i).betId = orders(i).betId
+                        updBetResp.betResults(i).newBetId = orders(i).betId
+                        updBetResp.betResults(i).success = Not IsNothing(betdaqUpdOrdersResp.Orders(i))
+                        updBetResp.betResults(i).resultCode = If(updBetResp.betResults(i).success, UpdateBetsResultEnum.OK, UpdateBetsResultEnum.UNKNOWN)
+                        updBetResp.errorCode = UpdateBetsErrorEnum.API_ERROR
                 End Select
 
             Next
@@ -385,10 +392,12 @@ Partial Public Class exchAPI
 
                     Case Else
 
-                        updBetResp.betResults(i).betId = betdaqUpdOrdersResp.Orders(i).BetId
-                        updBetResp.betResults(i).newBetId = betdaqUpdOrdersResp.Orders(i).BetId
-                        updBetResp.betResults(i).resultCode = UpdateBetsResultEnum.OK
-                        updBetResp.betResults(i).success = True
+                        ' Only slices before the failing one were applied, and only they have items.
+                        updBetResp.betResults(i).betId = orders(i).betId
+                        updBetResp.betResults(i).newBetId = orders(i).betId
+                        updBetResp.betResults(i).success = Not IsNothing(betdaqUpdOrdersResp.Orders(i))
+                        updBetResp.betResults(i).resultCode = If(updBetResp.betResults(i).success, UpdateBetsResultEnum.OK, UpdateBetsResultEnum.UNKNOWN)
+                        updBetResp.errorCode = UpdateBetsErrorEnum.API_ERROR
                 End Select
 
             Next
