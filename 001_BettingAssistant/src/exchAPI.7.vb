@@ -383,10 +383,11 @@ Partial Public Class exchAPI
             allMarketCount = -1
 
             ' The token list is emptied and the event reset before any request goes out, so only
-            ' this run's callbacks decide when the event is set. If allMarketPaths is empty,
+            ' this run decides when the event is set. If allMarketPaths is empty,
             ' nothing is sent and the event stays reset.
             syncTokens.Clear()
             getStartTimesByMarketTokensReset.Reset()
+            syncTokens.Add("sending")
 
             For Each entry As DictionaryEntry In allMarketPaths
                 market = entry.Value
@@ -396,11 +397,10 @@ Partial Public Class exchAPI
                 ' request is built. Ids 1.2 and 1.3 become ["1.2","1.3"].
                 allMarketIds = allMarketIds & """" & market.id & ""","
 
-                ' And binds tighter than Or, so a batch is sent when the running index reaches a
-                ' nonzero multiple of batchSize, or at the last entry. With 2500 markets and
-                ' batchSize 1000, requests go out at indexes 1000, 2000 and 2499, and the first
-                ' batch holds indexes 0 to 1000.
-                If (inPlayCount Mod batchSize = 0 And inPlayCount > 0 Or allMarketCount = allMarketPaths.Count - 1) And Not allMarketIds = "" Then
+                ' A batch is sent when the running count reaches a multiple of batchSize, or at
+                ' the last entry. With 2500 markets and batchSize 1000, requests go out at
+                ' indexes 999, 1999 and 2499, and the first batch holds indexes 0 to 999.
+                If ((inPlayCount + 1) Mod batchSize = 0 Or allMarketCount = allMarketPaths.Count - 1) And Not allMarketIds = "" Then
                     '' in-play bsp markets
                     reqData = "{" & Chr(34) & "filter" & Chr(34) & ":{" & Chr(34) & "marketIds" & Chr(34) & ":[" & Mid(allMarketIds, 1, Len(allMarketIds) - 1) & "],"
                     reqData = reqData & Chr(34) & "turnInPlayEnabled" & Chr(34) & ":" & Chr(34) & "true" & Chr(34) & ","
@@ -453,6 +453,8 @@ Partial Public Class exchAPI
 
             Next
 
+            syncTokens.Remove("sending")
+            If syncTokens.Count = 0 And allMarketCount >= 0 Then getStartTimesByMarketTokensReset.Set()
             timer.Stop()
         Catch ex As Exception
         End Try
@@ -492,10 +494,11 @@ Partial Public Class exchAPI
             timer.Stop()
 
             For Each marketDets As Hashtable In resp
+                Try
                 id = marketDets("marketId")
                 ' Every returned marketId must already be a key of allMarketPaths. If it is not,
-                ' the indexer yields Nothing and the member access throws. The catch swallows
-                ' that, and this token is never removed.
+                ' the indexer yields Nothing and the member access throws. The catch skips
+                ' that entry, and the rest are still applied.
                 allMarketPaths(id).startTime = DateDiff(DateInterval.Second, #1/1/1970#, marketDets("marketStartTime")) * 1000
                 allMarketPaths(id).totalMatched = marketDets("totalMatched")
                 Select Case ind
@@ -516,6 +519,8 @@ Partial Public Class exchAPI
                         allMarketPaths(id).goingInPlay = False
                         allMarketPaths(id).bspMarket = False
                 End Select
+                Catch ex As Exception
+                End Try
             Next
             ' The token is removed only after the whole response has been applied. Retries reuse
             ' it, so a batch stays pending until a response parses. The event is set once the list
