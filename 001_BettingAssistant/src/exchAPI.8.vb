@@ -27,10 +27,10 @@ Partial Public Class exchAPI
                 totalCount = totalCount + 1
                 markCount = markCount + 1
                 marketIdList = marketIdList & Chr(34) & mPath.id & Chr(34) & ","
-                ' Batches flush when markCount is a nonzero multiple of 100, or at the last entry.
-                ' markCount starts at -1, so the first batch holds 101 ids. For example, 250 paths
-                ' flush at index 100 (101 ids), 200 (100 ids) and 249 (49 ids).
-                If (markCount Mod 100 = 0 And markCount > 0) Or totalCount = allMarketPaths.Count - 1 Then
+                ' Batches flush when markCount reaches 99, 199 and so on, or at the last entry.
+                ' markCount starts at -1, so each batch holds at most 100 ids. For example, 250 paths
+                ' flush at index 99 (100 ids), 199 (100 ids) and 249 (50 ids).
+                If (markCount Mod 100 = 99) Or totalCount = allMarketPaths.Count - 1 Then
                     If marketIdList <> "" Then
                         reqJson = "{" & Chr(34) & "filter" & Chr(34) & ":{" & Chr(34) & "marketIds" & Chr(34) & ":[" & Mid(marketIdList, 1, Len(marketIdList) - 1) & "]}," & Chr(34) & "marketProjection" & Chr(34) & ":[" & Chr(34) & "MARKET_START_TIME" & Chr(34) & "," & Chr(34) & "MARKET_DESCRIPTION" & Chr(34) & "]," & Chr(34) & "maxResults" & Chr(34) & ":" & Chr(34) & 100 & Chr(34) & "}"
                         ' Retries with no attempt limit, waiting one second between tries, while
@@ -104,14 +104,14 @@ Partial Public Class exchAPI
                     apiEx = apiAusURL
                 End If
                 ' Nodes of the other exchange are skipped but still counted. Batch boundaries
-                ' therefore fall on array positions 1000, 2000 and so on of the whole array. A
+                ' therefore fall on array positions 999, 1999 and so on of the whole array. A
                 ' batch with no ids for this exchange sends nothing.
                 For Each em As eventTreeNode In markets
                     markCount = markCount + 1
                     If em.bfEvent.exchangeId = exchanges Then
                         marketIdList = marketIdList & Chr(34) & exchanges & "." & em.bfEvent.eventId & Chr(34) & ","
                     End If
-                    If (markCount Mod 1000 = 0 And markCount > 0) Or markCount = markets.Length - 1 Then
+                    If (markCount Mod 1000 = 999) Or markCount = markets.Length - 1 Then
                         If marketIdList <> "" Then
                             ' With inclInPlayAndNot, turnInPlayEnabled is not filtered, so every
                             ' known market comes back. Otherwise only markets whose
@@ -223,8 +223,8 @@ Partial Public Class exchAPI
                 ' Every id gets the "1." prefix and goes to apiURL. Responses are looked up only
                 ' under exchangeId 1 keys.
                 marketIdList = marketIdList & Chr(34) & "1." & em.bfEvent.eventId & Chr(34) & ","
-                ' Every node is added here, so batches hold 1001 ids and then 1000.
-                If (markCount Mod 1000 = 0 And markCount > 0) Or markCount = markets.Length - 1 Then
+                ' Every node is added here, so batches hold 1000 ids each.
+                If (markCount Mod 1000 = 999) Or markCount = markets.Length - 1 Then
                     If marketIdList <> "" Then
                         reqJson = "{" & Chr(34) & "filter" & Chr(34) & ":{" & Chr(34) & "marketIds" & Chr(34) & ":[" & Mid(marketIdList, 1, Len(marketIdList) - 1) & "]" & "," & Chr(34) & "marketTypeCodes" & Chr(34) & ":[" & marketType & "]" & "," & Chr(34) & "marketCountries" & Chr(34) & ":[" & country & "]}," & Chr(34) & "maxResults" & Chr(34) & ":" & Chr(34) & 1000 & Chr(34) & "}"
                         jsonResp = JSON.JSON.JsonDecode(doPostData(apiURL & "listMarketCatalogue/", reqJson, 30000, True, False, Nothing, ""))
@@ -414,11 +414,12 @@ Partial Public Class exchAPI
             Module1.reqCounter.getRequestDelay(RequestCounter.requestType.listTopLevelEvents, My.Settings.throttleLimit, "")
             Dim jsonMarkets As betdaq.ListTopLevelEventsResponse
             ' A failed call becomes Nothing instead of reaching the outer Catch. In that case
-            ' neither eventTypeItems nor errorCode is set below.
+            ' eventTypeItems is not set and errorCode is API_ERROR.
             Try
                 jsonMarkets = betdaqExch.ListTopLevelEvents(reqJson)
             Catch ex As Exception
                 jsonMarkets = Nothing
+                GetEventTypesResp.errorCode = GetEventsErrorEnum.API_ERROR
             End Try
             ' The response is counted even when the call failed, under a lock on the shared
             ' counter.
