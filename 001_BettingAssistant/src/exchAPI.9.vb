@@ -29,9 +29,10 @@ Partial Public Class exchAPI
             Try
                 resp = valreniaExch.ListTopLevelEvents(req)
             Catch ex As Exception
-                ' A failed call leaves resp as Nothing, so errorCode is not set and eventTypeItems
-                ' stays empty.
+                ' A failed call leaves resp as Nothing, so errorCode is set to API_ERROR and
+                ' eventTypeItems stays empty.
                 resp = Nothing
+                getEventsResp.errorCode = GetEventsErrorEnum.API_ERROR
             End Try
             ' The excess count is updated whether the call succeeded or not.
             SyncLock respCounter
@@ -148,6 +149,8 @@ Partial Public Class exchAPI
                     betfairRaceIds.Add(node("id"), raceId)
                 End If
             Else
+                copyPath = path
+                copyIdPath = idPath
                 If Not IsNothing(node("venue")) Then
                     nodeType = CStr(node("venue"))
 
