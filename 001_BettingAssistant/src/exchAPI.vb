@@ -292,8 +292,9 @@ Partial Public Class exchAPI
             Dim reader = New StreamReader(httpResp.GetResponseStream)
             responseText = reader.ReadToEnd()
             reader.Close()
-        Catch
-            Return ""
+        Catch ex As Exception
+            logDiagnostic(Nothing, "Request to:" & url & " Failed. Exception:" & ex.ToString, Nothing)
+            responseText = ""
         Finally
             ' Disposed on every path so an abort cannot fire after the request has finished.
             timer.Dispose()
@@ -301,9 +302,8 @@ Partial Public Class exchAPI
         Dim returnText As String = responseText
         Try
             If Not IsNothing(callBack) Then
-                ' This variant passes only the text and token, unlike doPostData, which also
-                ' passes the URL and post data.
-                MainForm.Invoke(callBack, responseText, callBackToken)
+                ' Like doPostData, this variant passes the text, token, URL and post data.
+                MainForm.Invoke(callBack, responseText, callBackToken, url, postData)
             End If
         Catch
         End Try
@@ -365,8 +365,9 @@ Partial Public Class exchAPI
                 Case "Swedish"
                     loginUrl = "https://identitysso.betfair.se/api/login"
             End Select
-            ' The body is sent form-urlencoded, so characters such as & or = in the password must
-            ' be escaped.
+            ' The body is sent form-urlencoded, so characters such as & or = in the user name and
+            ' password must be escaped.
+            userName = HttpUtility.UrlEncode(userName)
             password = HttpUtility.UrlEncode(password)
             If getAccountDetailsOnly = False Then
                 replyText = Me.doPostData(loginUrl, "username=" & userName & "&password=" & password, 30000, False, False)
