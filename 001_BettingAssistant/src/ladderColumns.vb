@@ -37,14 +37,14 @@ Friend Class totalTradedColumn
                     'Just layer traded vol
                     '*********************
 
-                    graphics.FillRectangle(New SolidBrush(Color.Yellow), New Rectangle(r.Left, r.Top, val, r.Height))
+                    graphics.FillRectangle(Brushes.Yellow, New Rectangle(r.Left, r.Top, val, r.Height))
 
                 Else
 
                     'Layer overall traded vol
                     '************************
 
-                    graphics.FillRectangle(New SolidBrush(Color.Yellow), New Rectangle(r.Left, r.Top, val, r.Height))
+                    graphics.FillRectangle(Brushes.Yellow, New Rectangle(r.Left, r.Top, val, r.Height))
 
                     'Traded in last 60 seconds
                     '*************************
@@ -52,7 +52,9 @@ Friend Class totalTradedColumn
                     val = CInt(Int(r.Width * getVal(ar(2))))
                     ' The last-60-seconds bar is drawn over the overall one from the same left
                     ' edge, so yellow shows only past where the green ends.
-                    graphics.FillRectangle(New SolidBrush(Color.FromArgb(150, 255, 150)), New Rectangle(r.Left, r.Top, val, r.Height))
+                    Using greenBrush As New SolidBrush(Color.FromArgb(150, 255, 150))
+                        graphics.FillRectangle(greenBrush, New Rectangle(r.Left, r.Top, val, r.Height))
+                    End Using
 
                 End If
 
@@ -65,7 +67,9 @@ Friend Class totalTradedColumn
                     tvol = Format(getVal(ar(1)), "0")
                 End If
                 If tvol <> "0" Then
-                    graphics.DrawString(tvol, New Font(My.Settings.ladderFont, 8, FontStyle.Bold), New SolidBrush(Color.FromArgb(50, 50, 50)), r)
+                    Using volFont As New Font(My.Settings.ladderFont, 8, FontStyle.Bold), volBrush As New SolidBrush(Color.FromArgb(50, 50, 50))
+                        graphics.DrawString(tvol, volFont, volBrush, r)
+                    End Using
                 End If
 
             Else
@@ -74,7 +78,9 @@ Friend Class totalTradedColumn
 
             End If
 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), r)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, r)
+            End Using
 
         Catch ex As Exception
         End Try
@@ -111,7 +117,9 @@ Friend Class tickOffsetColumn
             End If
 
             graphics.FillRectangle(bgBrush, cellBounds)
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
 
         Catch ex As Exception
         End Try
@@ -163,7 +171,9 @@ Friend Class stopLossColumn
             End If
 
             graphics.FillRectangle(bgBrush, cellBounds)
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
 
         Catch ex As Exception
         End Try
@@ -224,7 +234,10 @@ Friend Class ladderStakeColumn
 
         ' Background and border go first so the stake text is drawn on top.
         graphics.FillRectangle(fill, cellBounds)
-        graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+        If fill IsNot Brushes.White Then fill.Dispose()
+        Using gridPen As New Pen(DataGridView.GridColor)
+            graphics.DrawRectangle(gridPen, cellBounds)
+        End Using
 
         stake = CType(dt.Rows(rowIndex).Item(colName), Decimal)
 
@@ -489,10 +502,13 @@ Friend Class ladderPriceColumn
 
         End If
 
-        graphics.FillRectangle(New SolidBrush(fill), cellBounds)
-        graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+        Using fillBrush As New SolidBrush(fill), gridPen As New Pen(DataGridView.GridColor), foreBrush As New SolidBrush(foreCol)
+            graphics.FillRectangle(fillBrush, cellBounds)
+            graphics.DrawRectangle(gridPen, cellBounds)
 
-        graphics.DrawString(vol.ToString, cellFont, New SolidBrush(foreCol), cellBounds, sf)
+            graphics.DrawString(vol.ToString, cellFont, foreBrush, cellBounds, sf)
+        End Using
+        If cellFont IsNot cellStyle.Font Then cellFont.Dispose()
 
 
     End Sub
@@ -553,6 +569,7 @@ Public Class ladderLevelProfitColumn
                         dnPen = New Pen(Color.Red, lineWidth)
                     End If
 
+                    Try
                     Dim i, offset As Integer
 
                     ' priceHistory keys are prices formatted "0.00", so 1.5 looks up "1.50".
@@ -595,6 +612,11 @@ Public Class ladderLevelProfitColumn
                         End If
 
                     End If
+                    Finally
+                        pChartPen.Dispose()
+                        upPen.Dispose()
+                        dnPen.Dispose()
+                    End Try
 
                 End If
 
@@ -607,7 +629,9 @@ Public Class ladderLevelProfitColumn
                 graphics.DrawString(Format(getVal(lpcv.levelProfit), "0.00"), lg.Font, fontBrush, cellBounds, sf)
             End If
 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
 
         Catch ex As Exception
         End Try
