@@ -473,7 +473,7 @@ Public Class LadderPopup
 
     Private Sub TitleLabel_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TitleLabel.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            Dim p As Point = Me.PointToScreen(e.Location)
+            Dim p As Point = TitleLabel.PointToScreen(e.Location)
             showMenu(p)
         End If
     End Sub
@@ -659,7 +659,7 @@ Public Class LadderPopup
 
     Private Sub CountDownLabel_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CountDownLabel.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            Dim p As Point = Me.PointToScreen(e.Location)
+            Dim p As Point = CountDownLabel.PointToScreen(e.Location)
             showMenu(p)
         End If
     End Sub
