@@ -46,18 +46,18 @@ Class lastPriceCell
 
         Try
 
-            Dim font As New Font("Arial", 8)
-            Dim s As New StringFormat()
-            s.Alignment = StringAlignment.Center
-            s.LineAlignment = StringAlignment.Center
+            Using font As New Font("Arial", 8), s As New StringFormat(), borderPen As New Pen(Me.DataGridView.GridColor)
+                s.Alignment = StringAlignment.Center
+                s.LineAlignment = StringAlignment.Center
 
 
-            'Erase cell's background.
-            graphics.FillRectangle(Brushes.White, cellBounds)
+                'Erase cell's background.
+                graphics.FillRectangle(Brushes.White, cellBounds)
 
-            'Draw text and border of cell.
-            graphics.DrawString(FormatNumber(getVal(lastPrice), -1), font, Brushes.Black, cellBounds, s)
-            graphics.DrawRectangle(New Pen(Me.DataGridView.GridColor), cellBounds)
+                'Draw text and border of cell.
+                graphics.DrawString(FormatNumber(getVal(lastPrice), -1), font, Brushes.Black, cellBounds, s)
+                graphics.DrawRectangle(borderPen, cellBounds)
+            End Using
 
         Catch ex As Exception
 
