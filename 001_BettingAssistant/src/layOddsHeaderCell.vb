@@ -38,8 +38,7 @@ Class layOddsHeaderCell
 
         Try
 
-            Dim font As New Font("Arial", 8)
-            Dim s As New StringFormat()
+            Using font As New Font("Arial", 8), s As New StringFormat()
             Dim r1 As New Rectangle(cellBounds.X, cellBounds.Y + 2, cellBounds.Width - 1, cellBounds.Height - 5)
             Dim r2 As New Rectangle(r1.X - 1, r1.Top - 1, r1.Width + 1, r1.Height + 1)
             s.Alignment = StringAlignment.Center
@@ -55,6 +54,7 @@ Class layOddsHeaderCell
             If bookPerc <> 0 Then
                 graphics.DrawString(bookPerc & "%", font, Brushes.Black, r1, s)
             End If
+            End Using
 
         Catch ex As Exception
 
