@@ -36,13 +36,13 @@ Class layStakeCell
 
         Try
             Dim tb = (CType(DataGridView, standardGrid)).tb
-            Dim f As New Font("Arial", 8)
-            Dim s As New StringFormat
+            Using f As New Font("Arial", 8), s As New StringFormat, p As New Pen(DataGridView.GridColor)
             s.Alignment = StringAlignment.Center
             s.LineAlignment = StringAlignment.Center
             graphics.FillRectangle(Brushes.White, cellBounds)
             graphics.DrawString(stake, f, Brushes.Magenta, cellBounds, s)
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            graphics.DrawRectangle(p, cellBounds)
+            End Using
 
         Catch ex As Exception
 
