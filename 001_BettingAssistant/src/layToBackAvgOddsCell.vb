@@ -45,20 +45,23 @@ Class layToBackAvgOddsCell
 
         Try
 
-            Dim font As New Font("Arial", 8)
-            Dim font2 As New Font("Arial", 10, FontStyle.Bold)
-            Dim s As New StringFormat()
+            Using font As New Font("Arial", 8), font2 As New Font("Arial", 10, FontStyle.Bold), s As New StringFormat()
             s.Alignment = StringAlignment.Center
             s.LineAlignment = StringAlignment.Center
 
             'Erase cell's background.
-            graphics.FillRectangle(New System.Drawing.SolidBrush(My.Settings("backOddsColor")), cellBounds)
+            Using backBrush As New System.Drawing.SolidBrush(My.Settings("backOddsColor"))
+                graphics.FillRectangle(backBrush, cellBounds)
+            End Using
 
             'Draw text and border of cell.
 
             graphics.DrawString(odds, font2, Brushes.Black, cellBounds, s)
 
-            graphics.DrawRectangle(New Pen(Me.DataGridView.GridColor), cellBounds)
+            Using borderPen As New Pen(Me.DataGridView.GridColor)
+                graphics.DrawRectangle(borderPen, cellBounds)
+            End Using
+            End Using
 
         Catch ex As Exception
 
