@@ -61,9 +61,7 @@ Class layToBackCell
 
         Try
 
-            Dim font As New Font("Arial", 8)
-            Dim font2 As New Font("Arial", 10, FontStyle.Bold)
-            Dim s As New StringFormat()
+            Using font As New Font("Arial", 8), font2 As New Font("Arial", 10, FontStyle.Bold), s As New StringFormat()
             s.Alignment = StringAlignment.Center
             s.LineAlignment = StringAlignment.Center
 
@@ -74,7 +72,9 @@ Class layToBackCell
             Dim r2 As New Rectangle(r1.X, r1.Y + r1.Height, r1.Width, r1.Height)
 
             'Erase cell's background.
-            graphics.FillRectangle(New System.Drawing.SolidBrush(My.Settings("backOddsColor")), cellBounds)
+            Using backBrush As New System.Drawing.SolidBrush(My.Settings("backOddsColor"))
+                graphics.FillRectangle(backBrush, cellBounds)
+            End Using
 
             'Draw odds in the top half and stake in the bottom half of cell.
 
@@ -84,10 +84,16 @@ Class layToBackCell
             If hilite_ Then
                 ' Inset by 2 so the 2-pixel red pen does not cover the grid border drawn after it.
                 Dim rec As New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, cellBounds.Width - 3, cellBounds.Height - 3)
-                graphics.DrawRectangle(New Pen(Color.Red, 2), rec)
+                Using redPen As New Pen(Color.Red, 2)
+                    graphics.DrawRectangle(redPen, rec)
+                End Using
             End If
 
-            graphics.DrawRectangle(New Pen(Me.DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(Me.DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
+
+            End Using
 
         Catch ex As Exception
 
