@@ -156,6 +156,7 @@ Public Class ManageBet
                     Me.OddsSelect.Minimum = 0
                 End If
 
+                Me.currentOdds = odds
                 Me.OddsSelect.Value = odds
             End If
         Else
