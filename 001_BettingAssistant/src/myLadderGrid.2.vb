@@ -80,10 +80,16 @@ Class ladderLastPriceMatchedChartColumn
 
                 End If
 
+                linePen1.Dispose()
+                linePen2.Dispose()
+                linePen3.Dispose()
+
             End If
 
             ' Border is drawn last so it sits over the bars.
-            graphics.DrawRectangle(New Pen(Me.DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(Me.DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
         Catch ex As Exception
 
         End Try
