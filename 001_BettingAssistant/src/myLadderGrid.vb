@@ -328,7 +328,7 @@ Public Class myLadderGrid
 
             ' If the ladders are being created then just get out
             If tb.laddersBeingCreated Then
-                Return True
+                Return False
             End If
 
             Dim backMoney, backMoneyAll As Decimal
@@ -1389,7 +1389,7 @@ Public Class myLadderGrid
                     money4 = -greenUpStake
                 Else
                     money3 = greenUpOdds * greenUpStake
-                    money4 = -(100 - (greenUpOdds * greenUpStake))
+                    money4 = -((100 - greenUpOdds) * greenUpStake)
                 End If
             Else
                 If Not binaryMarket Then
@@ -1704,6 +1704,7 @@ Public Class myLadderGrid
                         tickOffsetLayMouseDown = -1
                         stopLossBackMouseDown = -1
                         stopLossLayMouseDown = -1
+                        ladderMouseDownRow = -1
 
                         Select Case g.Columns(c).Name
 
@@ -1843,7 +1844,7 @@ Public Class myLadderGrid
             End If
 
         Catch ex As Exception
-
+            logDiagnostic(tb, "Error processing ladder interface mouseDown: " & ex.ToString, Nothing)
         End Try
 
     End Sub
@@ -2443,13 +2444,15 @@ Public Class myLadderGrid
 
                 Dim smf As SizeF
                 Dim smfFont As New Font(My.Settings.ladderFont, 30)
-                smf = e.Graphics.MeasureString("Market Closed", smfFont)
+                smf = e.Graphics.MeasureString("Non Runner", smfFont)
                 ' write directly to graphics surface
                 Dim x As Integer = CInt(Me.ClientRectangle.Width / 2 - smf.Width / 2)
                 Dim y As Integer = CInt(Me.ClientRectangle.Height / 2 - smf.Height / 2)
                 Dim myBrush2 As New SolidBrush(Color.FromArgb(200, 0, 100, 0))
                 e.Graphics.FillRectangle(Brushes.White, Me.ClientRectangle)
                 e.Graphics.DrawString("Non Runner", smfFont, myBrush2, x, y)
+                smfFont.Dispose()
+                myBrush2.Dispose()
             Else
                 ' The suspended overlay is not drawn once the market is closed.
                 If marketSuspended And Not marketClosed Then
@@ -2461,6 +2464,8 @@ Public Class myLadderGrid
                     Dim y As Integer = CInt(Me.ClientRectangle.Height / 2 - stmf.Height / 2)
                     Dim myBrush As New SolidBrush(Color.FromArgb(200, 255, 0, 0))
                     e.Graphics.DrawString("Suspended", stmFont, myBrush, x, y)
+                    stmFont.Dispose()
+                    myBrush.Dispose()
                 End If
                 If marketClosed Then
                     Dim cmf As SizeF
@@ -2471,6 +2476,8 @@ Public Class myLadderGrid
                     Dim y As Integer = CInt(Me.ClientRectangle.Height / 2 - cmf.Height / 2)
                     Dim myBrush As New SolidBrush(Color.FromArgb(200, 0, 100, 0))
                     e.Graphics.DrawString("Market Closed", stmFont, myBrush, x, y)
+                    stmFont.Dispose()
+                    myBrush.Dispose()
                 End If
             End If
 
@@ -2987,12 +2994,16 @@ Public Class myLadderGrid
                 ' The totalTraded header shows the average traded price on its comparison colour
                 ' instead of header text.
                 If e.RowIndex = -1 And e.ColumnIndex = Columns("totalTraded").Index Then
-                    e.Graphics.FillRectangle(New SolidBrush(averageTradedPriceColor), e.CellBounds)
+                    Using atpBrush As New SolidBrush(averageTradedPriceColor)
+                        e.Graphics.FillRectangle(atpBrush, e.CellBounds)
+                    End Using
 
                     Dim strFormat As New StringFormat
                     strFormat.Alignment = StringAlignment.Center
                     strFormat.LineAlignment = StringAlignment.Center
-                    e.Graphics.DrawString(Format(averageTradedPrice_, "0.00"), New Font("Courier", 6.5), Brushes.White, e.CellBounds, strFormat)
+                    Using atpFont As New Font("Courier", 6.5)
+                        e.Graphics.DrawString(Format(averageTradedPrice_, "0.00"), atpFont, Brushes.White, e.CellBounds, strFormat)
+                    End Using
                     e.Paint(e.CellBounds, DataGridViewPaintParts.Border)
                     e.Handled = True
                 End If
@@ -3002,9 +3013,13 @@ Public Class myLadderGrid
             If e.RowIndex = -1 And e.ColumnIndex = Columns("backStake").Index Then
                 If areBackBets Then
                     Dim rect As New Rectangle(e.CellBounds.X + 1, e.CellBounds.Y + 1, e.CellBounds.Width - 1, e.CellBounds.Height - 2)
-                    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(255, 255, 92)), rect)
+                    Using hdrBrush As New SolidBrush(Color.FromArgb(255, 255, 92))
+                        e.Graphics.FillRectangle(hdrBrush, rect)
+                    End Using
                     e.PaintContent(e.CellBounds)
-                    e.Graphics.DrawRectangle(New Pen(GridColor), e.CellBounds)
+                    Using hdrPen As New Pen(GridColor)
+                        e.Graphics.DrawRectangle(hdrPen, e.CellBounds)
+                    End Using
                     e.Paint(e.CellBounds, DataGridViewPaintParts.Border)
                     e.Handled = True
                 End If
@@ -3013,9 +3028,13 @@ Public Class myLadderGrid
             If e.RowIndex = -1 And e.ColumnIndex = Columns("layStake").Index Then
                 If areLayBets Then
                     Dim rect As New Rectangle(e.CellBounds.X + 1, e.CellBounds.Y + 1, e.CellBounds.Width - 1, e.CellBounds.Height - 2)
-                    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(255, 255, 92)), rect)
+                    Using hdrBrush As New SolidBrush(Color.FromArgb(255, 255, 92))
+                        e.Graphics.FillRectangle(hdrBrush, rect)
+                    End Using
                     e.PaintContent(e.CellBounds)
-                    e.Graphics.DrawRectangle(New Pen(GridColor), e.CellBounds)
+                    Using hdrPen As New Pen(GridColor)
+                        e.Graphics.DrawRectangle(hdrPen, e.CellBounds)
+                    End Using
                     e.Paint(e.CellBounds, DataGridViewPaintParts.Border)
                     e.Handled = True
                 End If
