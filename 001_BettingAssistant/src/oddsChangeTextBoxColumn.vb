@@ -15,12 +15,14 @@ Public Class oddsChangeTextBoxColumn
             Dim columnValue As String = GetColumnValueAtRow(curmngrSrc, RowNumber).ToString 'the element in datagrid you are trying to fill
             ' Draw only as many characters as fit. Example: a 40-pixel cell with 10-pixel glyphs
             ' shows at most 4.
-            Dim dlen As Integer = Math.Min(columnValue.Length, rectbounds.Width / tl)
+            Dim dlen As Integer = Math.Min(columnValue.Length, rectbounds.Width \ tl)
 
             graph.FillRectangle(BackColorBrush, rectbounds)
             graph.DrawString(columnValue.Substring(0, dlen), fnt, ForeColorBrush, CSng(rectbounds.X), CSng(rectbounds.Y + 2))
         Catch ex As Exception
 
+        Finally
+            fnt.Dispose()
         End Try
     End Sub
 
