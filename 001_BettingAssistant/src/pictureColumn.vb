@@ -91,7 +91,7 @@ Public Class pictureColumn
 
                 g.FillRectangle(backBrush, bounds)
                 If Not IsNothing(selecNames) And (imageList.Images.Count > 0) Then
-                    str = ds.Rows(rowNum)("Selection")
+                    str = CType(source.List(rowNum), DataRowView)("Selection")
 
                     ' selecNames and imageList are parallel, so the name at index ix selects the
                     ' image at index ix.
