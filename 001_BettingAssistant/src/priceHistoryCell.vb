@@ -68,7 +68,7 @@ Class priceHistoryCell
                     barHt = cellBounds.Height / 3
             End Select
 
-            Dim lPen As New Pen(My.Settings.layOddsColor)
+            Using lPen As New Pen(My.Settings.layOddsColor)
             i = Len(lPrices) / 7
             If i > 1 Then
                 Dim l_points(i - 1) As Point
@@ -83,8 +83,9 @@ Class priceHistoryCell
                 Next
                 graphics.DrawLines(lPen, l_points)
             End If
+            End Using
 
-            Dim bPen As New Pen(My.Settings.backOddsColor)
+            Using bPen As New Pen(My.Settings.backOddsColor)
             i = Len(bPrices) / 7
             If i > 1 Then
                 Dim b_points(i - 1) As Point
@@ -98,8 +99,11 @@ Class priceHistoryCell
                 Next
                 graphics.DrawLines(bPen, b_points)
             End If
+            End Using
 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gridPen As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
 
         Catch ex As Exception
 
