@@ -85,7 +85,8 @@ Public Class RefreshSilks
     Private Function getUSSilkImage(silkName As String) As Bitmap
         Try
             Dim clothes As Bitmap = Nothing
-            Dim b As Image = CType(Image.FromStream(System.Reflection.Assembly.LoadFrom(Application.ExecutablePath).GetManifestResourceStream(appNameSpace + ".us_saddlecloths.gif")), Bitmap)
+            Using s As IO.Stream = System.Reflection.Assembly.LoadFrom(Application.ExecutablePath).GetManifestResourceStream(appNameSpace + ".us_saddlecloths.gif")
+            Using b As Image = CType(Image.FromStream(s), Bitmap)
             ' InStr is 1-based and returns 0 when the text is absent. Adding 7 skips "saddle_",
             ' and the cloth code runs up to the next dot. With no dot the length is negative, Mid
             ' throws, and the catch returns Nothing.
@@ -239,6 +240,8 @@ Public Class RefreshSilks
                     clothes = CType(b, Bitmap).Clone(rect, b.PixelFormat)
                 End If
             End If
+            End Using
+            End Using
             Return clothes
         Catch ex As Exception
             Return Nothing
@@ -248,7 +251,8 @@ Public Class RefreshSilks
     Private Function getGreyhoundsSilks(silkName As String) As Bitmap
         Try
             Dim jacket As Bitmap = Nothing
-            Dim b As Image = CType(Image.FromStream(System.Reflection.Assembly.LoadFrom(Application.ExecutablePath).GetManifestResourceStream(appNameSpace + ".GreyhoundSilks.png")), Bitmap)
+            Using s As IO.Stream = System.Reflection.Assembly.LoadFrom(Application.ExecutablePath).GetManifestResourceStream(appNameSpace + ".GreyhoundSilks.png")
+            Using b As Image = CType(Image.FromStream(s), Bitmap)
 
             ' Only 7-character names are handled. The last character, 1 to 8, picks an 18-pixel
             ' row, so "3" is the row at y = 36. Anything else returns Nothing.
@@ -312,6 +316,8 @@ Public Class RefreshSilks
                         jacket = CType(b, Bitmap).Clone(rect, b.PixelFormat)
                 End Select
             End If
+            End Using
+            End Using
 
             Return jacket
         Catch ex As Exception
