@@ -32,7 +32,9 @@ Class reverseCell
     Protected Overrides Sub Paint(graphics As Graphics, clipBounds As Rectangle, cellBounds As Rectangle, rowIndex As Integer, cellState As DataGridViewElementStates, value As Object, formattedValue As Object, errorText As String, cellStyle As DataGridViewCellStyle, advancedBorderStyle As DataGridViewAdvancedBorderStyle, paintParts As DataGridViewPaintParts)
 
         Try
-            graphics.FillRectangle(New SolidBrush(cellStyle.BackColor), cellBounds)
+            Using b As New SolidBrush(cellStyle.BackColor)
+                graphics.FillRectangle(b, cellBounds)
+            End Using
 
             graphics.DrawRectangle(Pens.Gray, cellBounds)
 
@@ -40,13 +42,16 @@ Class reverseCell
             graphics.DrawRectangle(Pens.Black, cellBounds.X + 10, cellBounds.Y + 10, cellBounds.Width - 20, cellBounds.Height - 20)
 
             If reverse Then
-                Dim p As New Pen(Color.Green)
-                p.Width = 3
-                graphics.DrawLine(p, cellBounds.X + 10, cellBounds.Y + 15, cellBounds.X + 15, cellBounds.Y + 20)
-                graphics.DrawLine(p, cellBounds.X + 15, cellBounds.Y + 20, cellBounds.X + cellBounds.Width - 7, cellBounds.Y + 7)
+                Using p As New Pen(Color.Green)
+                    p.Width = 3
+                    graphics.DrawLine(p, cellBounds.X + 10, cellBounds.Y + 15, cellBounds.X + 15, cellBounds.Y + 20)
+                    graphics.DrawLine(p, cellBounds.X + 15, cellBounds.Y + 20, cellBounds.X + cellBounds.Width - 7, cellBounds.Y + 7)
+                End Using
             End If
 
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            Using gp As New Pen(DataGridView.GridColor)
+                graphics.DrawRectangle(gp, cellBounds)
+            End Using
 
         Catch ex As Exception
 
