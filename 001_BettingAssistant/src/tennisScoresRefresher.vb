@@ -28,17 +28,21 @@ Public Class tennisScoresRefresher
     ''' A duplicate parentId is ignored, and the player ids from the first registration are kept.
     ''' </summary>
     Public Sub addEvent(parentId As Integer, player1Id As Integer, player2Id As Integer)
-        If Not eventIds.ContainsKey(parentId.ToString) Then
-            Dim event1 As tennisEventStruc = Nothing
-            event1.parentId = parentId
-            event1.player1Id = player1Id
-            event1.player2Id = player2Id
-            eventIds.Add(parentId.ToString, event1)
-        End If
+        SyncLock eventIds.SyncRoot
+            If Not eventIds.ContainsKey(parentId.ToString) Then
+                Dim event1 As tennisEventStruc = Nothing
+                event1.parentId = parentId
+                event1.player1Id = player1Id
+                event1.player2Id = player2Id
+                eventIds.Add(parentId.ToString, event1)
+            End If
+        End SyncLock
     End Sub
 
     Public Sub removeEvent(parentId As Integer)
-        If eventIds.ContainsKey(parentId.ToString) Then eventIds.Remove(parentId.ToString)
+        SyncLock eventIds.SyncRoot
+            If eventIds.ContainsKey(parentId.ToString) Then eventIds.Remove(parentId.ToString)
+        End SyncLock
     End Sub
 
     Public Sub New(interval As Integer)
@@ -54,7 +58,9 @@ Public Class tennisScoresRefresher
     ''' </summary>
     Public Sub dispose()
         refreshTimer.Dispose()
-        eventIds.Clear()
+        SyncLock eventIds.SyncRoot
+            eventIds.Clear()
+        End SyncLock
     End Sub
 
     Private Sub refreshCallback(state As Object)
@@ -66,7 +72,12 @@ Public Class tennisScoresRefresher
             Dim incidents As New ArrayList
 
             Dim i As Integer = -1
-            For Each entry As DictionaryEntry In eventIds
+            Dim snapshot As DictionaryEntry()
+            SyncLock eventIds.SyncRoot
+                snapshot = New DictionaryEntry(eventIds.Count - 1) {}
+                eventIds.CopyTo(snapshot, 0)
+            End SyncLock
+            For Each entry As DictionaryEntry In snapshot
                 i = i + 1
                 Dim evt As TennisEvent
                 SyncLock exchAPI.betfairTennisScores.scoresSync
@@ -81,8 +92,8 @@ Public Class tennisScoresRefresher
                     updKeys = updKeys & "{" & Chr(34) & "eventId" & Chr(34) & ":" & Chr(34) & entry.Key & Chr(34) & "," & Chr(34) & "lastUpdateSequenceProcessed" & Chr(34) & ":" & Chr(34) & evt.updateSequence & Chr(34) & "}"
                 End If
                 ' Keys are comma-separated with no trailing comma; i counts entries, so it must
-                ' match eventIds.Count.
-                If i < eventIds.Count - 1 Then updKeys = updKeys & ","
+                ' match snapshot.Length.
+                If i < snapshot.Length - 1 Then updKeys = updKeys & ","
             Next
             ' Empty when no events are followed; no request is sent, and Finally still re-arms the
             ' timer.
@@ -107,11 +118,11 @@ Public Class tennisScoresRefresher
                         ' first, so the final state and updateSequence come from the newest.
                         incidents.Sort()
                         Dim count As Integer = 0
+                        Dim evt As TennisEvent = Nothing
                         For Each incident As tennisIncident In incidents
                             count = count + 1
-                            Dim evt As TennisEvent
                             SyncLock exchAPI.betfairTennisScores.scoresSync
-                                evt = exchAPI.betfairTennisScores.availableEvents(incidentResp("eventId"))
+                                If count = 1 Then evt = exchAPI.betfairTennisScores.availableEvents(incidentResp("eventId"))
                                 ' After the loop this holds the last applied sequence, which the
                                 ' next pass sends as lastUpdateSequenceProcessed.
                                 evt.updateSequence = incident.incident("updateContext")("updateSequence")
@@ -188,7 +199,14 @@ Public Class tennisScoresRefresher
                                 Else
                                     For i = 1 To 2
                                         ' Players with no stored scores yet are skipped.
-                                        Dim scores As tennisPlayerScores = evt.scores(incident.incident("values")("player" & i.ToString))
+                                        Dim playerKey As String = incident.incident("values")("player" & i.ToString).ToString
+                                        If Not evt.scores.ContainsKey(playerKey) AndAlso eventIds.ContainsKey(evt.eventId.ToString) Then
+                                            Dim evtStruc As tennisEventStruc = eventIds(evt.eventId.ToString)
+                                            Dim otherKey As String = incident.incident("values")("player" & (3 - i).ToString).ToString
+                                            If otherKey = evtStruc.player1Id.ToString Then playerKey = evtStruc.player2Id.ToString
+                                            If otherKey = evtStruc.player2Id.ToString Then playerKey = evtStruc.player1Id.ToString
+                                        End If
+                                        Dim scores As tennisPlayerScores = evt.scores(playerKey)
                                         If Not IsNothing(scores) Then
                                             scores.isServer = incident.incident("values")("server") = i.ToString
                                             scores.incident = updateType
