@@ -145,7 +145,7 @@ Public Class TickOffset
             If newRef <> 0 Then
                 updateInProgress = False
                 'Update bet reasserted - create another tick offset instance to monitor the new bet
-                Dim t As New TickOffset(newRef, 0, newRefselecName, betType, offset, 100, 100, offsetDelay, fillPerc, asPerc, keepInPlay, allowInPlay, allowStopLossInPlay, fixedOdds, levelProfit, stopLoss, levelLoss, slidingStopLoss, stopLossTicksAsPerc, fixedStopLossOdds, chaseStopLoss, chaseStopLossDelay, tb)
+                Dim t As New TickOffset(newRef, 0, newRefselecName, betType, offset, offsetIfWinPerc, offsetIfLosePerc, offsetDelay, fillPerc, asPerc, keepInPlay, allowInPlay, allowStopLossInPlay, fixedOdds, levelProfit, stopLoss, levelLoss, slidingStopLoss, stopLossTicksAsPerc, fixedStopLossOdds, chaseStopLoss, chaseStopLossDelay, tb)
                 updateLadderIndicator(False)
                 logDiagnostic(tb, "New tick offset ref:" & newRef.ToString & " created after bet ref:" & betRef.ToString & " updated.")
             Else
@@ -294,11 +294,15 @@ Public Class TickOffset
         ElseIf checkAPI Then
             'bets manager data is not current - check API instead
             Dim betApi As New BetfairAPI(False), bet As GetBetResp, e As Exception
+            uStake = 0
+            uOdds = 0
+            mStake = 0
+            mOdds = 0
             Try
                 bet = betApi.getBet(ref, ausMarket, False, 30000, True)
                 If Not IsNothing(bet.bet) Then
                     ' Stakes are set only for these statuses. For any other status, or if the API
-                    ' call throws, the ByRef outputs keep the caller's values.
+                    ' call throws, the ByRef outputs read as 0.
                     If bet.bet.betStatus = BetStatusEnum.M Or bet.bet.betStatus = BetStatusEnum.U Or bet.bet.betStatus = BetStatusEnum.MU Then
                         uStake = bet.bet.remainingSize
                         uOdds = bet.bet.price
@@ -411,7 +415,7 @@ Public Class TickOffset
                         logDiagnostic(Nothing, "Tick offset/stop loss not processed for " & betRef & " because bet is missing from bets manager and was added " & ms & " ms ago")
                     End If
                 End If
-            ElseIf processed Then
+            ElseIf processed And sw.IsRunning Then
                 ' Clears ladder indicators before detaching. After this point no event redraws
                 ' them.
                 updateLadderIndicator(True)
