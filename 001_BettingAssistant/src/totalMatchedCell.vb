@@ -47,8 +47,7 @@ Class totalMatchedCell
 
             ' FormatNumber with -1 digits takes the decimal count from the machine's regional
             ' settings.
-            Dim font As New Font("Arial", 8)
-            Dim s As New StringFormat()
+            Using font As New Font("Arial", 8), s As New StringFormat()
             s.Alignment = StringAlignment.Center
             s.LineAlignment = StringAlignment.Center
 
@@ -59,7 +58,10 @@ Class totalMatchedCell
 
             graphics.DrawString(FormatNumber(getVal(totalMatched), -1), font, Brushes.Black, cellBounds, s)
 
-            graphics.DrawRectangle(New Pen(Me.DataGridView.GridColor), cellBounds)
+            Using borderPen As New Pen(Me.DataGridView.GridColor)
+                graphics.DrawRectangle(borderPen, cellBounds)
+            End Using
+            End Using
 
         Catch ex As Exception
 
