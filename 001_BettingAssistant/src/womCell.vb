@@ -32,10 +32,7 @@ Class womCell
     Protected Overrides Sub Paint(graphics As Graphics, clipBounds As Rectangle, cellBounds As Rectangle, rowIndex As Integer, cellState As DataGridViewElementStates, value As Object, formattedValue As Object, errorText As String, cellStyle As DataGridViewCellStyle, advancedBorderStyle As DataGridViewAdvancedBorderStyle, paintParts As DataGridViewPaintParts)
 
         Try
-            Dim bBrush As New SolidBrush(My.Settings.backOddsColor)
-            Dim lBrush As New SolidBrush(My.Settings.layOddsColor)
-            Dim f As New Font("Arial", 10)
-            Dim s As New StringFormat
+            Using bBrush As New SolidBrush(My.Settings.backOddsColor), lBrush As New SolidBrush(My.Settings.layOddsColor), f As New Font("Arial", 10), s As New StringFormat, gridPen As New Pen(DataGridView.GridColor)
             s.Alignment = StringAlignment.Center
             s.LineAlignment = StringAlignment.Center
 
@@ -50,7 +47,8 @@ Class womCell
                     graphics.FillRectangle(Brushes.White, cellBounds)
             End Select
             graphics.DrawString(pom_, f, Brushes.Black, cellBounds, s)
-            graphics.DrawRectangle(New Pen(DataGridView.GridColor), cellBounds)
+            graphics.DrawRectangle(gridPen, cellBounds)
+            End Using
 
         Catch ex As Exception
 
