@@ -5,7 +5,7 @@ Public Class Form1
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim mPath As String
         Dim mFileBytes As Byte()
-        Dim fs As BinaryWriter
+        Dim fs As BinaryWriter = Nothing
         Try
 
 
@@ -26,7 +26,7 @@ Public Class Form1
 
             FileOpen(1, mPath & "\manifest.txt", OpenMode.Input, OpenAccess.Read)
 
-            Do
+            Do Until EOF(1)
                 Dim l As String = LineInput(1)
                 Dim target As String = mPath & "\" & l
                 If Not IsUnderFolder(mPath, target) Then
@@ -42,11 +42,18 @@ Public Class Form1
                 fs.Write(mFileBytes)
                 fs.Close()
                 PrintLine(2, Format(Now, "HH:mm:ss") & ": " & "update complete " & l & " (" & mFileBytes.Length.ToString() & " bytes written)")
-            Loop Until EOF(1)
+            Loop
             FileClose(1)
             FileClose(2)
         Catch ex As Exception
-
+            Try
+                PrintLine(2, Format(Now, "HH:mm:ss") & ": " & "update failed: " & ex.Message)
+            Catch
+            End Try
+            MsgBox("Update failed: " & ex.Message)
+        Finally
+            If fs IsNot Nothing Then fs.Close()
+            FileClose()
         End Try
         Me.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
     End Sub
