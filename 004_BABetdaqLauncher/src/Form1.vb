@@ -15,14 +15,13 @@ Public Class Form1
                 Dim txtVersion As String = LineInput(1)
                 FileClose(1)
                 Dim gw As New raldador.Service1
-                ' Versions are compared as plain strings, character by character, so "1.10" sorts
-                ' before "1.9"; an update runs only when the service's string sorts after the
-                ' local one.
-                If gw.getVersion("Betting Assistant Betdaq") > txtVersion Then
+                ' Versions are compared by their numeric parts, so "1.10" sorts after "1.9"; an
+                ' update runs only when the service's version is newer than the local one.
+                If isNewerVersion(gw.getVersion("Betting Assistant Betdaq"), txtVersion) Then
                     ' UPDATE !
                     Dim psi As New System.Diagnostics.ProcessStartInfo
                     psi.FileName = Application.StartupPath + "\BA_Betdaq_Updater.exe"
-                    ' If elevation is refused, Process.Start throws and the app is not launched.
+                    ' If elevation is refused, Process.Start throws and the app is launched without updating.
                     psi.Verb = "runas"
                     ' The updater wait runs off the UI thread so the form can still paint status
                     ' text through Invoke; Exit Sub leaves the app launch to that thread.
@@ -60,17 +59,26 @@ Public Class Form1
             setStatusLabel("Updating Betting Assistant For Betdaq")
             Dim p As System.Diagnostics.Process = System.Diagnostics.Process.Start(psi)
             p.WaitForExit()
-            ' and then relaunch
-            startApp()
         Catch ex As Exception
 
         End Try
+        ' and then relaunch
+        startApp()
     End Sub
+
+    Private Function isNewerVersion(ByVal remote As String, ByVal local As String) As Boolean
+        Dim rv As System.Version = Nothing
+        Dim lv As System.Version = Nothing
+        If System.Version.TryParse(remote, rv) AndAlso System.Version.TryParse(local, lv) Then
+            Return rv > lv
+        End If
+        Return remote > local
+    End Function
 
     Private Sub startApp()
         setStatusLabel("Starting Betting Assistant For Betdaq")
         Thread.Sleep(1000)
-        System.Diagnostics.Process.Start("Betting Assistant Betdaq.exe")
+        System.Diagnostics.Process.Start(System.IO.Path.Combine(Application.StartupPath, "Betting Assistant Betdaq.exe"))
         Application.Exit()
     End Sub
 
