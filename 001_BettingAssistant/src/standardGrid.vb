@@ -378,6 +378,7 @@ Public Class StandardGrid
             Columns("lay stake").Visible = My.Settings.layStakeColVisible
             Columns("projected SP Back").Visible = My.Settings.projectedSPVisible And tb.bspMarket
             customColCount = 0
+            ReDim customColumns(0)
             visibleCustomColNrs.Clear()
             greenUpCustomColumnVisible = False
             For c = 1 To My.Settings.customColOddsArray.Count
@@ -1583,7 +1584,7 @@ Public Class StandardGrid
                     If boxY + boxH > Me.Height Then boxY = 0
                     If boxW > Me.Width - 10 Then boxW = Me.Width - 10
                     If boxH > Me.Height - 10 Then boxH = Me.Height - 10
-                    rect = New Rectangle(boxX, boxY, boxW, boxY + boxH)
+                    rect = New Rectangle(boxX, boxY, boxW, boxH)
                     Me.fillTextRect(e.Graphics, "Suspended", "Courier", rect.X, rect.Y, rect.Width, rect.Height, c1)
                 End If
                 If marketClosed_ Then
@@ -1595,7 +1596,7 @@ Public Class StandardGrid
                     If boxY + boxH > Me.Height Then boxY = 0
                     If boxW > Me.Width - 10 Then boxW = Me.Width - 10
                     If boxH > Me.Height - 10 Then boxH = Me.Height - 10
-                    rect = New Rectangle(boxX, boxY, boxW, boxY + boxH)
+                    rect = New Rectangle(boxX, boxY, boxW, boxH)
                     Me.fillTextRect(e.Graphics, "Closed", "Courier", rect.X, rect.Y, rect.Width, rect.Height, c1)
                 End If
             Else
@@ -1603,7 +1604,7 @@ Public Class StandardGrid
                 Dim b As New SolidBrush(Color.Blue)
                 Dim backBrush As New SolidBrush(BackgroundColor)
                 e.Graphics.FillRectangle(backBrush, e.ClipRectangle)
-                If tb.marketChanging And Not marketLoading Then
+                If tb.marketChanging And Not tb.marketLoading Then
                     e.Graphics.DrawString("Market Loading (req's pending)", f, b, 50, 0)
                 Else
                     e.Graphics.DrawString("Market Loading", f, b, 50, 0)
@@ -1638,7 +1639,9 @@ Public Class StandardGrid
         Dim rf As RectangleF = gp.GetBounds()
         Dim pf3() As PointF = {New PointF(textRect.Left, textRect.Top), New PointF(textRect.Right, textRect.Top), New PointF(textRect.Left, textRect.Bottom)}
 
-        g.Transform = New System.Drawing.Drawing2D.Matrix(rf, pf3)
+        Using m As New System.Drawing.Drawing2D.Matrix(rf, pf3)
+            g.Transform = m
+        End Using
         g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
 
