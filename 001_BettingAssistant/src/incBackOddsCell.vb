@@ -18,7 +18,9 @@ Class incBackOddsCell
     ''' (down), the arrows the tab's BetsData keeps for these buttons.
     ''' </summary>
     Friend Shared Sub paintOffsetButton(ByVal graphics As Graphics, ByVal cellBounds As Rectangle, ByVal cellStyle As DataGridViewCellStyle, ByVal up As Boolean, ByVal gridColor As Color)
-        graphics.FillRectangle(New SolidBrush(cellStyle.BackColor), cellBounds)
+        Using backBrush As New SolidBrush(cellStyle.BackColor)
+            graphics.FillRectangle(backBrush, cellBounds)
+        End Using
         Dim buttonBounds As New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, cellBounds.Width - 4, cellBounds.Height - 4)
         If buttonBounds.Width > 0 And buttonBounds.Height > 0 Then
             ControlPaint.DrawButton(graphics, buttonBounds, ButtonState.Normal)
@@ -33,6 +35,8 @@ Class incBackOddsCell
             End If
             graphics.FillPolygon(Brushes.Black, arrow)
         End If
-        graphics.DrawRectangle(New Pen(gridColor), cellBounds)
+        Using gridPen As New Pen(gridColor)
+            graphics.DrawRectangle(gridPen, cellBounds)
+        End Using
     End Sub
 End Class
