@@ -40,4 +40,38 @@ Public Class GridBetsTests
         Assert.Contains(refs, Function(x) x.Contains("/B/"))
         Assert.Contains(refs, Function(x) x.Contains("/L/"))
     End Sub
+
+    ' The bets panel of the tab follows an unmatched bet whose odds are changed at the exchange, each
+    ' time (a second change must not be taken for the user's own edit).
+    <Fact>
+    Public Sub BetsPanelFollowsTheOddsOfAnUnmatchedBet()
+        Dim tb = w.OpenMarket(3000118)
+        w.OnUi(Sub()
+                   If Not tb.betsManagerDisplayed Then tb.toggleBetsManagerDisplayed()
+                   tb.backLaySelection("Bets panel test", 0, "B", "1000", "2", False, True, False, True, False, selectionId:=40001087)
+               End Sub)
+        Dim ref As Long = 0
+        w.WaitUntil(Function() w.OnUi(Function() panelOdds(tb, ref)) = 1000D, 60)
+        For Each odds In {990D, 980D}
+            Dim ub As New UpdateBets With {.betId = ref, .newPrice = odds, .oldSize = 2, .newSize = 2}
+            Threading.Tasks.Task.Run(Function() New BetfairAPI(False).updateBets({ub}, "3000118", False, 0, False, Nothing, 5000)).Wait()
+            w.WaitUntil(Function() w.OnUi(Function() panelOdds(tb, ref)) = odds, 30)
+        Next
+    End Sub
+
+    ' The odds the bets panel shows for the tab's unmatched bet on Leeds (ref is set to its bet id).
+    Private Function panelOdds(ByVal tb As betfairTabPage, ByRef ref As Long) As Decimal
+        Dim rows = tb.BetsManData.Select("SelectionID = '40001087' AND Matched = 'U'")
+        If rows.Length = 0 Then Return 0
+        ref = CLng(rows(0)("Ref"))
+        Dim betRef = ref, found As ManageBet = Nothing
+        Dim look As Action(Of Windows.Forms.Control) = Sub(c)
+                                                           For Each x As Windows.Forms.Control In c.Controls
+                                                               If TypeOf x Is ManageBet AndAlso CType(x, ManageBet).ref = betRef Then found = CType(x, ManageBet)
+                                                               look(x)
+                                                           Next
+                                                       End Sub
+        look(tb.betsManagerPanel)
+        Return If(found Is Nothing, 0, found.OddsSelect.Value)
+    End Function
 End Class
