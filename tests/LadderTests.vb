@@ -69,4 +69,41 @@ Public Class LadderTests
         Assert.Equal("B 5", w.UnmatchedBets(tb, 40001049))
     End Sub
 
+    ' A press on a stake cell marks its row for a drag; released off the stake columns, it moves
+    ' nothing. A later press and release on an empty stake cell must not move that row's bets there.
+    <Fact>
+    Public Sub EmptyStakeClickMovesNoBetAfterAnAbandonedDrag()
+        Dim tb = w.OpenMarket(3000106)
+        ' 1 Morning Glory (back 1.4 at the stand-in), the first ladder's runner: back 2 at 1.45 stays unmatched
+        w.OnUi(Sub() tb.backLaySelection("Stake drag test", 0, "B", "1.45", "2", False, True, False, True, False, selectionId:=40001035))
+        w.OnUi(Sub() w.Window.MenuItem42.PerformClick())
+        Dim ladd As myLadderGrid = Nothing
+        w.WaitUntil(Function() w.OnUi(Function()
+                                          If tb.laddersContainer.panel1.Controls.Count = 0 Then Return False
+                                          ladd = CType(tb.laddersContainer.panel1.Controls(0), LadderPanel).lGrid
+                                          Return ladd.ladderData.Select("price = 1.45 AND backStake <> 0").Length = 1
+                                      End Function), 60)
+        w.OnUi(Sub()
+                   ladd.centerPricesInLadder(1.46D)
+                   ' a left press or release at the middle of the cell of that column and price, found by hit test
+                   Dim mouse = Sub(name As String, col As String, price As Decimal)
+                                   Dim r = ladd.ladderData.Rows.IndexOf(ladd.ladderData.Rows.Find(price))
+                                   Dim rect = ladd.GetColumnDisplayRectangle(ladd.Columns(col).Index, False)
+                                   Dim x = rect.X + rect.Width \ 2, y = ladd.ColumnHeadersHeight + 1
+                                   Do While ladd.HitTest(x, y).RowIndex <> r
+                                       y += 1
+                                       Assert.True(y < ladd.ClientSize.Height, "row " & price & " not shown")
+                                   Loop
+                                   GetType(Windows.Forms.Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ladd, {New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, x, y + ladd.RowTemplate.Height \ 2, 0)})
+                               End Sub
+                   mouse("OnMouseDown", "backStake", 1.45D)
+                   mouse("OnMouseUp", "price", 1.45D)
+                   mouse("OnMouseDown", "backStake", 1.47D)
+                   mouse("OnMouseUp", "backStake", 1.47D)
+               End Sub)
+        Dim rc As String = ""
+        Dim bets = New exchAPI().getCurrentBets("3000106", Nothing, Nothing, False, Nothing, 30000, rc, True, False)
+        Assert.Equal("1.45", String.Join(", ", bets.Where(Function(b) b.betStatus = BetStatusEnum.U).Select(Function(b) b.price.ToString("0.00"))))
+    End Sub
+
 End Class
