@@ -43,6 +43,23 @@ Public Class ExchOrdersTests
         Assert.True(after Is Nothing OrElse Not after.Any(Function(b) b.betId = id And b.betStatus = BetStatusEnum.U))
     End Sub
 
+    ' Amending bets that are no longer on the book (here cancelled) reports each of them as failed,
+    ' under its own id.
+    <Fact>
+    Public Sub UpdateOrdersReportsFailedAmendsAsFailed()
+        Dim ids = {placeLay(1.25), placeLay(1.2)}
+        Dim api As New exchAPI
+        api.cancelOrders(ProgramFixture.MarketId, False, ids.Select(Function(i) New CancelBets With {.betId = i}).ToArray(), 30000)
+        Dim resp = api.updateOrders(ProgramFixture.MarketId, False, ids.Select(Function(i) New UpdateBets With {.betId = i, .selectionId = ProgramFixture.SelectionId,
+                                                                         .newPrice = 1.22, .oldSize = 3, .newSize = 3}).ToArray(), 30000)
+        Assert.Equal(UpdateBetsErrorEnum.API_ERROR, resp.errorCode)
+        For n = 0 To 1
+            Assert.Equal(ids(n), resp.betResults(n).betId)
+            Assert.False(resp.betResults(n).success)
+            Assert.NotEqual(UpdateBetsResultEnum.OK, resp.betResults(n).resultCode)
+        Next
+    End Sub
+
     ' getPrices with traded volume fills tradedVolumes from ListSelectionTrades; fetching again
     ' adds only new trades.
     <Fact>
