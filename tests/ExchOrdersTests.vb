@@ -60,6 +60,25 @@ Public Class ExchOrdersTests
         Next
     End Sub
 
+    ' A balance request that cannot reach the exchange reports an error, not a zero balance (the
+    ' bets poll, which shares the connection, is held off meanwhile).
+    <Fact>
+    Public Sub AccountFundsReportAFailedRequest()
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim secure = CType(GetType(exchAPI).GetField("betdaqExchSecure", flags).GetValue(Nothing), betdaq.SecureService)
+        Dim url = secure.Url
+        Dim resp As GetAccountFundsResp
+        SyncLock GetType(exchAPI).GetField("betsRefreshSync", flags).GetValue(Nothing)
+            secure.Url = "http://127.0.0.1:1/stand-in"
+            Try
+                resp = New exchAPI().getAccountFunds(False)
+            Finally
+                secure.Url = url
+            End Try
+        End SyncLock
+        Assert.Equal(GetAccountFundsErrorEnum.API_ERROR, resp.errorCode)
+    End Sub
+
     ' getPrices with traded volume fills tradedVolumes from ListSelectionTrades; fetching again
     ' adds only new trades.
     <Fact>
