@@ -20,11 +20,12 @@ Partial Public Class exchAPI
                 resp = valreniaExchSecure.GetAccountBalances(req)
             Catch ex As Exception
                 resp = Nothing
+                res.errorCode = GetAccountFundsErrorEnum.API_ERROR
             End Try
             SyncLock (respCounter)
                 respCounter.updateExcessCount(Now)
             End SyncLock
-            ' With no response nothing is set here, so res keeps its defaults. Fields this
+            ' With no response nothing is set here, and errorCode is API_ERROR. Fields this
             ' exchange does not report are zeroed.
             If Not IsNothing(resp) Then
                 res.errorCode = GetAccountFundsErrorEnum.OK
