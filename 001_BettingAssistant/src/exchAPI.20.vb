@@ -73,6 +73,7 @@ Partial Public Class exchAPI
                 ' earlier order request.
                 Do
                     resp = secure.PlaceOrdersNoReceipt(slice)
+                    If resp.ReturnStatus.Description = "OrderAPIInProgress" Then Threading.Thread.Sleep(100)
                 Loop Until resp.ReturnStatus.Description <> "OrderAPIInProgress"
                 status = resp.ReturnStatus.Description
                 If status <> "Success" Then Exit Do
