@@ -364,7 +364,7 @@ Partial Public Class exchAPI
             Else
 
                 ' A response without an errorCode key throws and lands in the Catch as API_ERROR.
-                ' A code not listed here leaves errorCode at its default value.
+                ' A code not listed here is reported as API_ERROR.
                 Select Case decodeResp("errorCode").ToString
                     Case "ERROR_IN_MATCHER"
                         CancelBetsByMarketResp.errorCode = CancelBetsByMarketErrorEnum.API_ERROR
@@ -397,6 +397,8 @@ Partial Public Class exchAPI
                     Case "SERVICE_UNAVAILABLE"
                         CancelBetsByMarketResp.errorCode = CancelBetsByMarketErrorEnum.API_ERROR
                     Case "REJECTED_BY_REGULATOR"
+                        CancelBetsByMarketResp.errorCode = CancelBetsByMarketErrorEnum.API_ERROR
+                    Case Else
                         CancelBetsByMarketResp.errorCode = CancelBetsByMarketErrorEnum.API_ERROR
                 End Select
 
