@@ -68,11 +68,11 @@ Friend Module PartsRun
         config.Save(Path.Combine(folder, app & ".exe.config"))
     End Sub
 
-    ''' <summary>Runs an exe of the folder under Mono, in that folder, and waits for it to end.</summary>
-    Friend Sub Run(ByVal folder As String, ByVal exe As String, ByVal configHome As String)
+    ''' <summary>Runs an exe of the folder under Mono, in that folder or workDir, and waits for it to end.</summary>
+    Friend Sub Run(ByVal folder As String, ByVal exe As String, ByVal configHome As String, Optional ByVal workDir As String = Nothing)
         Dim psi As New ProcessStartInfo(Process.GetCurrentProcess().MainModule.FileName, """" & Path.Combine(folder, exe) & """")
         psi.UseShellExecute = False
-        psi.WorkingDirectory = folder
+        psi.WorkingDirectory = If(workDir, folder)
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         If configHome IsNot Nothing Then psi.EnvironmentVariables("XDG_CONFIG_HOME") = configHome
         Using p = Process.Start(psi)
