@@ -294,7 +294,8 @@ Partial Public Class betfairTabPage
             Dim backOdds() As String = Nothing
             Dim backStake() As String = Nothing
 
-            If showPlaceMarketSelected Then placeMarketNo = 2 Else placeMarketNo = 1
+            ' The lay arrays already hold the rows of both markets, so a single pass places each lay once.
+            placeMarketNo = 1
 
             Dim placeBet As Boolean = True
             If My.Settings.useNewBetsManager = False Or verifyBetsCheckBox.Checked = False _
