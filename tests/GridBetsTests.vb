@@ -74,4 +74,23 @@ Public Class GridBetsTests
         look(tb.betsManagerPanel)
         Return If(found Is Nothing, 0, found.OddsSelect.Value)
     End Function
+
+    ' Laying the field with the place market shown, on a market that has no place rows, lays each
+    ' runner once: the place pass sent the win-market lays a second time.
+    <Fact>
+    Public Sub LayFieldWithThePlaceMarketShownLaysEachRunnerOnce()
+        Dim tb = w.OpenMarket(3000115)
+        w.OnUi(Sub()
+                   tb.showPlaceMarketSelected = True
+                   For Each f In {"oddsInput|1.01", "stakeInput|2"}
+                       CType(GetType(betfairTabPage).GetProperty(f.Split("|"c)(0), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(tb), Windows.Forms.Control).Text = f.Split("|"c)(1)
+                   Next
+                   tb.layField(True, False, False)
+                   tb.showPlaceMarketSelected = False
+               End Sub)
+        Dim rc As String = ""
+        Dim poll = Threading.Tasks.Task.Run(Function() New exchAPI().getCurrentBets("3000115", Nothing, Nothing, False, Nothing, 30000, rc, True, False))
+        Assert.True(poll.Wait(60000))
+        Assert.Equal(2, poll.Result.Count(Function(b) b.betType = BetTypeEnum.L))
+    End Sub
 End Class
