@@ -93,4 +93,28 @@ Public Class GridBetsTests
         Assert.True(poll.Wait(60000))
         Assert.Equal(2, poll.Result.Count(Function(b) b.betType = BetTypeEnum.L))
     End Sub
+
+    ' Lay To Back with the place market shown lays each other runner once: the place pass sent the
+    ' same lays a second time.
+    <Fact>
+    Public Sub LayToBackWithThePlaceMarketShownLaysTheOtherRunnerOnce()
+        Dim tb = w.OpenMarket(3000113)
+        w.WaitUntil(Function() w.OnUi(Function() tb.BetsData.Rows(1)("Lay Odds 1").ToString <> ""))
+        w.OnUi(Sub()
+                   tb.verifyBetsCheckBox.Checked = False
+                   tb.showPlaceMarketSelected = True
+                   tb.BetsData.Rows(0)("Back Stake") = 2
+                   tb.layToBackBetsClicked(0)
+                   tb.showPlaceMarketSelected = False
+               End Sub)
+        Dim lays = Function()
+                       Dim rc As String = ""
+                       Dim poll = Threading.Tasks.Task.Run(Function() New exchAPI().getCurrentBets("3000113", Nothing, Nothing, False, Nothing, 30000, rc, True, False))
+                       Assert.True(poll.Wait(60000))
+                       Return poll.Result.Count(Function(b) b.betType = BetTypeEnum.L)
+                   End Function
+        w.WaitUntil(Function() lays() > 0, 60)
+        Threading.Thread.Sleep(2000)
+        Assert.Equal(1, lays())
+    End Sub
 End Class
