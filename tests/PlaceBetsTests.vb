@@ -58,4 +58,16 @@ Public Class PlaceBetsTests
         Assert.True(got.bets(0).betId > 0 And got.bets(1).betId > got.bets(0).betId)
     End Sub
 
+    ' A tab's multi bet given one description for all its bets, as conditional and stop loss bets
+    ' are, places every bet: the second bet's description was looked up past the end.
+    <Fact>
+    Public Sub TabMultiBetWithOneDescriptionPlacesEveryBet()
+        Dim tb = w.OpenMarket(3000115)
+        Dim m = "3000115"
+        Dim res = w.OnUi(Function() tb.multiBet({"One text"}, {"", m, m}, {"", "0", "0"}, {"", "40001081", "40001082"}, {"", "Over", "Under"}, {"", "B", "B"}, {"", "1000", "1000"}, {"", "2", "2"},
+                                                Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, "", False, Nothing, Nothing, False))
+        Assert.NotNull(res)
+        Assert.True(res.bets.Length = 2 AndAlso res.bets.All(Function(b) b.betId > 0))
+    End Sub
+
 End Class
