@@ -94,6 +94,21 @@ Public Class GridBetsTests
         Assert.Equal(2, poll.Result.Count(Function(b) b.betType = BetTypeEnum.L))
     End Sub
 
+    ' Backing the field the same way backs each runner once (at odds 990, which no other test uses).
+    <Fact>
+    Public Sub BackFieldWithThePlaceMarketShownBacksEachRunnerOnce()
+        Dim tb = w.OpenMarket(3000115)
+        w.OnUi(Sub()
+                   tb.showPlaceMarketSelected = True
+                   tb.backField(False, False, 990, 2)
+                   tb.showPlaceMarketSelected = False
+               End Sub)
+        Dim rc As String = ""
+        Dim poll = Threading.Tasks.Task.Run(Function() New exchAPI().getCurrentBets("3000115", Nothing, Nothing, False, Nothing, 30000, rc, True, False))
+        Assert.True(poll.Wait(60000))
+        Assert.Equal(2, poll.Result.Count(Function(b) b.betType = BetTypeEnum.B And b.price = 990))
+    End Sub
+
     ' Lay To Back with the place market shown lays each other runner once: the place pass sent the
     ' same lays a second time.
     <Fact>
