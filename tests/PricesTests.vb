@@ -40,6 +40,31 @@ Public Class PricesTests
         Assert.Equal(12D, CDec(prices.runnerVTable("13_0").backOdds(0)))
     End Sub
 
+    ' Stake roll-up (exchAPI.compressBetdaqPrices): levels below the threshold are carried into the
+    ' next, so with a threshold just above the first two levels' stakes the third level shows the
+    ' three stakes' sum, each counted once.
+    <Fact>
+    Public Sub RolledUpStakesAreCountedOnce()
+        Dim s = Betting_Assistant.My.MySettings.Default
+        Dim api As New exchAPI
+        Dim rc As String = ""
+        Dim backSide = Function() Split(Split(Split(api.getPrices(CInt(ProgramFixture.MarketId), False, False, False, Nothing, 30000, rc, 3, True), ":")(1), "|")(1), "~")
+        Dim active = s.rollUpStakesActive, stakes = s.rollUpStakes
+        Try
+            s.rollUpStakesActive = False
+            Dim plain = backSide()
+            Dim sum = CDec(plain(1)) + CDec(plain(5)) + CDec(plain(9))
+            s.rollUpStakes = CInt(Math.Floor(sum))
+            s.rollUpStakesActive = True
+            Dim rolled = backSide()
+            Assert.Equal(plain(8), rolled(0))
+            Assert.Equal(sum, CDec(rolled(1)))
+        Finally
+            s.rollUpStakesActive = active
+            s.rollUpStakes = stakes
+        End Try
+    End Sub
+
     ' The best back / lay prices of the tab's first grid row, once the row shows in the tab's prices
     ' area (not hidden behind the bets manager).
     Private Function shownPrices(ByVal tb As betfairTabPage) As String
