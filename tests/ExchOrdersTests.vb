@@ -1,7 +1,8 @@
 Imports Xunit
 Imports Betting_Assistant
 
-' exchAPI's order jobs against the exchange stand-in: the bets poll, cancel and traded volume.
+' exchAPI's order jobs against the exchange stand-in: the bets poll, cancel and traded volume; and
+' its market lookup.
 <Collection("Program")>
 Public Class ExchOrdersTests
 
@@ -94,6 +95,15 @@ Public Class ExchOrdersTests
         api.getPrices(CInt(ProgramFixture.MarketId), False, False, True, Nothing, 30000, rc, 3, True)
         Dim again = CType(api.tradedVolumes(ProgramFixture.SelectionId.ToString), myVolumeInfo())
         Assert.Equal(total, again.Sum(Function(v) v.totalMatchedAmount))
+    End Sub
+
+    ' getMarkets (a coupon's lookup) gives each win market its own race card, also after a race-table
+    ' place market, whose card is looked up through its win market.
+    <Fact>
+    Public Sub WinMarketAfterAPlaceMarketKeepsItsRaceCard()
+        Dim win = New exchAPI().getMarkets({"3000102", "3000103"}, False, "en", 30000)(1).market
+        Assert.Equal("King's Gambit", win.runners(0).name)
+        Assert.Equal("J Doyle", win.runners(0).metaData("JOCKEY_NAME"))
     End Sub
 
 End Class
