@@ -1,7 +1,8 @@
 Imports Xunit
 Imports Betting_Assistant
 
-' exchAPI's order jobs against the exchange stand-in: the bets poll, cancel and traded volume.
+' exchAPI's order jobs against the exchange stand-in: the bets poll, cancel and traded volume; and
+' its market lookup.
 <Collection("Program")>
 Public Class ExchOrdersTests
 
@@ -43,6 +44,42 @@ Public Class ExchOrdersTests
         Assert.True(after Is Nothing OrElse Not after.Any(Function(b) b.betId = id And b.betStatus = BetStatusEnum.U))
     End Sub
 
+    ' Amending bets that are no longer on the book (here cancelled) reports each of them as failed,
+    ' under its own id.
+    <Fact>
+    Public Sub UpdateOrdersReportsFailedAmendsAsFailed()
+        Dim ids = {placeLay(1.25), placeLay(1.2)}
+        Dim api As New exchAPI
+        api.cancelOrders(ProgramFixture.MarketId, False, ids.Select(Function(i) New CancelBets With {.betId = i}).ToArray(), 30000)
+        Dim resp = api.updateOrders(ProgramFixture.MarketId, False, ids.Select(Function(i) New UpdateBets With {.betId = i, .selectionId = ProgramFixture.SelectionId,
+                                                                         .newPrice = 1.22, .oldSize = 3, .newSize = 3}).ToArray(), 30000)
+        Assert.Equal(UpdateBetsErrorEnum.API_ERROR, resp.errorCode)
+        For n = 0 To 1
+            Assert.Equal(ids(n), resp.betResults(n).betId)
+            Assert.False(resp.betResults(n).success)
+            Assert.NotEqual(UpdateBetsResultEnum.OK, resp.betResults(n).resultCode)
+        Next
+    End Sub
+
+    ' A balance request that cannot reach the exchange reports an error, not a zero balance (the
+    ' bets poll, which shares the connection, is held off meanwhile).
+    <Fact>
+    Public Sub AccountFundsReportAFailedRequest()
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim secure = CType(GetType(exchAPI).GetField("betdaqExchSecure", flags).GetValue(Nothing), betdaq.SecureService)
+        Dim url = secure.Url
+        Dim resp As GetAccountFundsResp
+        SyncLock GetType(exchAPI).GetField("betsRefreshSync", flags).GetValue(Nothing)
+            secure.Url = "http://127.0.0.1:1/stand-in"
+            Try
+                resp = New exchAPI().getAccountFunds(False)
+            Finally
+                secure.Url = url
+            End Try
+        End SyncLock
+        Assert.Equal(GetAccountFundsErrorEnum.API_ERROR, resp.errorCode)
+    End Sub
+
     ' getPrices with traded volume fills tradedVolumes from ListSelectionTrades; fetching again
     ' adds only new trades.
     <Fact>
@@ -58,6 +95,15 @@ Public Class ExchOrdersTests
         api.getPrices(CInt(ProgramFixture.MarketId), False, False, True, Nothing, 30000, rc, 3, True)
         Dim again = CType(api.tradedVolumes(ProgramFixture.SelectionId.ToString), myVolumeInfo())
         Assert.Equal(total, again.Sum(Function(v) v.totalMatchedAmount))
+    End Sub
+
+    ' getMarkets (a coupon's lookup) gives each win market its own race card, also after a race-table
+    ' place market, whose card is looked up through its win market.
+    <Fact>
+    Public Sub WinMarketAfterAPlaceMarketKeepsItsRaceCard()
+        Dim win = New exchAPI().getMarkets({"3000102", "3000103"}, False, "en", 30000)(1).market
+        Assert.Equal("King's Gambit", win.runners(0).name)
+        Assert.Equal("J Doyle", win.runners(0).metaData("JOCKEY_NAME"))
     End Sub
 
 End Class
