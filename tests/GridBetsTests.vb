@@ -88,10 +88,7 @@ Public Class GridBetsTests
                    tb.layField(True, False, False)
                    tb.showPlaceMarketSelected = False
                End Sub)
-        Dim rc As String = ""
-        Dim poll = Threading.Tasks.Task.Run(Function() New exchAPI().getCurrentBets("3000115", Nothing, Nothing, False, Nothing, 30000, rc, True, False))
-        Assert.True(poll.Wait(60000))
-        Assert.Equal(2, poll.Result.Count(Function(b) b.betType = BetTypeEnum.L))
+        Assert.Equal(2, w.PolledBets("3000115").Count(Function(b) b.betType = BetTypeEnum.L))
     End Sub
 
     ' Backing the field the same way backs each runner once (at odds 990, which no other test uses).
@@ -103,10 +100,7 @@ Public Class GridBetsTests
                    tb.backField(False, False, 990, 2)
                    tb.showPlaceMarketSelected = False
                End Sub)
-        Dim rc As String = ""
-        Dim poll = Threading.Tasks.Task.Run(Function() New exchAPI().getCurrentBets("3000115", Nothing, Nothing, False, Nothing, 30000, rc, True, False))
-        Assert.True(poll.Wait(60000))
-        Assert.Equal(2, poll.Result.Count(Function(b) b.betType = BetTypeEnum.B And b.price = 990))
+        Assert.Equal(2, w.PolledBets("3000115").Count(Function(b) b.betType = BetTypeEnum.B And b.price = 990))
     End Sub
 
     ' Lay To Back with the place market shown lays each other runner once: the place pass sent the
@@ -122,12 +116,7 @@ Public Class GridBetsTests
                    tb.layToBackBetsClicked(0)
                    tb.showPlaceMarketSelected = False
                End Sub)
-        Dim lays = Function()
-                       Dim rc As String = ""
-                       Dim poll = Threading.Tasks.Task.Run(Function() New exchAPI().getCurrentBets("3000113", Nothing, Nothing, False, Nothing, 30000, rc, True, False))
-                       Assert.True(poll.Wait(60000))
-                       Return poll.Result.Count(Function(b) b.betType = BetTypeEnum.L)
-                   End Function
+        Dim lays = Function() w.PolledBets("3000113").Count(Function(b) b.betType = BetTypeEnum.L)
         w.WaitUntil(Function() lays() > 0, 60)
         Threading.Thread.Sleep(2000)
         Assert.Equal(1, lays())

@@ -101,9 +101,7 @@ Public Class LadderTests
                    mouse("OnMouseDown", "backStake", 1.47D)
                    mouse("OnMouseUp", "backStake", 1.47D)
                End Sub)
-        Dim rc As String = ""
-        Dim bets = New exchAPI().getCurrentBets("3000106", Nothing, Nothing, False, Nothing, 30000, rc, True, False)
-        Assert.Equal("1.45", String.Join(", ", bets.Where(Function(b) b.betStatus = BetStatusEnum.U).Select(Function(b) b.price.ToString("0.00"))))
+        Assert.Equal("1.45", String.Join(", ", w.PolledBets("3000106").Where(Function(b) b.betStatus = BetStatusEnum.U).Select(Function(b) b.price.ToString("0.00"))))
     End Sub
 
 End Class

@@ -227,11 +227,11 @@ Public Class ProgramFixture
         Return placed
     End Function
 
-    ''' <summary>The bets the poll holds for the market once a poll has run after this call.</summary>
-    Public Function PolledBets() As MUBet()
+    ''' <summary>The bets the poll holds for the market (the fixture's unless named) once a poll has run after this call.</summary>
+    Public Function PolledBets(Optional ByVal market As String = MarketId) As MUBet()
         ' the wait has no time limit of its own: a poll that has stopped fails the test instead of hanging it
         Dim rc As String = ""
-        Dim poll = Tasks.Task.Run(Function() New exchAPI().getCurrentBets(MarketId, Nothing, Nothing, False, Nothing, 30000, rc, True, False))
+        Dim poll = Tasks.Task.Run(Function() New exchAPI().getCurrentBets(market, Nothing, Nothing, False, Nothing, 30000, rc, True, False))
         Assert.True(poll.Wait(60000), "no bets poll ran within a minute (session token '" & exchAPI.exchSessionToken & "')")
         Return poll.Result
     End Function
