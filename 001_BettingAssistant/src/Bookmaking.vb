@@ -158,8 +158,9 @@ Public Class Bookmaking
                         End If
                     Next
                     ' A pass that leaves the book unchanged means no row can move any further.
-                    If calcBookPerc() = lastBook Then Exit Do
-                    lastBook = calcBookPerc()
+                    Dim book As Decimal = calcBookPerc()
+                    If book = lastBook Then Exit Do
+                    lastBook = book
                 Loop Until calcBookPerc() <= Val(BetPerc.Text)
             End If
 
@@ -418,8 +419,9 @@ Public Class Bookmaking
                         End If
                     Next
                     ' A pass that leaves the book unchanged means no row can move any further.
-                    If calcBookPerc() = lastBook Then Exit Do
-                    lastBook = calcBookPerc()
+                    Dim book As Decimal = calcBookPerc()
+                    If book = lastBook Then Exit Do
+                    lastBook = book
                 Loop Until calcBookPerc() >= Val(BetPerc.Text)
             End If
 
