@@ -53,6 +53,24 @@ Public Class BetdaqStream
 		End Get
 	End Property
 
+	''' <summary>
+	''' Returns once the stream is connected. Only a caller that finds no connect under way starts
+	''' one; the others wait for it.
+	''' </summary>
+	Private Sub waitForConnection()
+		If connected.WaitOne(0) = False Then
+			Dim startConnect As Boolean = False
+			SyncLock marketCacheSync
+				If connecting = False Then
+					connecting = True
+					startConnect = True
+				End If
+			End SyncLock
+			If startConnect Then connect()
+			connected.WaitOne()
+		End If
+	End Sub
+
 	Private Sub connect()
 		Try
 			userClosedStream = False
@@ -1127,17 +1145,7 @@ Public Class BetdaqStream
 			If marketIds <> "" Then
 				' This drops the trailing "~".
 				marketIds = Mid(marketIds, 1, Len(marketIds) - 1)
-				If connected.WaitOne(0) = False Then
-					Dim startConnect As Boolean = False
-					SyncLock marketCacheSync
-						If connecting = False Then
-							connecting = True
-							startConnect = True
-						End If
-					End SyncLock
-					If startConnect Then connect()
-					connected.WaitOne()
-				End If
+				waitForConnection()
 
 				' throtling. Do not send more than 1 subscription request per second
 				SyncLock marketCacheSync
@@ -1230,17 +1238,7 @@ Public Class BetdaqStream
 				Loop Until marketsLoaded Or k = 200
 			Next
 			If m <> "" Then
-				If connected.WaitOne(0) = False Then
-					Dim startConnect As Boolean = False
-					SyncLock marketCacheSync
-						If connecting = False Then
-							connecting = True
-							startConnect = True
-						End If
-					End SyncLock
-					If startConnect Then connect()
-					connected.WaitOne()
-				End If
+				waitForConnection()
 
 				' throtling. Do not send more than 1 unsubscription request per second
 				SyncLock marketCacheSync
