@@ -61,9 +61,7 @@ Partial Public Class exchAPI
                     Case "MarketDoesNotExist"
                         GoTo getBetdaqNonRunnerData
                     Case Else
-                        For i = 0 To res.Length - 1 Step 1
-                            res(i).errorCode = GetMarketErrorEnum.API_ERROR
-                        Next
+                        markMarketsFailed(res)
                         GoTo endOfLookup
                 End Select
 
@@ -256,9 +254,7 @@ getBetdaqNonRunnerData:
             Next
 endOfLookup:
         Catch ex As Exception
-            For i = 0 To res.Length - 1 Step 1
-                res(i).errorCode = GetMarketErrorEnum.API_ERROR
-            Next
+            markMarketsFailed(res)
         End Try
         Return res
 
@@ -310,9 +306,7 @@ endOfLookup:
                     Case "MarketDoesNotExist"
                         GoTo getBetdaqNonRunnerData
                     Case Else
-                        For i = 0 To res.Length - 1 Step 1
-                            res(i).errorCode = GetMarketErrorEnum.API_ERROR
-                        Next
+                        markMarketsFailed(res)
                         GoTo endOfLookup
                 End Select
 
@@ -478,9 +472,7 @@ getBetdaqNonRunnerData:
             Next
 endOfLookup:
         Catch ex As Exception
-            For i = 0 To res.Length - 1 Step 1
-                res(i).errorCode = GetMarketErrorEnum.API_ERROR
-            Next
+            markMarketsFailed(res)
         End Try
         Return res
 
@@ -568,5 +560,14 @@ endOfLookup:
 
     End Function
 
+
+    ''' <summary>
+    ''' Marks every reply of a market lookup as failed.
+    ''' </summary>
+    Private Sub markMarketsFailed(ByVal res() As GetMarketResp)
+        For i As Integer = 0 To res.Length - 1
+            res(i).errorCode = GetMarketErrorEnum.API_ERROR
+        Next
+    End Sub
 
 End Class
