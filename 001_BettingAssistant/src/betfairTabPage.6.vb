@@ -41,8 +41,7 @@ Partial Public Class betfairTabPage
                 ' The loop runs over toteDividend but reads BetsData at the same index, so
                 ' BetsData needs at least that many rows. Any failure ends the loop, and the
                 ' remaining entries keep their old values.
-                Dim loopTo = toteDividend.Length - 1
-                For i = 0 To loopTo
+                For i = 0 To toteDividend.Length - 1
                     If Not Me.showPlaceMarketSelected Then
                         ' The figure is derived as (d - 1.2) / 1.206 + 1, rounded to two places.
                         ' For example, a pool dividend of 3.612 gives 2.412 / 1.206 + 1 = 3.00.
