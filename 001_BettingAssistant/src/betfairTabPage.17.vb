@@ -500,7 +500,7 @@ Partial Public Class betfairTabPage
 
             ' nde must not be Nothing here, because its path is read next.
             currentMarketNode = nde
-            Dim m As String = CType(currentMarketNode.path, String)
+            Dim m As String = currentMarketNode.path
             m = m.ToUpper()
             ' Race status is offered only for these GB and IRE horse racing and named greyhound
             ' paths, compared in upper case. The displayRaceStatus setting must also be on.

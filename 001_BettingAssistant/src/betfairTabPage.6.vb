@@ -137,7 +137,7 @@ Partial Public Class betfairTabPage
             xRequest.CachePolicy = New System.Net.Cache.RequestCachePolicy(System.Net.Cache.RequestCacheLevel.NoCacheNoStore)
             xRequest.Timeout = 20000
             xRequest.ReadWriteTimeout = 20000
-            Return CType(xRequest.GetResponse(), System.Net.HttpWebResponse).GetResponseStream()
+            Return xRequest.GetResponse().GetResponseStream()
         Catch e As Exception
             ' Any failure returns Nothing, so callers must check the result. The caller also owns
             ' closing the returned stream.
