@@ -521,7 +521,7 @@ Partial Public Class betfairTabPage
 
             ladderRaceStatusLabel = New Windows.Forms.Label
             ladderRaceStatusLabel.Left = ladderLiveStreamButton.Right + 10
-            ladderRaceStatusLabel.Top = WM_SETREDRAW
+            ladderRaceStatusLabel.Top = 11
             ladderRaceStatusLabel.Width = 300
             ladderRaceStatusLabel.Text = ""
             pricesHeaderRightPanel.Controls.Add(ladderRaceStatusLabel)
