@@ -386,7 +386,7 @@ Partial Public Class betfairTabPage
                 Else
                     label.Text = binaryMarketName
                 End If
-                Dim scratched As Boolean = False
+                Dim silkShown As Boolean = False
                 If hasSilks And My.Settings.showSilksOnLadder Then
                     ladderRunnerSilks(i) = New PictureBox
                     ladderRunnerSilks(i).SizeMode = PictureBoxSizeMode.StretchImage
@@ -398,18 +398,18 @@ Partial Public Class betfairTabPage
                     ' stays blank.
                     If Not IsNothing(refreshSilksObj) Then ladderRunnerSilks(i).Image = refreshSilksObj.getSilkImage(marketDetails.runners(i).selectionId)
                     laddersContainer.panel2.Controls.Add(ladderRunnerSilks(i))
-                    scratched = True
+                    silkShown = True
                 End If
                 ' With a silk, the name is narrowed by 26 and moved right by 26. With conditional
                 ' bets the name still ends at 280 (130+150 or 156+124), 5 px before back odds at
                 ' 285.
-                If scratched = False Then
+                If silkShown = False Then
                     label.Width = 150
                 Else
                     label.Width = 124
                 End If
                 label.Height = 20
-                If scratched = False Then
+                If silkShown = False Then
                     label.Left = 95 + lastColWidth + condBetColSep
                 Else
                     label.Left = 121 + lastColWidth + condBetColSep
