@@ -70,8 +70,8 @@ Partial Public Class betfairTabPage
         Try
             Dim mb_market, mb_subMarket, mb_selec, mb_selecName, mb_betType, mb_Odds, mb_Stake, mb_TickOffsetOriginRef As String()
             Dim mb_keepInPlay As Byte()
-            Dim mb_tickOffloadStopTrigger, mb_tickOffload_stopLoss As Integer()
-            Dim mb_tickOffloadStopLoss_stopLossOdds, mb_fillKillDelay As Decimal()
+            Dim mb_tickOffset, mb_stopLoss As Integer()
+            Dim mb_stopLossOdds, mb_fillKillDelay As Decimal()
 
             Dim m, a As Integer, c As Integer
             Dim m_market As String
@@ -145,9 +145,9 @@ Partial Public Class betfairTabPage
                                     ReDim Preserve mb_Stake(c)
                                     ReDim Preserve mb_TickOffsetOriginRef(c)
 
-                                    ReDim Preserve mb_tickOffloadStopTrigger(c)
-                                    ReDim Preserve mb_tickOffload_stopLoss(c)
-                                    ReDim Preserve mb_tickOffloadStopLoss_stopLossOdds(c)
+                                    ReDim Preserve mb_tickOffset(c)
+                                    ReDim Preserve mb_stopLoss(c)
+                                    ReDim Preserve mb_stopLossOdds(c)
                                     ReDim Preserve mb_fillKillDelay(c)
                                     ReDim Preserve mb_keepInPlay(c)
 
@@ -183,9 +183,9 @@ Partial Public Class betfairTabPage
                                     ' Values are gathered for every runner whatever the enable
                                     ' boxes say. The checks after the loop decide what multiBet
                                     ' receives.
-                                    mb_tickOffloadStopTrigger(c) = CType(tickOffset.Value, Integer)
-                                    mb_tickOffload_stopLoss(c) = stopLossOptionsPanel.stopLoss
-                                    mb_tickOffloadStopLoss_stopLossOdds(c) = stopLossOptionsPanel.stopLossOdds
+                                    mb_tickOffset(c) = CType(tickOffset.Value, Integer)
+                                    mb_stopLoss(c) = stopLossOptionsPanel.stopLoss
+                                    mb_stopLossOdds(c) = stopLossOptionsPanel.stopLossOdds
                                     mb_keepInPlay(c) = mb_keepInPlayStatus
                                     If fillKillCheckBox.Checked Then
                                         mb_fillKillDelay(c) = fillKillDelay.Value
@@ -199,17 +199,17 @@ Partial Public Class betfairTabPage
                             ' not as per-runner values. On the next market pass, ReDim Preserve
                             ' recreates the array.
                             If Not fieldBetEnableTickOffset.Checked Then
-                                mb_tickOffloadStopTrigger = Nothing
+                                mb_tickOffset = Nothing
                             End If
                             If Not fieldBetEnableStopLoss.Checked Then
-                                mb_tickOffload_stopLoss = Nothing
-                                mb_tickOffloadStopLoss_stopLossOdds = Nothing
+                                mb_stopLoss = Nothing
+                                mb_stopLossOdds = Nothing
                             End If
                             If Not fieldBetEnableFillOrKill.Checked Then
                                 mb_fillKillDelay = Nothing
                             End If
                             If c > 0 Then
-                                multiBet(mb_TickOffsetOriginRef, mb_market, mb_subMarket, mb_selec, mb_selecName, mb_betType, mb_Odds, mb_Stake, Nothing, mb_keepInPlay, mb_tickOffloadStopTrigger, mb_tickOffload_stopLoss, mb_tickOffloadStopLoss_stopLossOdds, mb_fillKillDelay, Nothing, "Last action: Layed field @ odds " & oddsInput.Text & " for " & currencySymbol & stakeInput.Text, True, Nothing, Nothing, runInBackground, False, Nothing, False)
+                                multiBet(mb_TickOffsetOriginRef, mb_market, mb_subMarket, mb_selec, mb_selecName, mb_betType, mb_Odds, mb_Stake, Nothing, mb_keepInPlay, mb_tickOffset, mb_stopLoss, mb_stopLossOdds, mb_fillKillDelay, Nothing, "Last action: Layed field @ odds " & oddsInput.Text & " for " & currencySymbol & stakeInput.Text, True, Nothing, Nothing, runInBackground, False, Nothing, False)
                             End If
                         Next
                     Else
@@ -228,9 +228,9 @@ Partial Public Class betfairTabPage
                                 ReDim Preserve mb_Stake(c)
                                 ReDim Preserve mb_TickOffsetOriginRef(c)
 
-                                ReDim Preserve mb_tickOffloadStopTrigger(c)
-                                ReDim Preserve mb_tickOffload_stopLoss(c)
-                                ReDim Preserve mb_tickOffloadStopLoss_stopLossOdds(c)
+                                ReDim Preserve mb_tickOffset(c)
+                                ReDim Preserve mb_stopLoss(c)
+                                ReDim Preserve mb_stopLossOdds(c)
                                 ReDim Preserve mb_fillKillDelay(c)
                                 ReDim Preserve mb_keepInPlay(c)
 
@@ -246,9 +246,9 @@ Partial Public Class betfairTabPage
                                 ' option text is appended.
                                 mb_TickOffsetOriginRef(c - 1) = "Lay field clicked"
 
-                                mb_tickOffloadStopTrigger(c) = CType(tickOffset.Value, Integer)
-                                mb_tickOffload_stopLoss(c) = stopLossOptionsPanel.stopLoss
-                                mb_tickOffloadStopLoss_stopLossOdds(c) = stopLossOptionsPanel.stopLossOdds
+                                mb_tickOffset(c) = CType(tickOffset.Value, Integer)
+                                mb_stopLoss(c) = stopLossOptionsPanel.stopLoss
+                                mb_stopLossOdds(c) = stopLossOptionsPanel.stopLossOdds
                                 mb_keepInPlay(c) = mb_keepInPlayStatus
                                 If fillKillCheckBox.Checked Then
                                     mb_fillKillDelay(c) = fillKillDelay.Value
@@ -258,16 +258,16 @@ Partial Public Class betfairTabPage
                             End If
                         Next
                         If Not fieldBetEnableTickOffset.Checked Then
-                            mb_tickOffloadStopTrigger = Nothing
+                            mb_tickOffset = Nothing
                         End If
                         If Not fieldBetEnableStopLoss.Checked Then
-                            mb_tickOffload_stopLoss = Nothing
-                            mb_tickOffloadStopLoss_stopLossOdds = Nothing
+                            mb_stopLoss = Nothing
+                            mb_stopLossOdds = Nothing
                         End If
                         If Not fieldBetEnableFillOrKill.Checked Then
                             mb_fillKillDelay = Nothing
                         End If
-                        multiBet(mb_TickOffsetOriginRef, mb_market, mb_subMarket, mb_selec, mb_selecName, mb_betType, mb_Odds, mb_Stake, Nothing, Nothing, mb_tickOffloadStopTrigger, mb_tickOffload_stopLoss, mb_tickOffloadStopLoss_stopLossOdds, mb_fillKillDelay, Nothing, "Last action: Layed field @ odds " & oddsInput.Text & " for " & currencySymbol & stakeInput.Text, True, Nothing, Nothing, runInBackground, False, Nothing, False)
+                        multiBet(mb_TickOffsetOriginRef, mb_market, mb_subMarket, mb_selec, mb_selecName, mb_betType, mb_Odds, mb_Stake, Nothing, Nothing, mb_tickOffset, mb_stopLoss, mb_stopLossOdds, mb_fillKillDelay, Nothing, "Last action: Layed field @ odds " & oddsInput.Text & " for " & currencySymbol & stakeInput.Text, True, Nothing, Nothing, runInBackground, False, Nothing, False)
                     End If
                     custom1FieldLayed = True
                 End If
