@@ -440,8 +440,8 @@ Partial Public Class betfairTabPage
     ''' </summary>
     Private Sub checkLayToBackBetResults()
         Dim layToBackMatchedOdds1 As Decimal
-        Dim totLaySize As Decimal
-        Dim numHorseBacked As Decimal
+        Dim layOdds As Decimal
+        Dim laySize As Decimal
         Dim partLayOdds As Decimal
         Dim partLaySize As Decimal
         Dim otherLiability As Decimal
@@ -454,8 +454,8 @@ Partial Public Class betfairTabPage
 
             If Not IsNothing(lastLayToBackBetIds) Then
                 For i As Integer = 0 To lastLayToBackBetIds.Length - 1
-                    If isFullyMatched(lastLayToBackBetIds(i), totLaySize, numHorseBacked) Then
-                        otherLiability = otherLiability + numHorseBacked
+                    If isFullyMatched(lastLayToBackBetIds(i), layOdds, laySize) Then
+                        otherLiability = otherLiability + laySize
                     Else
                         cont = False
                     End If
@@ -463,7 +463,7 @@ Partial Public Class betfairTabPage
 
                 If cont Then
                     For i As Integer = 0 To lastLayToBackBetIds.Length - 1
-                        isFullyMatched(lastLayToBackBetIds(i), totLaySize, numHorseBacked)
+                        isFullyMatched(lastLayToBackBetIds(i), layOdds, laySize)
                         backedHorsesLiability = 0
                         For j As Integer = 0 To lastLayToBackBetIds.Length - 1
                             If Not j = i Then
@@ -474,7 +474,7 @@ Partial Public Class betfairTabPage
 
                         ' Only a positive newLiab can raise maxLiability from 0, so if none is
                         ' positive the result stays 0.
-                        newLiab = (totLaySize - 1) * numHorseBacked - backedHorsesLiability
+                        newLiab = (layOdds - 1) * laySize - backedHorsesLiability
                         If newLiab > maxLiability Then
                             maxLiability = newLiab
                             ' E.g. otherLiability 12 over maxLiability 4 gives 12 / 4 + 1 = 4.000.
