@@ -335,23 +335,22 @@ Partial Public Class betfairTabPage
             Dim colNum As Integer = Val(Mid(colName, 7))
             Dim masterCol As String
             Dim x As Integer
-            Dim XX, YY As Integer
+            Dim YY As Integer
 
             masterCol = My.Settings.customColMasterCol(colNum - 1)
 
             For x = 1 To My.Settings.customColMasterCol.Count
                 Try
 
-                ' XX is the 1-based column number. A master column of "0", or one that is not
+                ' x is the 1-based column number. A master column of "0", or one that is not
                 ' numeric, forms no group, so only the clicked column fires.
-                XX = x
 
                 ' find customColMasterCol that matches the clicked colNum
                 If colNum = x Or (My.Settings.customColMasterCol(x - 1) = masterCol And Val(masterCol) <> 0) Then
 
                     ' Any type other than "B", including "G", is treated as a lay here. "G" is
                     ' handled further down.
-                    If My.Settings.customColBetTypeArray(XX - 1) = "B" Then
+                    If My.Settings.customColBetTypeArray(x - 1) = "B" Then
                         betType = "B"
                     Else
                         betType = "L"
@@ -360,19 +359,19 @@ Partial Public Class betfairTabPage
                     ' Stored odds of 0 mean the best price plus the column's tick offset. The
                     ' price is taken from the same side unless the opposing flag is not "0", e.g.
                     ' best back 2.0 with offset +2 gives addTicks(2.0, 2).
-                    odds = My.Settings.customColOddsArray(XX - 1)
+                    odds = My.Settings.customColOddsArray(x - 1)
                     'deal with the case when odds = 0 -> hence need to find what the odds field is set to (either add or minus ticks)
                     If getVal(odds) = 0 Then
                         'findout the backLaySelected and add/minus ticks from the backLayed Odds
-                        Dim ok As Integer = Val(My.Settings.customColumnOddsOffsetArray(XX - 1))
+                        Dim ok As Integer = Val(My.Settings.customColumnOddsOffsetArray(x - 1))
                         If betType = "B" Then
-                            If My.Settings.customColumnOffsetOpposingArray(XX - 1) = "0" Then
+                            If My.Settings.customColumnOffsetOpposingArray(x - 1) = "0" Then
                                 odds = getRealOdds(BetsData.Rows(r).Item("Back Odds 1").ToString)
                             Else
                                 odds = getRealOdds(BetsData.Rows(r).Item("Lay Odds 1").ToString)
                             End If
                         Else
-                            If My.Settings.customColumnOffsetOpposingArray(XX - 1) = "0" Then
+                            If My.Settings.customColumnOffsetOpposingArray(x - 1) = "0" Then
                                 odds = getRealOdds(BetsData.Rows(r).Item("Lay Odds 1").ToString)
                             Else
                                 odds = getRealOdds(BetsData.Rows(r).Item("Back Odds 1").ToString)
@@ -391,7 +390,7 @@ Partial Public Class betfairTabPage
                     End If
 
                     ' A stake of 0 falls back to the row's stake for this side.
-                    stake = getVal(My.Settings.customColStakeArray(XX - 1))
+                    stake = getVal(My.Settings.customColStakeArray(x - 1))
                     If stake = 0 Then
                         If betType = "B" Then
                             stake = getVal(BetsData.Rows(r).Item("Back Stake").ToString)
@@ -404,7 +403,7 @@ Partial Public Class betfairTabPage
                     ' A "G" column takes its odds, stake and side from the row's pipe-separated
                     ' AltLevelProfit fields. Right click cancels it and also every remaining
                     ' column.
-                    If My.Settings.customColBetTypeArray(XX - 1) = "G" Then
+                    If My.Settings.customColBetTypeArray(x - 1) = "G" Then
                         If rightClick Then Exit Sub
                         stake = 0
                         odds = "0"
@@ -426,7 +425,7 @@ Partial Public Class betfairTabPage
 
                         If lvlPrftBetType.Length > 1 Then
                             For YY = 1 To lvlPrftBetType.Length - 1
-                                If Val(lvlPrftBetType(YY)) = XX.ToString Then
+                                If Val(lvlPrftBetType(YY)) = x.ToString Then
                                     betCount = YY
                                     Exit For
                                 End If
@@ -471,29 +470,29 @@ Partial Public Class betfairTabPage
                     ' the group.
                     If getVal(odds) <> 0 And stake <> 0 Then
 
-                        If My.Settings.customColLayLiabArray(XX - 1) = "1" And betType = "L" And My.Settings.customColBetTypeArray(XX - 1) <> "G" Then
+                        If My.Settings.customColLayLiabArray(x - 1) = "1" And betType = "L" And My.Settings.customColBetTypeArray(x - 1) <> "G" Then
                             ' The stake is read as lay liability and turned into a stake: 10 at
                             ' odds 3 gives 10 / 2 = 5.00.
                             stake = Math.Round(stake / (getVal(odds) - 1), 2).ToString
                         End If
 
 
-                        If My.Settings.customColFillKillActiveArray(XX - 1) = "1" Then
-                            fillKill = getVal(My.Settings.customColFillKillArray(XX - 1))
+                        If My.Settings.customColFillKillActiveArray(x - 1) = "1" Then
+                            fillKill = getVal(My.Settings.customColFillKillArray(x - 1))
                         Else
                             fillKill = -2
                         End If
-                        tickOffset = Val(My.Settings.customColTickOffsetArray(XX - 1))
-                        offsetOdds = getVal(My.Settings.customColOffsetOddsArray(XX - 1))
-                        stopLoss = Val(My.Settings.customColStopLossArray(XX - 1))
-                        stopLossOdds = getVal(My.Settings.customColStopLossOddsArray(XX - 1))
-                        stopLossSlide = (My.Settings.customColStopLossSlidingArray(XX - 1) = "1")
-                        autoLevel = (My.Settings.customColAutoLevelArray(XX - 1) = "1")
-                        slAutoLevel = (My.Settings.SLcustomColAutoLevelArray(XX - 1) = "1")
-                        verify = (My.Settings.customColVerifyArray(XX - 1) = "1")
-                        TOPerc = (My.Settings.customColTOPercArray(XX - 1) = "1")
-                        SLPerc = (My.Settings.customColSLPercArray(XX - 1) = "1")
-                        fillLiab = (My.Settings.customColFillLiabArray(XX - 1) = "1")
+                        tickOffset = Val(My.Settings.customColTickOffsetArray(x - 1))
+                        offsetOdds = getVal(My.Settings.customColOffsetOddsArray(x - 1))
+                        stopLoss = Val(My.Settings.customColStopLossArray(x - 1))
+                        stopLossOdds = getVal(My.Settings.customColStopLossOddsArray(x - 1))
+                        stopLossSlide = (My.Settings.customColStopLossSlidingArray(x - 1) = "1")
+                        autoLevel = (My.Settings.customColAutoLevelArray(x - 1) = "1")
+                        slAutoLevel = (My.Settings.SLcustomColAutoLevelArray(x - 1) = "1")
+                        verify = (My.Settings.customColVerifyArray(x - 1) = "1")
+                        TOPerc = (My.Settings.customColTOPercArray(x - 1) = "1")
+                        SLPerc = (My.Settings.customColSLPercArray(x - 1) = "1")
+                        fillLiab = (My.Settings.customColFillLiabArray(x - 1) = "1")
 
                         ' The right-click flip comes after the liability conversion and the "G"
                         ' price checks, so those used the configured side.
@@ -506,7 +505,7 @@ Partial Public Class betfairTabPage
 
                         ' This check uses the flipped side, and a failing column ends the whole
                         ' loop.
-                        If My.Settings.customColBetTypeArray(XX - 1) <> "G" And offsetOdds <> 0 Then
+                        If My.Settings.customColBetTypeArray(x - 1) <> "G" And offsetOdds <> 0 Then
                             If betType = "B" And odds <= offsetOdds Then Exit Sub
                             If betType = "L" And odds >= offsetOdds Then Exit Sub
                         End If
@@ -514,8 +513,8 @@ Partial Public Class betfairTabPage
                         backLaySelection("Custom column clicked", r, betType, odds, Format(stake, "0.00"), False, True, True, False, True, False, False, fillKill, tickOffset, stopLoss, stopLossSlide, autoLevel, verify, mirrorUserName(0) <> "", offsetOdds, slAutoLevel, stopLossOdds, TOPerc, SLPerc, Nothing, "", fillLiab, "", 0, False)
                         ' This tests the side after the flip, so a right click on a lay column can
                         ' also trigger the lay-field bet, using the same stake.
-                        If betType = "B" And getVal(My.Settings.customColLayFieldOddsArray(XX - 1)) <> 0 And enableCustomColLayField Then
-                            layField(Format(getVal(My.Settings.customColLayFieldOddsArray(XX - 1)), "0.00"), Format(stake, "0.00"), True, 3, Val(BetsData.Rows(r).Item("selectionId").ToString), fillKill)
+                        If betType = "B" And getVal(My.Settings.customColLayFieldOddsArray(x - 1)) <> 0 And enableCustomColLayField Then
+                            layField(Format(getVal(My.Settings.customColLayFieldOddsArray(x - 1)), "0.00"), Format(stake, "0.00"), True, 3, Val(BetsData.Rows(r).Item("selectionId").ToString), fillKill)
                         End If
                     End If
                 End If
