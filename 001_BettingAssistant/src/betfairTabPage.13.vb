@@ -17,7 +17,7 @@ Partial Public Class betfairTabPage
     Sub ClickPrices(ByVal colName As String, ByVal r As Integer, ByVal rightClick As Boolean)
         Try
 
-            Dim XX As Integer
+            Dim lineFeedPos As Integer
 
             Dim oddsToBet As String, roundedoddsToBet As String
             Dim backPrices(2), layPrices(2) As String
@@ -100,9 +100,9 @@ Partial Public Class betfairTabPage
 
                 ' A cell can hold the price and further text after a line feed. Only the text
                 ' before the first line feed is used, so "2.5" & vbLf & "120" gives "2.5".
-                XX = InStr(oddsToBet, vbLf)
-                If XX Then
-                    roundedoddsToBet = Mid(oddsToBet, 1, XX - 1)
+                lineFeedPos = InStr(oddsToBet, vbLf)
+                If lineFeedPos Then
+                    roundedoddsToBet = Mid(oddsToBet, 1, lineFeedPos - 1)
                 Else
                     roundedoddsToBet = oddsToBet
                 End If
