@@ -415,7 +415,7 @@ Partial Public Class betfairTabPage
 
                         Dim lvlPrftBetType() As String
                         Dim lvlPrftStakes() As String
-                        Dim altLvlStakes() As String
+                        Dim altLvlOdds() As String
                         Dim lvlPrftOdds As Decimal
                         Dim betCount As Integer = -1
 
@@ -438,11 +438,11 @@ Partial Public Class betfairTabPage
                             If betCount <> -1 And (betType = "B" Or betType = "L") Then
 
                                 lvlPrftStakes = Split(BetsData.Rows(r).Item("AltLevelProfitStake").ToString, "|")
-                                altLvlStakes = Split(BetsData.Rows(r).Item("AltLevelProfitOdds").ToString, "|")
+                                altLvlOdds = Split(BetsData.Rows(r).Item("AltLevelProfitOdds").ToString, "|")
                                 ' If either field is too short, the stake stays 0 and the check at
                                 ' 423 skips this column.
-                                If altLvlStakes.Length >= (betCount + 1) And lvlPrftStakes.Length >= (betCount + 1) Then
-                                    odds = altLvlStakes(betCount)
+                                If altLvlOdds.Length >= (betCount + 1) And lvlPrftStakes.Length >= (betCount + 1) Then
+                                    odds = altLvlOdds(betCount)
                                     stake = getVal(lvlPrftStakes(betCount))
                                 End If
                             End If
