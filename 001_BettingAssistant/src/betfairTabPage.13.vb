@@ -335,7 +335,7 @@ Partial Public Class betfairTabPage
             Dim colNum As Integer = Val(Mid(colName, 7))
             Dim masterCol As String
             Dim x As Integer
-            Dim YY As Integer
+            Dim entryIdx As Integer
 
             masterCol = My.Settings.customColMasterCol(colNum - 1)
 
@@ -363,7 +363,7 @@ Partial Public Class betfairTabPage
                     'deal with the case when odds = 0 -> hence need to find what the odds field is set to (either add or minus ticks)
                     If getVal(odds) = 0 Then
                         'findout the backLaySelected and add/minus ticks from the backLayed Odds
-                        Dim ok As Integer = Val(My.Settings.customColumnOddsOffsetArray(x - 1))
+                        Dim offsetTicks As Integer = Val(My.Settings.customColumnOddsOffsetArray(x - 1))
                         If betType = "B" Then
                             If My.Settings.customColumnOffsetOpposingArray(x - 1) = "0" Then
                                 odds = getRealOdds(BetsData.Rows(r).Item("Back Odds 1").ToString)
@@ -379,12 +379,12 @@ Partial Public Class betfairTabPage
                         End If
 
                         'apply the tick offset
-                        If ok > 0 Then
-                            odds = addTicks(getVal(odds), ok, False).ToString
+                        If offsetTicks > 0 Then
+                            odds = addTicks(getVal(odds), offsetTicks, False).ToString
                         End If
 
-                        If ok < 0 Then
-                            odds = minusTicks(getVal(odds), Math.Abs(ok), False).ToString
+                        If offsetTicks < 0 Then
+                            odds = minusTicks(getVal(odds), Math.Abs(offsetTicks), False).ToString
                         End If
 
                     End If
@@ -424,9 +424,9 @@ Partial Public Class betfairTabPage
                         lvlPrftBetType = Split(BetsData.Rows(r).Item("AltLevelProfitBetType").ToString, "|")
 
                         If lvlPrftBetType.Length > 1 Then
-                            For YY = 1 To lvlPrftBetType.Length - 1
-                                If Val(lvlPrftBetType(YY)) = x.ToString Then
-                                    betCount = YY
+                            For entryIdx = 1 To lvlPrftBetType.Length - 1
+                                If Val(lvlPrftBetType(entryIdx)) = x.ToString Then
+                                    betCount = entryIdx
                                     Exit For
                                 End If
                             Next
