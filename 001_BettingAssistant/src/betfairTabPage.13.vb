@@ -439,8 +439,8 @@ Partial Public Class betfairTabPage
 
                                 lvlPrftStakes = Split(BetsData.Rows(r).Item("AltLevelProfitStake").ToString, "|")
                                 altLvlOdds = Split(BetsData.Rows(r).Item("AltLevelProfitOdds").ToString, "|")
-                                ' If either field is too short, the stake stays 0 and the check at
-                                ' 423 skips this column.
+                                ' If either field is too short, the stake stays 0 and the odds and
+                                ' stake check further down skips this column.
                                 If altLvlOdds.Length >= (betCount + 1) And lvlPrftStakes.Length >= (betCount + 1) Then
                                     odds = altLvlOdds(betCount)
                                     stake = getVal(lvlPrftStakes(betCount))
