@@ -490,11 +490,11 @@ Partial Public Class betfairTabPage
                 Exit Sub
             End If
 
-            ' stakesSame becomes True when any runner's stake differs from the first runner's
+            ' stakesDiffer becomes True when any runner's stake differs from the first runner's
             ' stake. A preset is highlighted only while it stays False, meaning every runner has
             ' the same stake.
-            Dim stakesSame As Boolean
-            stakesSame = False
+            Dim stakesDiffer As Boolean
+            stakesDiffer = False
             Dim firstStake As Decimal
             ' With no rows, Rows(0) throws. The empty Catch then ends the method and leaves the
             ' highlights as they were.
@@ -502,7 +502,7 @@ Partial Public Class betfairTabPage
 
             For i = 1 To BetsData.Rows.Count - 1
                 If getVal(BetsData.Rows(i).Item("back stake").ToString) <> firstStake Then
-                    stakesSame = True
+                    stakesDiffer = True
                 End If
             Next
 
@@ -512,7 +512,7 @@ Partial Public Class betfairTabPage
                 layoutPage.stdPresetBackStake(i).highlighted = False
             Next
 
-            If stakesSame = False Then
+            If stakesDiffer = False Then
                 For i = 0 To 5
 
                     ' If two presets hold the same value, both are highlighted.
@@ -522,12 +522,12 @@ Partial Public Class betfairTabPage
                 Next
             End If
 
-            stakesSame = False
+            stakesDiffer = False
             firstStake = getVal(BetsData.Rows(0).Item("lay stake").ToString)
 
             For i = 1 To BetsData.Rows.Count - 1
                 If getVal(BetsData.Rows(i).Item("lay stake").ToString) <> firstStake Then
-                    stakesSame = True
+                    stakesDiffer = True
                 End If
             Next
 
@@ -535,7 +535,7 @@ Partial Public Class betfairTabPage
                 layoutPage.stdPresetLayStake(i).highlighted = False
             Next
 
-            If stakesSame = False Then
+            If stakesDiffer = False Then
                 For i = 0 To 5
 
                     If getVal(layoutPage.stdPresetLayStake(i).Text) = firstStake Then
