@@ -493,17 +493,17 @@ Partial Public Class betfairTabPage
                             ' blocks this one, and one started 1000 ms ago allows it. A zero start
                             ' time counts as a full interval, so the first one fires at once.
                             If fullStreamCheckBox.Checked And My.Settings.streamPrices And excelSheet <> "" And Not IsNothing(xl) And excelProcessFullStreamTriggers Then
-                                Dim eSp As Integer
+                                Dim elapsedMs As Integer
                                 If Not excelStartUpdateTime.Ticks = 0 Then
                                     ' CInt throws OverflowException once the gap passes
                                     ' Int32.MaxValue milliseconds, about 24.8 days. The outer Try
                                     ' catches it.
-                                    eSp = CInt((Now - excelStartUpdateTime).TotalMilliseconds)
+                                    elapsedMs = CInt((Now - excelStartUpdateTime).TotalMilliseconds)
                                 Else
-                                    eSp = refreshTimer.Interval
+                                    elapsedMs = refreshTimer.Interval
                                 End If
 
-                                If eSp >= refreshTimer.Interval Then
+                                If elapsedMs >= refreshTimer.Interval Then
                                     excelStartUpdateTime = Now
                                     xl.requestRefresh(True)
                                 End If
