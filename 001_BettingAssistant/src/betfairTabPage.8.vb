@@ -23,7 +23,7 @@ Partial Public Class betfairTabPage
                 Me.Cursor = Cursors.Default
             End If
             Dim x As Integer
-            Dim nameVar As String = ""
+            Dim runnerName As String = ""
             desc = desc & getAllBestOddsBySelecId(currentMarketId, id)
             Dim rowIdx As Integer
             ' If several runners match, the last one wins. If none match, rowIdx stays 0 and the
@@ -31,7 +31,7 @@ Partial Public Class betfairTabPage
             For x = 0 To marketDetails.runners.Length - 1
                 If marketDetails.runners(x).selectionId = id Then
                     rowIdx = x
-                    nameVar = marketDetails.runners(x).name
+                    runnerName = marketDetails.runners(x).name
                 End If
             Next
             Dim placeBet As Boolean = True
@@ -84,7 +84,7 @@ Partial Public Class betfairTabPage
                 If bidType = "L" Then
                     If Not binaryMarket Then
                         If Not lineMarket Then
-                            betForm.Text = "Laying " & nameVar
+                            betForm.Text = "Laying " & runnerName
                         Else
                             betForm.Text = "Over"
                         End If
@@ -96,7 +96,7 @@ Partial Public Class betfairTabPage
                 Else
                     If Not binaryMarket Then
                         If Not lineMarket Then
-                            betForm.Text = "Backing " & nameVar
+                            betForm.Text = "Backing " & runnerName
                         Else
                             betForm.Text = "Under"
                         End If
@@ -143,7 +143,7 @@ Partial Public Class betfairTabPage
                     placeBets.selecIds = id
                     placeBets.currentSelectionId = cancelSelecId
 
-                    placeBets.selection = nameVar
+                    placeBets.selection = runnerName
                     placeBets.marketType = "O"
                     placeBets.subMarket = "0"
                     placeBets.betsDataRowCount = Me.BetsData.Rows.Count
