@@ -109,7 +109,7 @@ Partial Public Class betfairTabPage
         Dim historicalMarket As Boolean
         Dim i As Integer
         Dim runnerCount As Integer
-        Dim marketDetails2() As String
+        Dim menuPathParts() As String
 
 
         Dim sw As New Stopwatch
@@ -332,19 +332,19 @@ Partial Public Class betfairTabPage
 
                 ' The last menuPath segment becomes the caption prefix. For example, "\GB\York"
                 ' gives "York - 14:30 " followed by the event or market name.
-                marketDetails2 = Split(marketDetails.menuPath, "\")
+                menuPathParts = Split(marketDetails.menuPath, "\")
                 If connectionMode = 0 Then
                     If Not IsNothing(nde) Then
-                        currentMarket = marketDetails2(marketDetails2.Length - 1) _
+                        currentMarket = menuPathParts(menuPathParts.Length - 1) _
                         & " - " & Format(marketDetails.marketTime, "HH:mm") & " " & nde.bfEvent.eventName
                     Else
-                        currentMarket = marketDetails2(marketDetails2.Length - 1) _
+                        currentMarket = menuPathParts(menuPathParts.Length - 1) _
                                             & " - " & Format(marketDetails.marketTime, "HH:mm") & " " & marketDetails.name
                     End If
 
                     binaryMarketName = marketDetails.name
                 Else
-                    currentMarket = marketDetails2(marketDetails2.Length - 1) _
+                    currentMarket = menuPathParts(menuPathParts.Length - 1) _
                       & " - " & Format(marketDetails.marketTime, "HH:mm") & " " & marketDetails.name
                 End If
             ElseIf Not IsNothing(nde) Then
