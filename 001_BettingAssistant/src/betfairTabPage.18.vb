@@ -319,7 +319,7 @@ Partial Public Class betfairTabPage
                 If prevRow >= 0 And prevRow < BetsData.Rows.Count Then
                     ' A preview is shown only when either stake reaches 0.01. Otherwise the future
                     ' columns are blanked on every row.
-                    If getVal(BetsData.Rows(prevRow)("LevelProfitStake").ToString()) >= 0.01D Or CDbl(getVal(BetsData.Rows(prevRow)("AltLevelProfitStake").ToString())) >= 0.01 Then
+                    If getVal(BetsData.Rows(prevRow)("LevelProfitStake").ToString()) >= 0.01D Or getVal(BetsData.Rows(prevRow)("AltLevelProfitStake").ToString()) >= 0.01 Then
                         showFuturePosition(New Integer() {prevRow}, New String() {BetsData.Rows(prevRow)("LevelProfitBetType").ToString()}, New Decimal() {getVal(BetsData.Rows(prevRow)("LevelProfitStake").ToString())}, New Decimal() {getVal(BetsData.Rows(prevRow)("LevelProfitOdds").ToString())}, New Decimal() {getVal(BetsData.Rows(prevRow)("AltLevelProfitOdds").ToString())}, New Decimal() {getVal(BetsData.Rows(prevRow)("AltLevelProfitStake").ToString())}, False)
                     Else
                         For runnerIndex = 0 To BetsData.Rows.Count - 1
