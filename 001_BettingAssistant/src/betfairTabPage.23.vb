@@ -65,7 +65,7 @@ Partial Public Class betfairTabPage
 
             ' This is only the worst-case outlay shown in the confirmation. For example, a stake
             ' of 10 on 8 runners with the place market shown gives 10 * 8 * 2 = 160.
-            liability = getVal(stakeInput.Text) * CDec(marketDetails.runners.Length) * CDec(totalMarkets)
+            liability = getVal(stakeInput.Text) * marketDetails.runners.Length * totalMarkets
 
             ' The bets are sent straight away when the new manager setting is off, when
             ' verification is off, or on interface type 1. Only a verified request on interface
