@@ -505,7 +505,7 @@ Partial Public Class betfairTabPage
                                     End If
                                 Else
                                     autoselecting = True
-                                    logDiagnostic(Me, "Auto selecting quick pick list item " & CInt(selectQuickPickListIndex + 1) & " out of " & quickPickList.Items.Count, Nothing)
+                                    logDiagnostic(Me, "Auto selecting quick pick list item " & (selectQuickPickListIndex + 1) & " out of " & quickPickList.Items.Count, Nothing)
                                     quickPickList.selecIndex = selectQuickPickListIndex
                                     autoselecting = False
                                     Dim goMarketError As String
