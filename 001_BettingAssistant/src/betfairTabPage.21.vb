@@ -417,7 +417,6 @@ Partial Public Class betfairTabPage
 
     Sub updateMyBet(ref As Int64, newRef As Int64, stake As Double, odds As Double, persistType As Integer)
         Dim key(1) As Object
-        Dim dataval(14) As Object
         Try
             key(0) = ref
             ' Only unmatched rows are found and updated. A matched bet with this ref is left

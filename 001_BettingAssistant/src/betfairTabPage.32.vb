@@ -628,7 +628,6 @@ Partial Public Class betfairTabPage
             Else
                 betTabPage = parentTabPage
             End If
-            Dim isTabPage As Boolean = isFirstTab
 
             ' The countdown lives on the top-level page. It is hidden only when this page's row is
             ' the one currently selected there.
