@@ -123,11 +123,11 @@ Partial Public Class betfairTabPage
     ''' With no managed bets, odds is left unchanged.
     ''' </summary>
     Sub getUnmatchedAt(r As Integer, betType As String, ByRef odds() As Boolean)
-        Dim currentOdds As Decimal, setodd As String = BetsData.Rows(r).Item("SelectionId").ToString
+        Dim currentOdds As Decimal, selecId As String = BetsData.Rows(r).Item("SelectionId").ToString
         If BetsManData.Rows.Count = 0 Then Exit Sub
         For rr = 1 To 3
             currentOdds = getOdds(BetsData.Rows(r).Item(betType + " Odds " + rr.ToString).ToString)
-            If unmatchedOdds.Contains(Format(currentOdds, "0.00") + "|" + setodd) Then
+            If unmatchedOdds.Contains(Format(currentOdds, "0.00") + "|" + selecId) Then
                 odds(rr - 1) = True
             End If
         Next
