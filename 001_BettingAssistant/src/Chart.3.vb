@@ -31,7 +31,7 @@ Partial Public Class Chart
         ' body runs once before any check.
         i = priceHistory(idx).Count - 1 - offset
         Dim firstPointFound = False
-        Dim en As Integer
+        Dim bandHeight As Integer
         Do
             If firstRecordedTime <= priceHistory(idx)(i).recordedTime Then
                 ' X is seconds since firstRecordedTime, scaled, plus margins. For example, Left 0,
@@ -76,9 +76,9 @@ Partial Public Class Chart
                     womPointsBack1(points) = New PointF(Convert.ToSingle(xVal), clipRectangle.Bottom - (20 + indHeight))
                     womPointsLay1(points) = New PointF(womPointsBack1(points).X, womPointsBack1(points).Y)
                     With womPointsBack1(points)
-                        ' en is set only on the first sample and reused here, so every sample
+                        ' bandHeight is set only on the first sample and reused here, so every sample
                         ' shares one band height.
-                        .Y = .Y - en * priceHistory(idx)(i).wom
+                        .Y = .Y - bandHeight * priceHistory(idx)(i).wom
                     End With
                     womPointsLay(points) = New PointF(womPointsBack1(points).X, womPointsBack1(points).Y)
                     womBackBottomLeft.X = womPointsBack1(points).X
@@ -130,11 +130,11 @@ Partial Public Class Chart
                     womPointsBack1(0) = New PointF(Convert.ToSingle(xVal), clipRectangle.Bottom - (20 + indHeight))
                     womPointsLay1(0) = New PointF(womPointsBack1(0).X, womPointsBack1(0).Y)
                     womLayBottomLeft = New PointF(womPointsLay1(0).X, womPointsLay1(0).Y)
-                    ' Band height in pixels. For example, baseline Y 400 and top Y 100 give en =
+                    ' Band height in pixels. For example, baseline Y 400 and top Y 100 give bandHeight =
                     ' 300, and wom 0.6 moves the point to 400 - 180 = 220.
-                    en = (womPointsBack1(0).Y - womPointsBack(0).Y)
+                    bandHeight = (womPointsBack1(0).Y - womPointsBack(0).Y)
                     With womPointsBack1(0)
-                        .Y = .Y - en * priceHistory(idx)(i).wom
+                        .Y = .Y - bandHeight * priceHistory(idx)(i).wom
                     End With
                     womBackBottomLeft = New PointF(womPointsBack1(0).X, womPointsBack1(0).Y)
                     womPointsLay(0) = New PointF(womPointsBack1(0).X, womPointsBack1(0).Y)
