@@ -43,15 +43,15 @@ Partial Public Class Chart
         If ((graphType <> 0 And Not graphType = 4 Or Not Me.Visible And graphType = 4) Or (1 = 1 Or False)) Then Exit Sub
         Dim memStream As New System.IO.MemoryStream
         Dim issueCount As Integer
-        Dim getLockThen As Boolean
+        Dim lockTaken As Boolean
         Dim setImageDeleg As setChartImageDeleg
 
         Try
             System.Threading.Thread.Sleep(100)
             ' TryEnter does not wait. If another fetch holds the lock, this call skips its update
             ' instead of queueing behind it.
-            getLockThen = System.Threading.Monitor.TryEnter(updateBetfairChartSync)
-            If getLockThen Then
+            lockTaken = System.Threading.Monitor.TryEnter(updateBetfairChartSync)
+            If lockTaken Then
                 Dim baseUrl As String = "https://xtsd.betfair.com"
                 Do
                     Try
@@ -83,7 +83,7 @@ Partial Public Class Chart
         Finally
             ' Release only when TryEnter succeeded. Exiting a monitor this thread does not own
             ' throws.
-            If getLockThen Then System.Threading.Monitor.Exit(updateBetfairChartSync)
+            If lockTaken Then System.Threading.Monitor.Exit(updateBetfairChartSync)
         End Try
     End Sub
     ''' <summary>
