@@ -94,28 +94,28 @@ Partial Public Class Chart
     End Sub
 
     Private Sub drawLastPriceMatchedChart(ByVal g As Graphics, ByVal clipRectangle As Rectangle)
-        Dim xOffset As Integer, startDate As Date, srtDateLng As Date, _
+        Dim timeInc As Integer, startDate As Date, firstRecordedTime As Date, _
                 endDate As Date, increment As Integer
 
         Try
 
-            getTimeInc(startDate, xOffset, srtDateLng, endDate, increment, clipRectangle.Width - (rightBorder + leftBorder + 5))
-            If xOffset = 0 Then Exit Sub
+            getTimeInc(startDate, timeInc, firstRecordedTime, endDate, increment, clipRectangle.Width - (rightBorder + leftBorder + 5))
+            If timeInc = 0 Then Exit Sub
 
             ' Pixels per second across the plot width, after both borders and 5 pixels. For
             ' example, a 500 pixel width has 410 usable pixels; over 600 seconds that is about
             ' 0.683 pixels per second. Equal start and end times divide by zero, which is logged
             ' below.
             Dim xFactor As Decimal = (clipRectangle.Width - (rightBorder + leftBorder + 5)) / _
-                            DateDiff(DateInterval.Second, srtDateLng, endDate)
+                            DateDiff(DateInterval.Second, firstRecordedTime, endDate)
 
             minPrice = priceHistory(idx).minprice
             maxPrice = priceHistory(idx).maxPrice
 
             If showBollingerBands Then
-                getRange(srtDateLng, 3)
+                getRange(firstRecordedTime, 3)
             Else
-                getRange(srtDateLng, 0)
+                getRange(firstRecordedTime, 0)
             End If
 
             ' A flat price range would make priceRange zero and the yFactor division throw. A real
@@ -139,16 +139,16 @@ Partial Public Class Chart
             Dim priceRange As Decimal = maxPrice - minPrice
             Dim yFactor As Decimal = (clipRectangle.Height - 30) / priceRange
 
-            getPlotPoints(clipRectangle, xFactor, yFactor, srtDateLng, increment, 0)
+            getPlotPoints(clipRectangle, xFactor, yFactor, firstRecordedTime, increment, 0)
 
             ' The weight-of-money fill is drawn first, so the axis, bands and price lines paint
             ' over it.
             If showWOM Then
                 drawWOM(g, 0, clipRectangle)
             End If
-            drawAxis(g, clipRectangle, xFactor, yFactor, srtDateLng, xOffset, startDate, priceRange, 0)
+            drawAxis(g, clipRectangle, xFactor, yFactor, firstRecordedTime, timeInc, startDate, priceRange, 0)
             If showBollingerBands Then
-                drawBollingerBands(g, clipRectangle, srtDateLng, xFactor, yFactor, 0)
+                drawBollingerBands(g, clipRectangle, firstRecordedTime, xFactor, yFactor, 0)
             End If
             If showMovingAverage Then
                 g.DrawLines(New Pen(ma_short_color), pricePoints1)
