@@ -6,12 +6,12 @@ Partial Public Class Chart
     'drawCandleStickChart
     'draws chart representing OHCL data using candlesticks.
     Private Sub drawCandleStickChart(ByVal g As Graphics, ByVal clipRectangle As Rectangle)
-        Dim noOfPeriods As Integer
+        Dim timeInc As Integer
         Dim topDate, bottomDate As Date
         Dim periodStart As Date
         Dim inc As Integer
-        getTimeInc(periodStart, noOfPeriods, topDate, bottomDate, inc, clipRectangle.Width - (rightBorder + leftBorder + 5))
-        If noOfPeriods = 0 Then Exit Sub
+        getTimeInc(periodStart, timeInc, topDate, bottomDate, inc, clipRectangle.Width - (rightBorder + leftBorder + 5))
+        If timeInc = 0 Then Exit Sub
         ' Pixels per second across the plot width. With a 600 px width, borders of 60 and 35 and
         ' the extra 5, 500 px over 3600 s gives about 0.139 px per second.
         Dim scalex As Decimal = (clipRectangle.Width - (rightBorder + leftBorder + 5)) / DateDiff(DateInterval.Second, topDate, bottomDate)
@@ -55,7 +55,7 @@ Partial Public Class Chart
         If showWOM = True Then
             drawWOM(g, MACD_ChartHeight, clipRectangle)
         End If
-        drawAxis(g, clipRectangle, scalex, scaley, topDate, noOfPeriods, periodStart, priceRange, MACD_ChartHeight)
+        drawAxis(g, clipRectangle, scalex, scaley, topDate, timeInc, periodStart, priceRange, MACD_ChartHeight)
         If priceHistory(idx).candles.Count > 1 Then
             Dim count As Integer
             Dim fromY As Decimal
@@ -177,12 +177,12 @@ Partial Public Class Chart
     'draws chart representing OHCL data using a bar chart.
     Private Sub drawOHLCChart(ByVal g As Graphics, ByVal clipRectangle As Rectangle)
 
-        Dim noOfPeriods As Integer
+        Dim timeInc As Integer
         Dim topDate, bottomDate As Date
         Dim periodStart As Date
         Dim inc As Integer
-        getTimeInc(periodStart, noOfPeriods, topDate, bottomDate, inc, clipRectangle.Width - (rightBorder + leftBorder + 5))
-        If noOfPeriods = 0 Then Exit Sub
+        getTimeInc(periodStart, timeInc, topDate, bottomDate, inc, clipRectangle.Width - (rightBorder + leftBorder + 5))
+        If timeInc = 0 Then Exit Sub
         Dim scalex As Decimal = (clipRectangle.Width - (rightBorder + leftBorder + 5)) / DateDiff(DateInterval.Second, topDate, bottomDate)
         minPrice = priceHistory(idx).minPrice
         maxPrice = priceHistory(idx).maxPrice
@@ -217,7 +217,7 @@ Partial Public Class Chart
         If showWOM = True Then
             drawWOM(g, MACD_ChartHeight, clipRectangle)
         End If
-        drawAxis(g, clipRectangle, scalex, scaley, topDate, noOfPeriods, periodStart, priceRange, MACD_ChartHeight)
+        drawAxis(g, clipRectangle, scalex, scaley, topDate, timeInc, periodStart, priceRange, MACD_ChartHeight)
         If priceHistory(idx).candles.Count > 1 Then
             Dim count As Integer
             Dim fromY As Decimal
@@ -285,7 +285,7 @@ Partial Public Class Chart
     'drawOverviewChart
     'draws overview chart. Overview charts allows multiple selections.
     Private Sub drawOverviewChart(ByVal g As Graphics, ByVal clipRectangle As Rectangle)
-        Dim noOfPeriods As Integer
+        Dim timeInc As Integer
         Dim topDate, bottomDate As Date
         Dim periodStart As Date
         Dim inc As Integer
@@ -301,8 +301,8 @@ Partial Public Class Chart
             ' Reserves 240 px on the right for the legend. The field keeps this value after the
             ' overview paint.
             rightBorder = 240
-            getTimeInc(periodStart, noOfPeriods, topDate, bottomDate, inc, clipRectangle.Width - (rightBorder + leftBorder + 5))
-            If noOfPeriods = 0 Then Exit Sub
+            getTimeInc(periodStart, timeInc, topDate, bottomDate, inc, clipRectangle.Width - (rightBorder + leftBorder + 5))
+            If timeInc = 0 Then Exit Sub
             Dim scalex As Decimal = (clipRectangle.Width - (rightBorder + leftBorder + 5)) / DateDiff(DateInterval.Second, topDate, bottomDate)
             ' The overview starts its range from the first series.
             minPrice = priceHistory(0).minPrice
@@ -323,7 +323,7 @@ Partial Public Class Chart
             ' Fixed 30 px margin and no MACD panel in the overview.
             Dim scaley As Decimal = (clipRectangle.Height - 30) / priceRange
             getPlotPoints(clipRectangle, scalex, scaley, topDate, inc, 0)
-            drawAxis(g, clipRectangle, scalex, scaley, topDate, noOfPeriods, periodStart, priceRange, 0)
+            drawAxis(g, clipRectangle, scalex, scaley, topDate, timeInc, periodStart, priceRange, 0)
             'sort array of points so that selected items are drawn last
             For idx = 0 To overViewPricePoints.Length - 1
                 tempPoints(idx) = overViewPricePoints(idx)
