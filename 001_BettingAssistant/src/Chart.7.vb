@@ -443,9 +443,9 @@ Partial Public Class Chart
             labelFont = New Font("Arial", 7)
             Dim diffSeconds As Integer
             Dim timeA As Date, minTime As Date, maxTime As Date, tempTime As Date
-            Dim timeInc As Integer
+            Dim priceCount As Integer
             Dim widthInc As Decimal
-            getTimeInc(timeA, diffSeconds, minTime, maxTime, timeInc, e.ClipRectangle.Width - (rightBorder + leftBorder + 5))
+            getTimeInc(timeA, diffSeconds, minTime, maxTime, priceCount, e.ClipRectangle.Width - (rightBorder + leftBorder + 5))
 
             ' Returning here is required: the vertical grid loop below steps timeA back by
             ' diffSeconds, so with zero it would never advance.
@@ -579,7 +579,7 @@ Partial Public Class Chart
 
                 ' For last-price-matched charts, each volume mark is a line from pricePoints(i) to
                 ' pricePoints1(i), so pricePoints1 needs at least as many entries as pricePoints.
-                getVolumePlotPoints(e.ClipRectangle, widthInc, heightInc, minTime, timeInc)
+                getVolumePlotPoints(e.ClipRectangle, widthInc, heightInc, minTime, priceCount)
 
 
                 e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
