@@ -508,11 +508,11 @@ Partial Public Class Chart
 
             gridPen.DashStyle = DashStyle.DashDot
 
-            Dim decPlaces As Decimal = heightStep / hStep
+            Dim labelStep As Decimal = heightStep / hStep
             ' The label step is truncated to two decimals and floored at 0.01. For example, 253 /
             ' 10 = 25.3 stays 25.3, and 0.004 becomes 0.01.
-            decPlaces = Int(decPlaces * 100) / 100
-            If decPlaces < 0.01D Then decPlaces = 0.01D
+            labelStep = Int(labelStep * 100) / 100
+            If labelStep < 0.01D Then labelStep = 0.01D
 
 
             Dim bottomFound As Boolean = False
@@ -541,7 +541,7 @@ Partial Public Class Chart
                         End If
                         oldV = newV
                     End If
-                    v += decPlaces
+                    v += labelStep
                 Loop While bottomFound = False
             End If
 
