@@ -555,7 +555,7 @@ Partial Public Class Chart
             ' why that case returns early.
             Do
 
-                Dim secs As Decimal = CDec(DateDiff(DateInterval.Second, minTime, timeA))
+                Dim secs As Decimal = DateDiff(DateInterval.Second, minTime, timeA)
                 ' The 50 px offset from the left edge is the same origin used for the candle bars
                 ' and their left clamp.
                 newX = e.ClipRectangle.Left + (secs * widthInc) + 50
@@ -619,7 +619,7 @@ Partial Public Class Chart
 
                         If leftx < e.ClipRectangle.Left + 50 Then leftx = e.ClipRectangle.Left + 50
 
-                        Dim width As Decimal = CDec(rightX) - leftx
+                        Dim width As Decimal = rightX - leftx
 
                         ' Candles wholly outside the plotting area, or narrower than the 2 px gap,
                         ' end with width 0 or less and are skipped.
