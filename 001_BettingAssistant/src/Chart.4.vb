@@ -365,8 +365,7 @@ Partial Public Class Chart
         If idx > 9 Then
             idx = idx Mod 10
         End If
-        Dim col As Color = Color.FromName(My.Settings.overviewChartSelecColours(idx))
-        Return col
+        Return Color.FromName(My.Settings.overviewChartSelecColours(idx))
     End Function
 
     Private Sub HScrollBar1_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
