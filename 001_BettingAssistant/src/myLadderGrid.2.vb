@@ -13,8 +13,8 @@ Class ladderLastPriceMatchedChartColumn
         Try
             Dim grd As myLadderGrid = CType(Me.DataGridView, myLadderGrid)
             Dim f As New StringFormat
-            Dim dt As DataTable = CType(Me.DataGridView, myLadderGrid).ladderData
-            Dim tb As betfairTabPage = CType(Me.DataGridView, myLadderGrid).tb
+            Dim dt As DataTable = grd.ladderData
+            Dim tb As betfairTabPage = grd.tb
             ' The cell value must be a LevelProfitCellValue; any cast failure falls into the empty
             ' Catch and the cell is left partly painted.
             Dim lpc As LevelProfitCellValue = CType(dt.Rows(rowIndex).Item(Me.DataGridView.Columns(Me.ColumnIndex).Name), LevelProfitCellValue)
