@@ -66,13 +66,13 @@ Class ladderLastPriceMatchedChartColumn
                             If x < cellBounds.Left + (lineWidth - 1) Then
                                 Exit For
                             End If
-                            graphics.DrawLine(linePen1, CInt(x), cellBounds.Top + 1, CInt(x), cellBounds.Bottom)
+                            graphics.DrawLine(linePen1, x, cellBounds.Top + 1, x, cellBounds.Bottom)
                             ' Direction 0 draws a green tick at the top; any other value draws red
                             ' at the bottom.
                             If movementArray(i).direction = 0 Then
-                                graphics.DrawLine(linePen2, CInt(x), cellBounds.Top + 1, CInt(x), cellBounds.Top + 6)
+                                graphics.DrawLine(linePen2, x, cellBounds.Top + 1, x, cellBounds.Top + 6)
                             Else
-                                graphics.DrawLine(linePen3, CInt(x), cellBounds.Bottom - 1, CInt(x), cellBounds.Bottom - 6)
+                                graphics.DrawLine(linePen3, x, cellBounds.Bottom - 1, x, cellBounds.Bottom - 6)
                             End If
                         Next
 
