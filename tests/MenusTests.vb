@@ -42,7 +42,7 @@ Public Class MenusTests
         Assert.Equal(1, raised)
         Betting_Assistant.My.MySettings.Default.quickPickOnlyToday = Not newValue
         Betting_Assistant.My.MySettings.Default.Reload()
-        Assert.Equal(newValue, CBool(Betting_Assistant.My.MySettings.Default.quickPickOnlyToday))
+        Assert.Equal(newValue, Betting_Assistant.My.MySettings.Default.quickPickOnlyToday)
     End Sub
 
     ' Adding a profile creates its settings file, which the login offers from then on.
@@ -224,7 +224,7 @@ Public Class MenusTests
                    chart.Close()
                    frm.Close()
                End Sub)
-        Assert.Equal(v, CInt(Betting_Assistant.My.MySettings.Default.pricesTimeout))
+        Assert.Equal(v, Betting_Assistant.My.MySettings.Default.pricesTimeout)
     End Sub
 
 #End Region
@@ -473,7 +473,7 @@ Public Class MenusTests
         Dim box = w.WaitForForm(Of RaldadorMessageBox)()
         w.OnUi(Sub() box.DialogResult = DialogResult.Cancel)
         w.WaitUntil(Function() w.OnUi(Function() Not item.Visible))
-        Assert.Equal(1L, CLng(Betting_Assistant.My.MySettings.Default.lastRaldadorMessageId))
+        Assert.Equal(1L, Betting_Assistant.My.MySettings.Default.lastRaldadorMessageId)
     End Sub
 
     ' The read-me opens from the Help menu; its box sets whether it opens at every start.
