@@ -40,7 +40,7 @@ Public Class ComTests
         ba.tabIndex = tabIdx
 
         Assert.Equal("stubuser", ba.getUserName())
-        Assert.Contains(ba.getSports(), Function(s) s IsNot Nothing AndAlso CType(s, Object).sport = "Horse Racing")
+        Assert.Contains(ba.getSports(), Function(s) s IsNot Nothing AndAlso s.sport = "Horse Racing")
 
         ba.openMarket(3000103, 1)
         Assert.Equal(3000103, ba.marketId)
@@ -52,7 +52,7 @@ Public Class ComTests
         Assert.Equal("King's Gambit", first.selection)
         Assert.Equal(2.5, CDbl(first.backOdds1))
         Assert.Equal("3000103", CStr(first.marketId))
-        Assert.DoesNotContain(prices, Function(p) p IsNot Nothing AndAlso CType(p, Object).selection = "Red Lantern")
+        Assert.DoesNotContain(prices, Function(p) p IsNot Nothing AndAlso p.selection = "Red Lantern")
 
         ba.placeBet(0, "B", 1000, 2, False, "com-test")
         Assert.True(betSeen.WaitOne(60000), "no betPlaced event")
@@ -61,7 +61,7 @@ Public Class ComTests
         Dim listed As Boolean = False
         Dim until = Date.Now.AddSeconds(60)
         Do
-            listed = ba.getBets().Any(Function(b) b IsNot Nothing AndAlso CType(b, Object).ref = placedRef)
+            listed = ba.getBets().Any(Function(b) b IsNot Nothing AndAlso b.ref = placedRef)
             If listed Then Exit Do
             Thread.Sleep(250)
         Loop While Date.Now < until
