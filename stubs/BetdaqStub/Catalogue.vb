@@ -187,20 +187,20 @@ Public Class Catalogue
         Dim rnd As New Random(CInt(s.Id Mod Integer.MaxValue))
         Dim p = s.BasePrice
         For i = 1 To 10
-            s.ToBack(p) = Math.Round(CDec(rnd.Next(500, 25000)) / 100D, 2)
+            s.ToBack(p) = Math.Round(rnd.Next(500, 25000) / 100D, 2)
             If p <= MinPrice Then Exit For
             p = TickDown(p)
         Next
         p = TickUp(s.BasePrice)
         For i = 1 To 10
-            s.ToLay(p) = Math.Round(CDec(rnd.Next(500, 25000)) / 100D, 2)
+            s.ToLay(p) = Math.Round(rnd.Next(500, 25000) / 100D, 2)
             If p >= MaxPrice Then Exit For
             p = TickUp(p)
         Next
         Dim tradePrices = {TickDown(s.BasePrice), s.BasePrice, TickUp(s.BasePrice)}
         For i = 0 To 4
             s.Trades.Add(New StubTrade With {.Id = NextTradeId, .At = startedAt.AddMinutes(-30 + 5 * i),
-                         .Price = tradePrices(rnd.Next(0, 3)), .BackersStake = Math.Round(CDec(rnd.Next(200, 10000)) / 100D, 2)})
+                         .Price = tradePrices(rnd.Next(0, 3)), .BackersStake = Math.Round(rnd.Next(200, 10000) / 100D, 2)})
             NextTradeId += 1
         Next
     End Sub
