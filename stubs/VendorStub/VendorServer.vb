@@ -81,11 +81,11 @@ Public Class VendorServer
             Using sr As New StreamReader(ctx.Request.InputStream, Encoding.UTF8)
                 request = XDocument.Parse(sr.ReadToEnd())
             End Using
-            Dim call1 As XElement = request.Root.Element(SoapNs + "Body").Elements().First()
-            op = call1.Name.LocalName
-            Dim ns As XNamespace = call1.Name.Namespace
+            Dim operation As XElement = request.Root.Element(SoapNs + "Body").Elements().First()
+            op = operation.Name.LocalName
+            Dim ns As XNamespace = operation.Name.Namespace
             Dim args As New Dictionary(Of String, String)
-            For Each p In call1.Elements()
+            For Each p In operation.Elements()
                 args(p.Name.LocalName) = p.Value
             Next
             Dim response As New XElement(ns + (op & "Response"))
