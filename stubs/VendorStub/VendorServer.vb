@@ -88,11 +88,10 @@ Public Class VendorServer
             For Each p In operation.Elements()
                 args(p.Name.LocalName) = p.Value
             Next
-            Dim response As New XElement(ns + (op & "Response"))
+            reply = New XElement(ns + (op & "Response"))
             For Each part In service.Invoke(op, args)
-                response.Add(toElement(ns, part.Key, part.Value))
+                reply.Add(toElement(ns, part.Key, part.Value))
             Next
-            reply = response
         Catch ex As Exception
             status = 500
             reply = New XElement(SoapNs + "Fault",
