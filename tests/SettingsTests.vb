@@ -12,29 +12,29 @@ Public Class SettingsTests
     <Fact>
     Public Sub SettingSavedUnderAProfileIsReadBackUnderIt()
         Dim s = Betting_Assistant.My.MySettings.Default
-        Dim a = "t" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim b = a & "x"
+        Dim profile = "t" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim otherProfile = profile & "x"
         Dim folder = New PortableSettingsProvider().GetAppSettingsPath()
         Try
             ' Main makes this folder at start-up.
             IO.Directory.CreateDirectory(folder)
-            s.SettingsKey = a
+            s.SettingsKey = profile
             s.Reload()
-            s.horseNotesFolder = "notes-" & a
+            s.horseNotesFolder = "notes-" & profile
             s.Save()
 
-            s.SettingsKey = b
+            s.SettingsKey = otherProfile
             s.Reload()
             Assert.Equal(folder, s.horseNotesFolder)
 
-            s.SettingsKey = a
+            s.SettingsKey = profile
             s.Reload()
-            Assert.Equal("notes-" & a, s.horseNotesFolder)
-            Assert.Contains(a, LoginForm.getProfileNames())
+            Assert.Equal("notes-" & profile, s.horseNotesFolder)
+            Assert.Contains(profile, LoginForm.getProfileNames())
         Finally
             s.SettingsKey = ""
             s.Reload()
-            IO.File.Delete(folder & "\user_" & a & ".config")
+            IO.File.Delete(folder & "\user_" & profile & ".config")
         End Try
     End Sub
 
