@@ -249,10 +249,10 @@ Public Class ProgramFixture
     End Sub
 
     Private Shared Function freePort() As Integer
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+        listener.Stop()
         Return port
     End Function
 
