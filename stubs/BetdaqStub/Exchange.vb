@@ -190,7 +190,7 @@ Public Class Exchange
         Dim pool = m.Selections.Where(Function(s) s.Status <> 4).ToList()
         Dim winners As New HashSet(Of Long)
         While winners.Count < m.Winners AndAlso pool.Count > 0
-            Dim weights = pool.Select(Function(s) 1.0 / If(s.BasePrice > 0, s.BasePrice, 1000D)).ToList()
+            Dim weights = pool.Select(Function(s) 1.0 / If(s.BasePrice > 0, s.BasePrice, Catalogue.MaxPrice)).ToList()
             Dim x = rnd.NextDouble() * weights.Sum()
             Dim i = 0
             While i < pool.Count - 1 AndAlso x > weights(i)
