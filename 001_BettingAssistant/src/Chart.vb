@@ -278,7 +278,7 @@ Partial Public Class Chart
         Set(ByVal value As Integer)
             Try
                 idx = value
-                If isLadderChart Or Not (tb.showPlaceMarketSelected And tb.betfairInterfaceType = 0) Then
+                If isLadderChart Or Not (tb.showPlaceMarketSelected And tb.betfairInterfaceType = LayoutType.Grid) Then
                     priceHistory = tb.priceHistory
                     marketId = Val(tb.currentMarketId)
                 ElseIf idx Mod 2 = 0 Then
