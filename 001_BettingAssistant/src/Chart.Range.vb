@@ -21,7 +21,7 @@ Partial Public Class Chart
             If rangeType = 0 Then
                 Dim first As Integer = 0
                 Dim last As Integer = 0
-                If graphType = 5 Then last = priceHistory.Length - 1 Else first = idx : last = idx
+                If graphType = ChartTypeEnum.marketOverview Then last = priceHistory.Length - 1 Else first = idx : last = idx
                 For h As Integer = first To last
                     Dim i As Integer = lastShown
                     ' The overview reads every selection at the same index, as getPlotPoints does.
