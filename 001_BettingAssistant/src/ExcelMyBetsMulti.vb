@@ -133,7 +133,7 @@ Public Class ExcelMyBetsMulti
 
     Public ReadOnly Property marketName(ByVal r As Integer) As String
         Get
-            ' Same row mapping as Rows; a row past the end gives "".
+            ' Same row mapping as allRows; a row past the end gives "".
             Dim marketRowCount As Integer = -1
             Dim i As Integer
             For i = 0 To marketCount - 1
@@ -157,7 +157,7 @@ End Class
 Public Class MyBetsMarket
     ''' <summary>
     ''' myBetsArray is copied from the table only here, so later additions to the table don't reach
-    ''' Rows; an empty table leaves it Nothing.
+    ''' allRows; an empty table leaves it Nothing.
     ''' </summary>
     Public Property myBets() As Hashtable
         Get
