@@ -309,7 +309,7 @@ Public Class Main
         For Each page As TabPage In TabControl1.TabPages
             If page.Name <> "PokerTabPage" Then
                 Dim tb As betfairTabPage = page
-                If tb.currentMarketId = CStr(node.bfEvent.eventId) Then
+                If tb.currentMarketId = node.bfEvent.eventId Then
                     TabControl1.SelectTab(tb)
                     Exit Sub
                 End If
