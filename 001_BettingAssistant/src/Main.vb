@@ -664,7 +664,7 @@ Public Class Main
         Using b As New SolidBrush(col)
             Dim sf As New StringFormat
             sf.LineAlignment = StringAlignment.Center
-            sbdevent.Graphics.DrawString(sbdevent.Panel.Text, Me.Font, b, RectangleF.op_Implicit(sbdevent.Bounds), sf)
+            sbdevent.Graphics.DrawString(sbdevent.Panel.Text, Me.Font, b, sbdevent.Bounds, sf)
         End Using
     End Sub
 
