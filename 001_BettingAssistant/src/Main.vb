@@ -364,8 +364,7 @@ Public Class Main
         If tb.betfairInterfaceType = betfairInterfaceTypes.Ladder Then
             tb.switchInterfaceClicked()
         End If
-        Dim newNo As Integer = tb.pricesPanelTableLayoutPanel.rowCount + 1
-        Dim bftp As New betfairTabPage(False, tb, newNo - 1, tb.gridInterface.Width)
+        Dim bftp As New betfairTabPage(False, tb, tb.pricesPanelTableLayoutPanel.rowCount, tb.gridInterface.Width)
         tb.TabControl2.TabPages.Add(bftp)
         tb.pricesPanelTableLayoutPanel.addGrid(bftp.gridInterface)
         tb.copyOptions(bftp)
