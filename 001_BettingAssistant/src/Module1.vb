@@ -153,9 +153,9 @@ Module Module1
     Friend programType As enumProgramType = CType(compileExchange, enumProgramType)
     Friend bettingExchange As bettingExchanges = CType(compileExchange, bettingExchanges)
     Friend Const bettingPlatform As Integer = compileExchange
-    Friend Const gotBetfair As Boolean = (compileExchange = 1)
-    Friend Const gotBetdaq As Boolean = (compileExchange = 2)
-    Friend Const gotMatchbook As Boolean = (compileExchange = 3)
+    Friend Const gotBetfair As Boolean = (compileExchange = bettingExchanges.Betfair)
+    Friend Const gotBetdaq As Boolean = (compileExchange = bettingExchanges.Betdaq)
+    Friend Const gotMatchbook As Boolean = (compileExchange = bettingExchanges.MatchBook)
     Friend Const exchBetfair As String = "Betfair"
     Friend Const exchBetdaq As String = "Betdaq"
     Friend Const exchMatchbook As String = "Matchbook"
