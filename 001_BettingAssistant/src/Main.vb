@@ -165,7 +165,7 @@ Public Class Main
                 End If
 
                 'values the dialog saved into the settings, kept across the profile switch
-                Dim server_ As String = My.Settings.betdaqServer
+                Dim betdaqServer As String = My.Settings.betdaqServer
                 Dim useProxy As Boolean = My.Settings.useProxyServer
                 Dim proxyServer As String = My.Settings.proxyServer
                 Dim proxyPort As Integer = My.Settings.proxyPort
@@ -181,7 +181,7 @@ Public Class Main
                     Continue Do
                 End If
 
-                My.Settings.betdaqServer = server_
+                My.Settings.betdaqServer = betdaqServer
                 My.Settings.useProxyServer = useProxy
                 My.Settings.proxyServer = proxyServer
                 My.Settings.proxyPort = proxyPort
