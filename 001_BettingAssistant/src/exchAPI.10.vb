@@ -30,7 +30,7 @@ Partial Public Class exchAPI
     ''' valreniaOrders. It then rebuilds activeMarketIds, raises valreniaOrdersUpdated and schedules
     ''' its own next run. Every exit except the empty-token one reschedules the timer.
     ''' </summary>
-    Private Shared Sub refreshValreNiaBets()
+    Private Shared Sub refreshValreniaBets()
         Try
             ' Without a session token the sub leaves before the timer is recreated, so polling
             ' stops until betsRefreshTimer is started again.
@@ -313,7 +313,7 @@ Partial Public Class exchAPI
     End Function
     ''' <summary>
     ''' Same mapping as getCurrentBetsBetdaq, but reads valreniaOrders, the cache
-    ''' refreshValreNiaBets keeps. It has the same marketId rules, and a matched portion is split
+    ''' refreshValreniaBets keeps. It has the same marketId rules, and a matched portion is split
     ''' out the same way.
     ''' </summary>
     Private Function getCurrentBetsValrenia(ByVal marketId As String, ByVal betIds() As Long, ByVal ausMarket As Boolean, ByVal tb As betfairTabPage, ByVal timeout As Integer, ByRef resultCode As String) As MUBet()

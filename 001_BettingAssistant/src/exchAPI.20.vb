@@ -201,13 +201,13 @@ Partial Public Class exchAPI
             Case 2
                 refreshBetdaqBets()
             Case 3
-                refreshValreNiaBets()
+                refreshValreniaBets()
         End Select
     End Sub
 
     ''' <summary>
     ''' Polls Betdaq for orders changed since the last sequence number and merges them into
-    ''' betdaqOrders, as refreshValreNiaBets does for Valrenia. It then rebuilds activeMarketIds,
+    ''' betdaqOrders, as refreshValreniaBets does for Valrenia. It then rebuilds activeMarketIds,
     ''' raises betdaqOrdersUpdated and schedules its own next run.
     ''' </summary>
     Private Shared Sub refreshBetdaqBets()
