@@ -50,7 +50,7 @@ Partial Public Class exchAPI
         Dim responseJSON As String = ""
         Dim betNum As Integer
         Dim CancelResp As New CancelBetsResp
-        Dim allBetsZero = True
+        Dim noBetIdZero = True
 
         Try
 
@@ -58,12 +58,12 @@ Partial Public Class exchAPI
             Dim betfairHandles(0 To orders.Length - 1) As Long
             ' The flag stays True only when every betId is nonzero. A single zero id stops the
             ' whole batch before any request is sent, so no order in it is cancelled.
-            allBetsZero = True
+            noBetIdZero = True
 
             For betNum = 0 To orders.Length - 1
                 betfairHandles(betNum) = orders(betNum).betId
                 If orders(betNum).betId = 0 Then
-                    allBetsZero = False
+                    noBetIdZero = False
                 End If
             Next
             cancelReq.OrderHandle = betfairHandles
@@ -79,7 +79,7 @@ Partial Public Class exchAPI
             stopWatch.Start()
 
             Try
-                If allBetsZero = True Then
+                If noBetIdZero = True Then
                     tmpCancelResp = cancelOrdersBatch(cancelReq)
                 Else
                     logDiagnostic(Nothing, "cancelOrders error. At least one betId is zero.", Nothing)
@@ -152,18 +152,18 @@ Partial Public Class exchAPI
         Dim responseJSON As String = ""
         Dim betNum As Integer
         Dim CancelResp As New CancelBetsResp
-        Dim allBetsZero = True
+        Dim noBetIdZero = True
 
         Try
 
             'Create batch of bet ids to cancel orders
             Dim betfairHandles(0 To orders.Length - 1) As Long
-            allBetsZero = True
+            noBetIdZero = True
 
             For betNum = 0 To orders.Length - 1
                 betfairHandles(betNum) = orders(betNum).betId
                 If orders(betNum).betId = 0 Then
-                    allBetsZero = False
+                    noBetIdZero = False
                 End If
             Next
             cancelReq.OrderHandle = betfairHandles
@@ -174,7 +174,7 @@ Partial Public Class exchAPI
             stopWatch.Start()
 
             Try
-                If allBetsZero = True Then
+                If noBetIdZero = True Then
                     tmpCancelResp = cancelOrdersBatchValrenia(cancelReq)
                 Else
                     logDiagnostic(Nothing, "cancelOrders error. At least one betId is zero.", Nothing)
