@@ -55,18 +55,18 @@ Partial Public Class exchAPI
         Try
 
             'Create batch of bet ids to cancel orders
-            Dim betfairHandles(0 To orders.Length - 1) As Long
+            Dim orderHandles(0 To orders.Length - 1) As Long
             ' The flag stays True only when every betId is nonzero. A single zero id stops the
             ' whole batch before any request is sent, so no order in it is cancelled.
             noBetIdZero = True
 
             For betNum = 0 To orders.Length - 1
-                betfairHandles(betNum) = orders(betNum).betId
+                orderHandles(betNum) = orders(betNum).betId
                 If orders(betNum).betId = 0 Then
                     noBetIdZero = False
                 End If
             Next
-            cancelReq.OrderHandle = betfairHandles
+            cancelReq.OrderHandle = orderHandles
 
             Dim tmpCancelResp As betdaq.CancelOrdersResponse
 
@@ -157,16 +157,16 @@ Partial Public Class exchAPI
         Try
 
             'Create batch of bet ids to cancel orders
-            Dim betfairHandles(0 To orders.Length - 1) As Long
+            Dim orderHandles(0 To orders.Length - 1) As Long
             noBetIdZero = True
 
             For betNum = 0 To orders.Length - 1
-                betfairHandles(betNum) = orders(betNum).betId
+                orderHandles(betNum) = orders(betNum).betId
                 If orders(betNum).betId = 0 Then
                     noBetIdZero = False
                 End If
             Next
-            cancelReq.OrderHandle = betfairHandles
+            cancelReq.OrderHandle = orderHandles
 
             Dim tmpCancelResp As valrenia.CancelOrdersResponse
 
