@@ -495,21 +495,21 @@ endOfLookup:
         Try
 
             Dim jsonVal As String
-            Dim j As Byte
+            Dim marketIdPrefix As Byte
 
             If ausMarket Then
                 useUrl = apiAusURL
                 ' The prefix is put before the id in the request, 1 for the main endpoint and 2
                 ' for the Australian one, so it must stay paired with the URL chosen above.
-                j = 2
+                marketIdPrefix = 2
             Else
                 useUrl = apiURL
-                j = 1
+                marketIdPrefix = 1
             End If
 
             ' For marketId "123456789" on the main endpoint this builds
             ' {"marketIds":["1.123456789"],"netOfCommission":"true"}.
-            jsonVal = "{" & Chr(34) & "marketIds" & Chr(34) & ":" & "[" & Chr(34) & j & "." & marketId & Chr(34) & "]," & Chr(34) & "netOfCommission" & Chr(34) & ":" & Chr(34) & "true" & Chr(34) & "}"
+            jsonVal = "{" & Chr(34) & "marketIds" & Chr(34) & ":" & "[" & Chr(34) & marketIdPrefix & "." & marketId & Chr(34) & "]," & Chr(34) & "netOfCommission" & Chr(34) & ":" & Chr(34) & "true" & Chr(34) & "}"
 
             obj = JSON.JSON.JsonDecode(Me.doPostData(useUrl & "listMarketProfitAndLoss/", jsonVal, timeout, True, False, Nothing, ""))
             ' Takes the first element of the response array. An empty array or a missing key

@@ -261,15 +261,15 @@ Partial Public Class exchAPI
         Dim CancelBetsByMarketResp As New CancelBetsByMarketResp
         Dim markStr As String
         Dim thisURL As String
-        Dim appKey As Byte
+        Dim marketIdPrefix As Byte
 
         Try
             If ausMarket = True Then
                 thisURL = apiAusURL
-                appKey = 2
+                marketIdPrefix = 2
             Else
                 thisURL = apiURL
-                appKey = 1
+                marketIdPrefix = 1
             End If
 
             ' Only the first market in the request is cancelled. An empty markets array throws
@@ -278,7 +278,7 @@ Partial Public Class exchAPI
             ' For markStr "123456" on a non-Australian market this builds {"marketId":"1.123456"}.
             ' The prefix is 2 when ausMarket is True.
             betfairReq = "{" & _
-                            """marketId"":""" & appKey & "." & markStr & """" & _
+                            """marketId"":""" & marketIdPrefix & "." & markStr & """" & _
                             "}"
 
 

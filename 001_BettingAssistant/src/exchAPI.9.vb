@@ -213,7 +213,7 @@ Partial Public Class exchAPI
         Dim jsonResp As String
         Dim showVirtualPrices As String
         Dim prices As ArrayList
-        Dim apiVersion As Byte
+        Dim marketIdPrefix As Byte
         Dim startTime As Date
         Dim noOfWinners As Integer
         Dim streamConnectionRequired As Boolean
@@ -277,14 +277,14 @@ Partial Public Class exchAPI
             Else
                 rollUpStakes = "0"
             End If
-            ' The market id is sent as apiVersion + "." + id, e.g. Australian market 123456
+            ' The market id is sent as marketIdPrefix + "." + id, e.g. Australian market 123456
             ' becomes "2.123456".
             If ausMarket Then
                 url = apiAusURL
-                apiVersion = 2
+                marketIdPrefix = 2
             Else
                 url = apiURL
-                apiVersion = 1
+                marketIdPrefix = 1
             End If
 
             getRequestDelayComplete = False
@@ -321,34 +321,34 @@ Partial Public Class exchAPI
                 If (includeFullDepth = False) And My.Settings.rollUpStakesActive Then
                     ' bestPricesDepth is sent only for depths above 3.
                     If (ladderDepth > 3) Then
-                        filterFields = "{""marketIds"":[" + CStr(apiVersion) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""rollupModel"":""STAKE"",""rollupLimit"":" + rollUpStakes + ",""bestPricesDepth"":" + CStr(ladderDepth) + "},""virtualise"":""" +
+                        filterFields = "{""marketIds"":[" + CStr(marketIdPrefix) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""rollupModel"":""STAKE"",""rollupLimit"":" + rollUpStakes + ",""bestPricesDepth"":" + CStr(ladderDepth) + "},""virtualise"":""" +
                                     showVirtualPrices + """}}"
 
                     Else
-                        filterFields = "{""marketIds"":[" + CStr(apiVersion) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""rollupModel"":""STAKE"",""rollupLimit"":" + rollUpStakes + "},""virtualise"":""" +
+                        filterFields = "{""marketIds"":[" + CStr(marketIdPrefix) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""rollupModel"":""STAKE"",""rollupLimit"":" + rollUpStakes + "},""virtualise"":""" +
                                     showVirtualPrices + """}}"
                     End If
                 Else
                     If (includeFullDepth = False) And (ladderDepth > 3) Then
-                        filterFields = "{""marketIds"":[" + CStr(apiVersion) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""bestPricesDepth"":" + CStr(ladderDepth) + "},""virtualise"":""" +
+                        filterFields = "{""marketIds"":[" + CStr(marketIdPrefix) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""bestPricesDepth"":" + CStr(ladderDepth) + "},""virtualise"":""" +
                                     showVirtualPrices + """}}"
                     Else
-                        filterFields = "{""marketIds"":[" + CStr(apiVersion) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""virtualise"":""" +
+                        filterFields = "{""marketIds"":[" + CStr(marketIdPrefix) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""virtualise"":""" +
                                 showVirtualPrices + """}}"
                     End If
                 End If
             Else
                 If (includeFullDepth = False) And My.Settings.rollUpStakesActive Then
                     If (ladderDepth > 3) Then
-                        filterFields = "{""marketIds"":[" + CStr(apiVersion) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""rollupModel"":""STAKE"",""rollupLimit"":" + rollUpStakes + ",""bestPricesDepth"":" + CStr(ladderDepth) + "}}}"
+                        filterFields = "{""marketIds"":[" + CStr(marketIdPrefix) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""rollupModel"":""STAKE"",""rollupLimit"":" + rollUpStakes + ",""bestPricesDepth"":" + CStr(ladderDepth) + "}}}"
                     Else
-                        filterFields = "{""marketIds"":[" + CStr(apiVersion) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""rollupModel"":""STAKE"",""rollupLimit"":" + rollUpStakes + "}}}"
+                        filterFields = "{""marketIds"":[" + CStr(marketIdPrefix) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""rollupModel"":""STAKE"",""rollupLimit"":" + rollUpStakes + "}}}"
                     End If
                 Else
                     If (includeFullDepth = False) And (ladderDepth > 3) Then
-                        filterFields = "{""marketIds"":[" + CStr(apiVersion) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""bestPricesDepth"":" + CStr(ladderDepth) + "}}}"
+                        filterFields = "{""marketIds"":[" + CStr(marketIdPrefix) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "],""exBestOffersOverrides"":{""bestPricesDepth"":" + CStr(ladderDepth) + "}}}"
                     Else
-                        filterFields = "{""marketIds"":[" + CStr(apiVersion) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "]}}"
+                        filterFields = "{""marketIds"":[" + CStr(marketIdPrefix) + "." + CStr(marketId) + "],""priceProjection"":{""priceData"":[" + jsonFields + "]}}"
                     End If
                 End If
             End If
