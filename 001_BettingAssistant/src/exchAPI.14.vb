@@ -484,7 +484,7 @@ endOfLookup:
 
         Dim obj
 
-        Dim pCsn As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Dim savedCulture As CultureInfo = Thread.CurrentThread.CurrentCulture
         ' Forcing en-US with "." decimals keeps number text in the request and the decoded
         ' response independent of the user's regional settings.
         Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
@@ -527,7 +527,7 @@ endOfLookup:
         Finally
             ' The caller's culture is restored in Finally, so it comes back even when the request
             ' or the decoding throws.
-            Thread.CurrentThread.CurrentCulture = pCsn
+            Thread.CurrentThread.CurrentCulture = savedCulture
         End Try
 
         Return getResp
