@@ -542,11 +542,11 @@ Partial Public Class exchAPI
             ' The table is cleared before the request. If the request fails the table stays empty,
             ' and a duplicate event id makes Add throw, leaving only the events read so far.
             betdaqXSPEvents.Clear()
-            Dim suspendedEventsReq As New betdaq.GetSPEnabledMarketsInformationRequest()
-            Dim suspendedEventsResp As betdaq.GetSPEnabledMarketsInformationResponse
-            suspendedEventsResp = betdaqExch.GetSPEnabledMarketsInformation(suspendedEventsReq)
+            Dim spEnabledMarketsReq As New betdaq.GetSPEnabledMarketsInformationRequest()
+            Dim spEnabledMarketsResp As betdaq.GetSPEnabledMarketsInformationResponse
+            spEnabledMarketsResp = betdaqExch.GetSPEnabledMarketsInformation(spEnabledMarketsReq)
 
-            For Each XSPEvent As betdaq.GetSPEnabledMarketsInformationResponseSPEnabledEvent In suspendedEventsResp.SPEnabledEvent
+            For Each XSPEvent As betdaq.GetSPEnabledMarketsInformationResponseSPEnabledEvent In spEnabledMarketsResp.SPEnabledEvent
                 Dim xevent As New betdaqXSPEvent
                 xevent.marketTypes = New Hashtable
                 For Each bTypeId As Byte In XSPEvent.MarketTypeIds
