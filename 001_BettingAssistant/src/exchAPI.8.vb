@@ -405,20 +405,20 @@ Partial Public Class exchAPI
 
         Try
 
-            Dim reqJson As betdaq.ListTopLevelEventsRequest = New betdaq.ListTopLevelEventsRequest
-            reqJson.WantPlayMarkets = False
+            Dim req As betdaq.ListTopLevelEventsRequest = New betdaq.ListTopLevelEventsRequest
+            req.WantPlayMarkets = False
 
             betdaqExch.Timeout = 30000
 
             ' Waits for the throttle before the call, as required by throttleLimit.
             Module1.reqCounter.getRequestDelay(RequestCounter.requestType.listTopLevelEvents, My.Settings.throttleLimit, "")
-            Dim jsonMarkets As betdaq.ListTopLevelEventsResponse
+            Dim resp As betdaq.ListTopLevelEventsResponse
             ' A failed call becomes Nothing instead of reaching the outer Catch. In that case
             ' eventTypeItems is not set and errorCode is API_ERROR.
             Try
-                jsonMarkets = betdaqExch.ListTopLevelEvents(reqJson)
+                resp = betdaqExch.ListTopLevelEvents(req)
             Catch ex As Exception
-                jsonMarkets = Nothing
+                resp = Nothing
                 GetEventTypesResp.errorCode = GetEventsErrorEnum.API_ERROR
             End Try
             ' The response is counted even when the call failed, under a lock on the shared
@@ -427,19 +427,19 @@ Partial Public Class exchAPI
                 Module1.respCounter.updateExcessCount(Now)
             End SyncLock
 
-            If IsNothing(jsonMarkets) = False Then
+            If IsNothing(resp) = False Then
 
                 ' The array is sized to all classifiers, but repeated names are skipped. Trailing
                 ' slots then stay Nothing, for example 5 classifiers with one repeat give 4 items
                 ' and one Nothing.
-                Dim mkts(jsonMarkets.EventClassifiers.Length - 1) As EventType
+                Dim mkts(resp.EventClassifiers.Length - 1) As EventType
 
                 Dim i As Integer
                 Dim em As EventType
-                For i = 0 To jsonMarkets.EventClassifiers.Length - 1
+                For i = 0 To resp.EventClassifiers.Length - 1
                     em = New EventType
-                    em.id = jsonMarkets.EventClassifiers(i).Id
-                    em.name = jsonMarkets.EventClassifiers(i).Name
+                    em.id = resp.EventClassifiers(i).Id
+                    em.name = resp.EventClassifiers(i).Name
 
                     If sList.IndexOfKey(em.name) = -1 Then
                         sList.Add(em.name, em)
