@@ -262,19 +262,19 @@ Partial Public Class exchAPI
         ' skips the selection loop.
         If prices.MarketPrices(0).Status = 2 Then marketStatus = "ACTIVE"
         If prices.MarketPrices(0).Status = 3 Then marketStatus = "SUSPENDED"
-        Dim currentSizeTaken, totalSizeTaken, inPlayMilliSeconds As Integer
+        Dim selectionIndex, pricePosition, inRunningDelay As Integer
         If prices.MarketPrices(0).IsCurrentlyInRunning Then
             ' The in-running delay is passed through as supplied. Zero in running becomes -1,
             ' matching compressPrices.
-            inPlayMilliSeconds = prices.MarketPrices(0).InRunningDelaySeconds
-            If inPlayMilliSeconds = 0 Then inPlayMilliSeconds = -1
+            inRunningDelay = prices.MarketPrices(0).InRunningDelaySeconds
+            If inRunningDelay = 0 Then inRunningDelay = -1
         Else
-            inPlayMilliSeconds = 0
+            inRunningDelay = 0
         End If
-        st.Append(prices.MarketPrices(0).Id & "~" & sessionCurrency & "~" & marketStatus & "~" & inPlayMilliSeconds & "~" & prices.MarketPrices(0).NumberOfWinningSelections & "~" & "" & "~" & "false" & "~" & "0~0~[NON_RUNNERS]~N")
+        st.Append(prices.MarketPrices(0).Id & "~" & sessionCurrency & "~" & marketStatus & "~" & inRunningDelay & "~" & prices.MarketPrices(0).NumberOfWinningSelections & "~" & "" & "~" & "false" & "~" & "0~0~[NON_RUNNERS]~N")
         ' This starts at -1 so the first selection that is output gets index 0, the same as
         ' runnerIndex.
-        currentSizeTaken = -1
+        selectionIndex = -1
         If marketStatus <> "CLOSED" Then
             For index = 0 To prices.MarketPrices(0).Selections.Length - 1
                 runner = prices.MarketPrices(0).Selections(index)
@@ -282,16 +282,16 @@ Partial Public Class exchAPI
                     ' Only these statuses produce a price record. Status 4 is a non-runner, and
                     ' any other status is left out entirely.
                     Case 1, 2, 3, 5, 6, 8, 9
-                        currentSizeTaken = currentSizeTaken + 1
+                        selectionIndex = selectionIndex + 1
                         backTakenSize = 0
                         layTakenSize = 0
                         priceDesc = ""
                         lastPriceTraced = ""
                         ' Matched volume is the sum of the for and against stakes. The
                         ' starting-price fields are always 0 and empty here.
-                        st.Append(":" & runner.Id & "~" & currentSizeTaken & "~" & runner.MatchedSelectionAgainstStake + runner.MatchedSelectionForStake & "~" & runner.LastMatchedPrice & "~" & priceDesc & "~" & runner.DeductionFactor & "~false~" & backTakenSize.ToString & "~" & layTakenSize.ToString & "~" & lastPriceTraced)
+                        st.Append(":" & runner.Id & "~" & selectionIndex & "~" & runner.MatchedSelectionAgainstStake + runner.MatchedSelectionForStake & "~" & runner.LastMatchedPrice & "~" & priceDesc & "~" & runner.DeductionFactor & "~false~" & backTakenSize.ToString & "~" & layTakenSize.ToString & "~" & lastPriceTraced)
                         st.Append("|")
-                        totalSizeTaken = 0
+                        pricePosition = 0
                         rollUpStakesBack = 0
                         selectionPricesAvailable = runner.ForSidePrices
                         If Not IsNothing(selectionPricesAvailable) Then
@@ -302,18 +302,18 @@ Partial Public Class exchAPI
                                         rollUpStakesBack = curSizetaken
                                     Else
                                         rollUpStakesBack = 0
-                                        totalSizeTaken = totalSizeTaken + 1
-                                        st.Append(selectionPricesAvailable(indexPrice).Price & "~" & curSizetaken & "~" & "L" & "~" & totalSizeTaken & "~")
+                                        pricePosition = pricePosition + 1
+                                        st.Append(selectionPricesAvailable(indexPrice).Price & "~" & curSizetaken & "~" & "L" & "~" & pricePosition & "~")
                                     End If
                                 Else
-                                    totalSizeTaken = totalSizeTaken + 1
-                                    st.Append(selectionPricesAvailable(indexPrice).Price & "~" & curSizetaken & "~" & "L" & "~" & totalSizeTaken & "~")
+                                    pricePosition = pricePosition + 1
+                                    st.Append(selectionPricesAvailable(indexPrice).Price & "~" & curSizetaken & "~" & "L" & "~" & pricePosition & "~")
                                 End If
-                                If totalSizeTaken = 3 Then Exit For
+                                If pricePosition = 3 Then Exit For
                             Next
                         End If
                         st.Append("|")
-                        totalSizeTaken = 0
+                        pricePosition = 0
                         rollUpStakesBack = 0
                         selectionPricesBooked = runner.AgainstSidePrices
                         ' With no against prices the record ends after the separator, leaving the
@@ -326,14 +326,14 @@ Partial Public Class exchAPI
                                     rollUpStakesBack = curSizetaken
                                 Else
                                     rollUpStakesBack = 0
-                                    totalSizeTaken = totalSizeTaken + 1
-                                    st.Append(selectionPricesBooked(indexPrice).Price & "~" & curSizetaken & "~" & "B" & "~" & totalSizeTaken & "~")
+                                    pricePosition = pricePosition + 1
+                                    st.Append(selectionPricesBooked(indexPrice).Price & "~" & curSizetaken & "~" & "B" & "~" & pricePosition & "~")
                                 End If
                             Else
-                                totalSizeTaken = totalSizeTaken + 1
-                                st.Append(selectionPricesBooked(indexPrice).Price & "~" & curSizetaken & "~" & "B" & "~" & totalSizeTaken & "~")
+                                pricePosition = pricePosition + 1
+                                st.Append(selectionPricesBooked(indexPrice).Price & "~" & curSizetaken & "~" & "B" & "~" & pricePosition & "~")
                             End If
-                            If totalSizeTaken = 3 Then Exit For
+                            If pricePosition = 3 Then Exit For
                         Next
 
                     Case 4
