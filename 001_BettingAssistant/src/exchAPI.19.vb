@@ -189,14 +189,14 @@ Partial Public Class exchAPI
     ''' marketDepthsPlace depending on placeMarket.
     ''' </summary>
     Private Sub extractMarketDepth(prices As String, placeMarket As Boolean)
-        Dim selecId As String
+        Dim marketId As String
         Dim marketTriple() As String
         Dim marketInfo() As String
         Dim marketInfoTriple() As String
         Dim i As Integer
         Dim j As Integer, infoCount As Integer
         Dim tempMarket As myMarketDepth
-        selecId = ""
+        marketId = ""
         Try
 
             ' Escaped delimiters are replaced with "^" first, so they no longer split fields or
@@ -212,7 +212,7 @@ Partial Public Class exchAPI
             If i <> 0 Then
                 ' The text before the first "~" is the market id, which ends up in
                 ' lastMarketDepthMarketId.
-                selecId = Mid(prices, 1, i - 1)
+                marketId = Mid(prices, 1, i - 1)
                 i = InStr(prices, ":")
                 Dim selectionsString As String
                 selectionsString = Mid(prices, i + 1, Len(prices) - i)
@@ -266,8 +266,8 @@ Partial Public Class exchAPI
                     Next
                 Next
             End If
-            ' If there is no "~", selecId is empty and Val gives 0.
-            lastMarketDepthMarketId = Val(selecId)
+            ' If there is no "~", marketId is empty and Val gives 0.
+            lastMarketDepthMarketId = Val(marketId)
         Catch ex As Exception
             ' The flag is Shared, so only the first failure across all instances is logged for the
             ' life of the process.
