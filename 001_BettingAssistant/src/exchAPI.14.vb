@@ -17,7 +17,7 @@ Partial Public Class exchAPI
         Dim betdaqMarketInfo As betdaq.GetMarketInformationResponse
         Dim marketData As Market
         Dim i As Integer, k As Integer
-        Dim tmp As String, tmp2 As String
+        Dim runnerName As String, cloth As String
         Dim beginIndex As Integer
         Dim nonTG As Boolean
         Dim r As Integer, nr As Integer
@@ -158,17 +158,17 @@ Partial Public Class exchAPI
                                         ' cut from the name, e.g. "7 Red Rum" gives
                                         ' CLOTH_NUMBER_ALPHA "7" and name "Red Rum". A name with
                                         ' no space or a non-numeric first word is left as is.
-                                        tmp = runners(r).name
-                                        beginIndex = InStr(tmp, " ")
+                                        runnerName = runners(r).name
+                                        beginIndex = InStr(runnerName, " ")
                                         If Not beginIndex = 0 Then
-                                            tmp2 = Mid(tmp, 1, beginIndex - 1)
-                                            If IsNumeric(tmp2) Then
+                                            cloth = Mid(runnerName, 1, beginIndex - 1)
+                                            If IsNumeric(cloth) Then
                                                 ' Hashtable.Add throws if CLOTH_NUMBER_ALPHA is
                                                 ' already in this runner's metadata; the outer Catch
                                                 ' then ends the whole lookup and later markets stay
                                                 ' unfilled.
-                                                runners(r).metaData.Add("CLOTH_NUMBER_ALPHA", tmp2)
-                                                runners(r).name = Mid(tmp, beginIndex + 1)
+                                                runners(r).metaData.Add("CLOTH_NUMBER_ALPHA", cloth)
+                                                runners(r).name = Mid(runnerName, beginIndex + 1)
                                             End If
                                         End If
                                     End If
@@ -194,13 +194,13 @@ Partial Public Class exchAPI
                                     If nonRunners(nr).metaData.ContainsKey("COLOURS_FILENAME") Then
                                         marketData.hasSilks = True
 
-                                        tmp = nonRunners(nr).name
-                                        beginIndex = InStr(tmp, " ")
+                                        runnerName = nonRunners(nr).name
+                                        beginIndex = InStr(runnerName, " ")
                                         If Not beginIndex = 0 Then
-                                            tmp2 = Mid(tmp, 1, beginIndex - 1)
-                                            If IsNumeric(tmp2) Then
-                                                nonRunners(nr).metaData.Add("CLOTH_NUMBER_ALPHA", tmp2)
-                                                nonRunners(nr).name = Mid(tmp, beginIndex + 1)
+                                            cloth = Mid(runnerName, 1, beginIndex - 1)
+                                            If IsNumeric(cloth) Then
+                                                nonRunners(nr).metaData.Add("CLOTH_NUMBER_ALPHA", cloth)
+                                                nonRunners(nr).name = Mid(runnerName, beginIndex + 1)
                                             End If
                                         End If
                                     End If
@@ -271,7 +271,7 @@ endOfLookup:
         Dim valreniaMarketInfo As betdaq.GetMarketInformationResponse
         Dim marketData As Market
         Dim i As Integer, k As Integer
-        Dim tmp As String, tmp2 As String
+        Dim runnerName As String, cloth As String
         Dim beginIndex As Integer
         Dim nonTG As Boolean
         Dim r As Integer, nr As Integer
@@ -391,13 +391,13 @@ endOfLookup:
                                     If runners(r).metaData.ContainsKey("COLOURS_FILENAME") Then
                                         marketData.hasSilks = True
 
-                                        tmp = runners(r).name
-                                        beginIndex = InStr(tmp, " ")
+                                        runnerName = runners(r).name
+                                        beginIndex = InStr(runnerName, " ")
                                         If Not beginIndex = 0 Then
-                                            tmp2 = Mid(tmp, 1, beginIndex - 1)
-                                            If IsNumeric(tmp2) Then
-                                                runners(r).metaData.Add("CLOTH_NUMBER_ALPHA", tmp2)
-                                                runners(r).name = Mid(tmp, beginIndex + 1)
+                                            cloth = Mid(runnerName, 1, beginIndex - 1)
+                                            If IsNumeric(cloth) Then
+                                                runners(r).metaData.Add("CLOTH_NUMBER_ALPHA", cloth)
+                                                runners(r).name = Mid(runnerName, beginIndex + 1)
                                             End If
                                         End If
                                     End If
@@ -418,13 +418,13 @@ endOfLookup:
                                     If nonRunners(nr).metaData.ContainsKey("COLOURS_FILENAME") Then
                                         marketData.hasSilks = True
 
-                                        tmp = nonRunners(nr).name
-                                        beginIndex = InStr(tmp, " ")
+                                        runnerName = nonRunners(nr).name
+                                        beginIndex = InStr(runnerName, " ")
                                         If Not beginIndex = 0 Then
-                                            tmp2 = Mid(tmp, 1, beginIndex - 1)
-                                            If IsNumeric(tmp2) Then
-                                                nonRunners(nr).metaData.Add("CLOTH_NUMBER_ALPHA", tmp2)
-                                                nonRunners(nr).name = Mid(tmp, beginIndex + 1)
+                                            cloth = Mid(runnerName, 1, beginIndex - 1)
+                                            If IsNumeric(cloth) Then
+                                                nonRunners(nr).metaData.Add("CLOTH_NUMBER_ALPHA", cloth)
+                                                nonRunners(nr).name = Mid(runnerName, beginIndex + 1)
                                             End If
                                         End If
                                     End If
