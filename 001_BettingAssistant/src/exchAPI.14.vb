@@ -19,7 +19,7 @@ Partial Public Class exchAPI
         Dim i As Integer, k As Integer
         Dim runnerName As String, cloth As String
         Dim beginIndex As Integer
-        Dim nonTG As Boolean
+        Dim horseRacingPlaceMarket As Boolean
         Dim r As Integer, nr As Integer
         Dim mIdIndex As Integer
         Dim nonDoglegName As String
@@ -79,11 +79,11 @@ Partial Public Class exchAPI
                     If Not mIdIndex = -1 Then
                         marketData = New Market()
                         ' if race table market, then we 'fake' it by reporting name 'Place Market' for the Outrights from market-finder
-                        nonTG = False
+                        horseRacingPlaceMarket = False
                         If betdaqMarketInfo.Markets(k).Name = "Place Market" And Not IsNothing(betdaqMarketInfo.Markets(k).RaceGrade) Then
-                            nonTG = True
+                            horseRacingPlaceMarket = True
                         End If
-                        Dim metaData As Hashtable = getBetdaqMetaData(betdaqMarketInfo.Markets(k).Id, nonTG, locale, betdaqMarketInfo)
+                        Dim metaData As Hashtable = getBetdaqMetaData(betdaqMarketInfo.Markets(k).Id, horseRacingPlaceMarket, locale, betdaqMarketInfo)
 
                         ' Looks like it's possible to have exotic which pays only 1 place (e.g. cashout someone wanted)
                         If Not betdaqMarketInfo.Markets(k).RaceGrade = "" And betdaqMarketInfo.Markets(k).NumberOfWinningSelections = 1 Then
@@ -273,7 +273,7 @@ endOfLookup:
         Dim i As Integer, k As Integer
         Dim runnerName As String, cloth As String
         Dim beginIndex As Integer
-        Dim nonTG As Boolean
+        Dim horseRacingPlaceMarket As Boolean
         Dim r As Integer, nr As Integer
         Dim mIdIndex As Integer
         Dim nonDoglegName As String
@@ -322,11 +322,11 @@ endOfLookup:
                     If Not mIdIndex = -1 Then
                         marketData = New Market()
                         ' if race table market, then we 'fake' it by reporting name 'Place Market' for the Outrights from market-finder
-                        nonTG = False
+                        horseRacingPlaceMarket = False
                         If valreniaMarketInfo.Markets(k).Name = "Place Market" And Not IsNothing(valreniaMarketInfo.Markets(k).RaceGrade) Then
-                            nonTG = True
+                            horseRacingPlaceMarket = True
                         End If
-                        Dim metaData As Hashtable = getBetdaqMetaData(valreniaMarketInfo.Markets(k).Id, nonTG, locale, valreniaMarketInfo)
+                        Dim metaData As Hashtable = getBetdaqMetaData(valreniaMarketInfo.Markets(k).Id, horseRacingPlaceMarket, locale, valreniaMarketInfo)
 
                         ' Looks like it's possible to have exotic which pays only 1 place (e.g. cashout someone wanted)
                         If Not valreniaMarketInfo.Markets(k).RaceGrade = "" And valreniaMarketInfo.Markets(k).NumberOfWinningSelections = 1 Then
