@@ -480,7 +480,7 @@ Partial Public Class exchAPI
                 betResps(i).errorCode = GetBetErrorEnum.OK
             Next
 
-            Dim token As String
+            Dim responseText As String
             Dim postData As String
             Dim jsonData As Hashtable
             Dim responseItem As Hashtable
@@ -501,14 +501,14 @@ Partial Public Class exchAPI
                 postData = "{""customerOrderRefs"":[" & makeJsonList(betIds, True) & "],""orderProjection"":""ALL""}"
             End If
 
-            token = doPostData(URL & "listCurrentOrders/", postData, 10000, True, False, Nothing, "")
-            itemData_c = token
+            responseText = doPostData(URL & "listCurrentOrders/", postData, 10000, True, False, Nothing, "")
+            itemData_c = responseText
 
             If logJson Then
-                logDiagnostic(Nothing, token, Nothing)
+                logDiagnostic(Nothing, responseText, Nothing)
             End If
 
-            jsonData = JSON.JSON.JsonDecode(token)
+            jsonData = JSON.JSON.JsonDecode(responseText)
 
             If (jsonData("currentOrders").count > 0) Then
                 ' Only when every requested id came back as a current order is the cleared-orders
@@ -593,14 +593,14 @@ Partial Public Class exchAPI
             End If
             If Not allFound Then
                 postData = "{""betIds"":[" & makeJsonList(betIds, False) & "],""betStatus"":""SETTLED"",""includeItemDescription"":""true""}"
-                token = doPostData(URL & "listClearedOrders/", postData, 10000, True, False, Nothing, "")
-                itemData_cl = token
+                responseText = doPostData(URL & "listClearedOrders/", postData, 10000, True, False, Nothing, "")
+                itemData_cl = responseText
 
                 If logJson Then
-                    logDiagnostic(Nothing, token, Nothing)
+                    logDiagnostic(Nothing, responseText, Nothing)
                 End If
 
-                jsonData = JSON.JSON.JsonDecode(token)
+                jsonData = JSON.JSON.JsonDecode(responseText)
 
                 If (jsonData("clearedOrders").count > 0) Then
 
