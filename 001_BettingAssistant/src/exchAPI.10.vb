@@ -477,7 +477,7 @@ Partial Public Class exchAPI
         Dim response As String = ""
         Try
             Dim jsonResponse As String
-            Dim good As Object
+            Dim funds As Object
             Dim requestJson As String
             Dim params As String
 
@@ -498,20 +498,20 @@ Partial Public Class exchAPI
             If logResponse Then
                 logDiagnostic(Nothing, "getAccountFunds json response: " & jsonResponse, Nothing)
             End If
-            good = JSON.JSON.JsonDecode(jsonResponse)
+            funds = JSON.JSON.JsonDecode(jsonResponse)
 
 
             getAccountFundsBetfair.errorCode = GetAccountFundsErrorEnum.OK
             ' Both availBalance and balance are taken from availableToBetBalance. Betfair gives no
             ' separate credit limit or withdraw balance, so those are 0.
-            getAccountFundsBetfair.availBalance = good("availableToBetBalance")
-            getAccountFundsBetfair.balance = good("availableToBetBalance")
-            getAccountFundsBetfair.commissionRetain = good("retainedCommission")
+            getAccountFundsBetfair.availBalance = funds("availableToBetBalance")
+            getAccountFundsBetfair.balance = funds("availableToBetBalance")
+            getAccountFundsBetfair.commissionRetain = funds("retainedCommission")
             getAccountFundsBetfair.creditLimit = 0
-            getAccountFundsBetfair.currentBetfairPoints = good("pointsBalance")
-            getAccountFundsBetfair.expoLimit = good("exposureLimit")
-            getAccountFundsBetfair.exposure = good("exposure")
-            getAccountFundsBetfair.nextDiscount = good("discountRate")
+            getAccountFundsBetfair.currentBetfairPoints = funds("pointsBalance")
+            getAccountFundsBetfair.expoLimit = funds("exposureLimit")
+            getAccountFundsBetfair.exposure = funds("exposure")
+            getAccountFundsBetfair.nextDiscount = funds("discountRate")
             getAccountFundsBetfair.withdrawBalance = 0
         Catch ex As Exception
             getAccountFundsBetfair.errorCode = GetAccountFundsErrorEnum.API_ERROR
