@@ -117,8 +117,7 @@ Partial Public Class exchAPI
             ' last reply has moreAvailable false.
             Do
                 post = "{""fromRecord"":" & fromRecord & ",""recordCount"":" & recordCount & ",""itemDateRange"":" & dateRangeJSON & "}"
-                Dim resResp = doPostData("https://api.betfair.com/exchange/account/rest/v1.0/getAccountStatement/", post, 30000, True, False, Nothing, "")
-                respText = resResp
+                respText = doPostData("https://api.betfair.com/exchange/account/rest/v1.0/getAccountStatement/", post, 30000, True, False, Nothing, "")
                 respObj = JSON.JSON.JsonDecode(respText)
                 For Each acsRespObj In respObj("accountStatement")
                     items.Add(acsRespObj)
