@@ -23,7 +23,7 @@ Partial Public Class exchAPI
         Dim success As Boolean
         Dim failureReason As String = ""
         Dim r As Integer
-        Dim getBetResp2 As GetBetResp() = Nothing
+        Dim recheckedBets As GetBetResp() = Nothing
         Try
             Dim customerRefs(orders.Length - 1) As String
             Dim placedDate As Date
@@ -109,12 +109,12 @@ Partial Public Class exchAPI
             ' references sent above.
             If httpResp = "TIMEOUT_ERROR" Or failureReason = "TIMEOUT" Then
                 System.Threading.Thread.Sleep(15000)
-                getBetResp2 = getBetsBetfair(customerRefs, False, False, True)
+                recheckedBets = getBetsBetfair(customerRefs, False, False, True)
                 ' if all the original bets are found, assume they were placed despite the timeout
-                If Not IsNothing(getBetResp2) AndAlso
-                getBetResp2.Length = orders.Length AndAlso getBetResp2(0).errorCode = GetBetsErrorEnum.OK Then
+                If Not IsNothing(recheckedBets) AndAlso
+                recheckedBets.Length = orders.Length AndAlso recheckedBets(0).errorCode = GetBetsErrorEnum.OK Then
                     ' This is an internal marker, not an exchange status. It tells the code below
-                    ' to build the results from getBetResp2 instead of from the JSON.
+                    ' to build the results from recheckedBets instead of from the JSON.
                     failureReason = "SUCCESS_BUT_TIMEOUT"
                 End If
             End If
@@ -130,7 +130,7 @@ Partial Public Class exchAPI
                 Else
                     ' After a timeout, jsonDecoded may hold no instructionReports, so the array is
                     ' sized from the recheck.
-                    ReDim placeBetsResp.betResults(getBetResp2.Length - 1)
+                    ReDim placeBetsResp.betResults(recheckedBets.Length - 1)
                 End If
 
                 ' Every bet in the batch is registered with the same placed time.
@@ -204,17 +204,17 @@ Partial Public Class exchAPI
                         End If
                     Next
                 Else
-                    For r = 0 To getBetResp2.Length - 1
+                    For r = 0 To recheckedBets.Length - 1
                         placeBetsResp.betResults(r) = New PlaceBetsResult
                         placeBetsResp.betResults(r).success = True
                         placeBetsResp.betResults(r).resultCode = PlaceBetsResultEnum.OK
-                        placeBetsResp.betResults(r).averagePriceMatched = getBetResp2(r).bet.avgPrice
-                        placeBetsResp.betResults(r).betId = getBetResp2(r).bet.betId
-                        addPendingOrderBetRef(CStr(getBetResp2(r).bet.betId),
+                        placeBetsResp.betResults(r).averagePriceMatched = recheckedBets(r).bet.avgPrice
+                        placeBetsResp.betResults(r).betId = recheckedBets(r).bet.betId
+                        addPendingOrderBetRef(CStr(recheckedBets(r).bet.betId),
                                                   pendingId.ToString,
                                                   marketId, placedDate)
-                        placeBetsResp.orderSeq = getBetResp2(r).bet.customerOrderRef
-                        placeBetsResp.betResults(r).sizeMatched = getBetResp2(r).bet.matchedSize
+                        placeBetsResp.orderSeq = recheckedBets(r).bet.customerOrderRef
+                        placeBetsResp.betResults(r).sizeMatched = recheckedBets(r).bet.matchedSize
                     Next
                 End If
             Else
