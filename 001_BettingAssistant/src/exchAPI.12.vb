@@ -12,7 +12,7 @@ Partial Public Class exchAPI
         Dim pd As String = ""
         Dim r As Integer = -1
         Try
-            Dim response0 As String
+            Dim response As String
             Dim runnerAttrCol As New Hashtable()
             Dim removedRunnerAttrCol As New Hashtable()
             Dim silksIdx As String
@@ -36,10 +36,10 @@ Partial Public Class exchAPI
             ' Drops the trailing comma. At least one id is expected.
             selections = Mid(selections, 1, Len(selections) - 1)
             tFiltr = "{""marketIds"":[" & selections & "],""locale"":""" & locale & """}"
-            response0 = doPostData("https://api.betfair.com/exchange/betting/rest/v1.0/listMarketBook/", tFiltr, timeout, True, False, Nothing, "")
+            response = doPostData("https://api.betfair.com/exchange/betting/rest/v1.0/listMarketBook/", tFiltr, timeout, True, False, Nothing, "")
             ' pd keeps the last raw response so the catch block can log it.
-            pd = "listMarketBook: " & response0
-            marketDetail = JSON.JSON.JsonDecode(response0)
+            pd = "listMarketBook: " & response
+            marketDetail = JSON.JSON.JsonDecode(response)
             For Each mDetail In marketDetail
                 marketDetailDict.Add(mDetail("marketId"), mDetail)
             Next
@@ -55,9 +55,9 @@ Partial Public Class exchAPI
                     """RUNNER_METADATA""" & "]," &
                     """maxResults"":""1000""," &
                     """locale"":""" & locale & """" & "}"
-            response0 = doPostData("https://api.betfair.com/exchange/betting/rest/v1.0/listMarketCatalogue/", tFiltr, timeout, True, False, Nothing, "")
-            pd = "listMarketCatalogue" & response0
-            marketCatalogue = JSON.JSON.JsonDecode(response0)
+            response = doPostData("https://api.betfair.com/exchange/betting/rest/v1.0/listMarketCatalogue/", tFiltr, timeout, True, False, Nothing, "")
+            pd = "listMarketCatalogue" & response
+            marketCatalogue = JSON.JSON.JsonDecode(response)
             For Each mCat In marketCatalogue
                 marketCatalogueDict.Add(mCat("marketId"), mCat)
             Next
