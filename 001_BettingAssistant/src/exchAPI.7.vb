@@ -97,7 +97,7 @@ Partial Public Class exchAPI
             Dim rg() As String
             Dim inEvt As Boolean
             Dim noAdd As Boolean
-            Dim cmp As exchAPI.betdaqXSPEvent
+            Dim xspEvent As exchAPI.betdaqXSPEvent
             Dim id As String
 
             If Not IsNothing(evtClass.Markets) Then
@@ -116,8 +116,8 @@ Partial Public Class exchAPI
                     For Each id In idArr
                         If Mid(id, 1, 1) = "E" Then
                             If betdaqXSPEvents.ContainsKey(Mid(id, 2)) Then
-                                cmp = betdaqXSPEvents(Mid(id, 2))
-                                If cmp.marketTypes.ContainsKey(market.Type.ToString) Then
+                                xspEvent = betdaqXSPEvents(Mid(id, 2))
+                                If xspEvent.marketTypes.ContainsKey(market.Type.ToString) Then
                                     mp.bspMarket = True
                                 End If
                             End If
