@@ -48,12 +48,12 @@ Partial Public Class exchAPI
     Public Function transferFunds(ByVal sourceWallet As String, ByVal destWallet As String, ByVal amount As Decimal) As String
         Dim post As String
         Dim respObj As Object
-        Dim uk As New System.Globalization.CultureInfo("en-US")
+        Dim usCulture As New System.Globalization.CultureInfo("en-US")
         Dim savecultureinfo As System.Globalization.CultureInfo
         savecultureinfo = Threading.Thread.CurrentThread.CurrentCulture
         ' JSON needs "." as the decimal separator whatever the user's locale, so an amount of 12.5
         ' is sent as 12.5 and not 12,5.
-        Threading.Thread.CurrentThread.CurrentCulture = uk
+        Threading.Thread.CurrentThread.CurrentCulture = usCulture
         Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.NumberDecimalSeparator = "."
         Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.NumberGroupSeparator = ","
         Try
