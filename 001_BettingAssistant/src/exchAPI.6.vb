@@ -268,8 +268,8 @@ Partial Public Class exchAPI
 
     Private Function updateOrdersValrenia(ByVal marketId As String, ByVal ausMarket As Boolean, ByVal orders() As UpdateBets, ByVal timeOut As Integer) As UpdateBetsResp
 
-        Dim betdaqUpdOrdersReq As New valrenia.UpdateOrdersNoReceiptRequest
-        Dim betdaqUpdOrdersResp As valrenia.UpdateOrdersNoReceiptResponse
+        Dim valreniaUpdOrdersReq As New valrenia.UpdateOrdersNoReceiptRequest
+        Dim valreniaUpdOrdersResp As valrenia.UpdateOrdersNoReceiptResponse
         Dim updBetResp As New UpdateBetsResp
 
         Dim i As Integer
@@ -285,51 +285,51 @@ Partial Public Class exchAPI
             Next
 
             updBetResp.errorCode = UpdateBetsErrorEnum.OK
-            betdaqUpdOrdersReq.Orders = New valrenia.UpdateOrdersNoReceiptRequestItem(orders.Length - 1) {}
+            valreniaUpdOrdersReq.Orders = New valrenia.UpdateOrdersNoReceiptRequestItem(orders.Length - 1) {}
 
             For i = 0 To orders.Length - 1
 
-                betdaqUpdOrdersReq.Orders(i) = New valrenia.UpdateOrdersNoReceiptRequestItem
-                betdaqUpdOrdersReq.Orders(i).BetId = orders(i).betId
-                betdaqUpdOrdersReq.Orders(i).BetIdSpecified = True
-                betdaqUpdOrdersReq.Orders(i).DeltaStake = orders(i).newSize - orders(i).oldSize
-                betdaqUpdOrdersReq.Orders(i).Price = orders(i).newPrice.Value
+                valreniaUpdOrdersReq.Orders(i) = New valrenia.UpdateOrdersNoReceiptRequestItem
+                valreniaUpdOrdersReq.Orders(i).BetId = orders(i).betId
+                valreniaUpdOrdersReq.Orders(i).BetIdSpecified = True
+                valreniaUpdOrdersReq.Orders(i).DeltaStake = orders(i).newSize - orders(i).oldSize
+                valreniaUpdOrdersReq.Orders(i).Price = orders(i).newPrice.Value
 
                 If orders(i).newBetPersistenceType <> orders(i).oldBetPersistenceType Then
 
-                    betdaqUpdOrdersReq.Orders(i).CancelIfSelectionResetSpecified = True
-                    betdaqUpdOrdersReq.Orders(i).CancelOnInRunningSpecified = True
-                    betdaqUpdOrdersReq.Orders(i).SetToBeSPIfUnmatchedSpecified = True
+                    valreniaUpdOrdersReq.Orders(i).CancelIfSelectionResetSpecified = True
+                    valreniaUpdOrdersReq.Orders(i).CancelOnInRunningSpecified = True
+                    valreniaUpdOrdersReq.Orders(i).SetToBeSPIfUnmatchedSpecified = True
 
                     Select Case orders(i).newBetPersistenceType
                         Case BetPersistenceTypeEnum.NONE
                             If orders(i).isInPlay = False Then
-                                betdaqUpdOrdersReq.Orders(i).CancelOnInRunning = True
-                                betdaqUpdOrdersReq.Orders(i).CancelIfSelectionReset = True
-                                betdaqUpdOrdersReq.Orders(i).SetToBeSPIfUnmatched = False
+                                valreniaUpdOrdersReq.Orders(i).CancelOnInRunning = True
+                                valreniaUpdOrdersReq.Orders(i).CancelIfSelectionReset = True
+                                valreniaUpdOrdersReq.Orders(i).SetToBeSPIfUnmatched = False
                             Else
-                                betdaqUpdOrdersReq.Orders(i).CancelOnInRunning = False
-                                betdaqUpdOrdersReq.Orders(i).CancelIfSelectionReset = True
-                                betdaqUpdOrdersReq.Orders(i).SetToBeSPIfUnmatched = False
+                                valreniaUpdOrdersReq.Orders(i).CancelOnInRunning = False
+                                valreniaUpdOrdersReq.Orders(i).CancelIfSelectionReset = True
+                                valreniaUpdOrdersReq.Orders(i).SetToBeSPIfUnmatched = False
                             End If
                         Case BetPersistenceTypeEnum.IP
                             If orders(i).isInPlay = False Then
-                                betdaqUpdOrdersReq.Orders(i).CancelOnInRunning = False
-                                betdaqUpdOrdersReq.Orders(i).CancelIfSelectionReset = False
-                                betdaqUpdOrdersReq.Orders(i).SetToBeSPIfUnmatched = False
+                                valreniaUpdOrdersReq.Orders(i).CancelOnInRunning = False
+                                valreniaUpdOrdersReq.Orders(i).CancelIfSelectionReset = False
+                                valreniaUpdOrdersReq.Orders(i).SetToBeSPIfUnmatched = False
                             Else
-                                betdaqUpdOrdersReq.Orders(i).CancelOnInRunning = False
-                                betdaqUpdOrdersReq.Orders(i).CancelIfSelectionReset = False
-                                betdaqUpdOrdersReq.Orders(i).SetToBeSPIfUnmatched = False
+                                valreniaUpdOrdersReq.Orders(i).CancelOnInRunning = False
+                                valreniaUpdOrdersReq.Orders(i).CancelIfSelectionReset = False
+                                valreniaUpdOrdersReq.Orders(i).SetToBeSPIfUnmatched = False
                             End If
                         Case BetPersistenceTypeEnum.SP
 
                             'Can't just use the lesser of CancelOnInRunning and CancelOnSelectionReset
                             'as CancelOnInRunning check causes betfair to reject conversion to sp
 
-                            betdaqUpdOrdersReq.Orders(i).CancelOnInRunning = True
-                            betdaqUpdOrdersReq.Orders(i).CancelIfSelectionReset = True
-                            betdaqUpdOrdersReq.Orders(i).SetToBeSPIfUnmatched = True
+                            valreniaUpdOrdersReq.Orders(i).CancelOnInRunning = True
+                            valreniaUpdOrdersReq.Orders(i).CancelIfSelectionReset = True
+                            valreniaUpdOrdersReq.Orders(i).SetToBeSPIfUnmatched = True
                     End Select
                 End If
 
@@ -338,22 +338,22 @@ Partial Public Class exchAPI
                     If selectionResetCounts.ContainsKey(marketId) Then
                         selSeqCtHash = selectionResetCounts(marketId)
                         If selSeqCtHash.ContainsKey(orders(i).selectionId.ToString) Then
-                            betdaqUpdOrdersReq.Orders(i).ExpectedSelectionResetCount = selSeqCtHash(orders(i).selectionId.ToString)
+                            valreniaUpdOrdersReq.Orders(i).ExpectedSelectionResetCount = selSeqCtHash(orders(i).selectionId.ToString)
                         Else
-                            betdaqUpdOrdersReq.Orders(i).ExpectedSelectionResetCount = 0
+                            valreniaUpdOrdersReq.Orders(i).ExpectedSelectionResetCount = 0
                         End If
                     Else
-                        betdaqUpdOrdersReq.Orders(i).ExpectedSelectionResetCount = 0
+                        valreniaUpdOrdersReq.Orders(i).ExpectedSelectionResetCount = 0
                     End If
 
                     If withDrawalSeqNumbers.ContainsKey(marketId) Then
-                        betdaqUpdOrdersReq.Orders(i).ExpectedWithdrawalSequenceNumber = withDrawalSeqNumbers(marketId)
+                        valreniaUpdOrdersReq.Orders(i).ExpectedWithdrawalSequenceNumber = withDrawalSeqNumbers(marketId)
                     Else
-                        betdaqUpdOrdersReq.Orders(i).ExpectedWithdrawalSequenceNumber = 0
+                        valreniaUpdOrdersReq.Orders(i).ExpectedWithdrawalSequenceNumber = 0
                     End If
 
-                    betdaqUpdOrdersReq.Orders(i).ExpectedSelectionResetCountSpecified = True
-                    betdaqUpdOrdersReq.Orders(i).ExpectedWithdrawalSequenceNumberSpecified = True
+                    valreniaUpdOrdersReq.Orders(i).ExpectedSelectionResetCountSpecified = True
+                    valreniaUpdOrdersReq.Orders(i).ExpectedWithdrawalSequenceNumberSpecified = True
 
                 End SyncLock
 
@@ -365,8 +365,8 @@ Partial Public Class exchAPI
             stopWatch.Start()
             Try
                 Do
-                    betdaqUpdOrdersResp = updateOrdersNoReceiptBatchValrenia(betdaqUpdOrdersReq)
-                Loop Until betdaqUpdOrdersResp.ReturnStatus.Description <> "OrderAPIInProgress"
+                    valreniaUpdOrdersResp = updateOrdersNoReceiptBatchValrenia(valreniaUpdOrdersReq)
+                Loop Until valreniaUpdOrdersResp.ReturnStatus.Description <> "OrderAPIInProgress"
 
             Catch ex As Exception
                 Throw ex
@@ -381,12 +381,12 @@ Partial Public Class exchAPI
 
                 updBetResp.betResults(i) = New UpdateBetsResult()
 
-                Select Case betdaqUpdOrdersResp.ReturnStatus.Description
+                Select Case valreniaUpdOrdersResp.ReturnStatus.Description
 
                     Case "Success"
 
-                        updBetResp.betResults(i).betId = betdaqUpdOrdersResp.Orders(i).BetId
-                        updBetResp.betResults(i).newBetId = betdaqUpdOrdersResp.Orders(i).BetId
+                        updBetResp.betResults(i).betId = valreniaUpdOrdersResp.Orders(i).BetId
+                        updBetResp.betResults(i).newBetId = valreniaUpdOrdersResp.Orders(i).BetId
                         updBetResp.betResults(i).resultCode = UpdateBetsResultEnum.OK
                         updBetResp.betResults(i).success = True
 
@@ -395,7 +395,7 @@ Partial Public Class exchAPI
                         ' Only slices before the failing one were applied, and only they have items.
                         updBetResp.betResults(i).betId = orders(i).betId
                         updBetResp.betResults(i).newBetId = orders(i).betId
-                        updBetResp.betResults(i).success = Not IsNothing(betdaqUpdOrdersResp.Orders(i))
+                        updBetResp.betResults(i).success = Not IsNothing(valreniaUpdOrdersResp.Orders(i))
                         updBetResp.betResults(i).resultCode = If(updBetResp.betResults(i).success, UpdateBetsResultEnum.OK, UpdateBetsResultEnum.UNKNOWN)
                         updBetResp.errorCode = UpdateBetsErrorEnum.API_ERROR
                 End Select
