@@ -8,7 +8,7 @@ Partial Public Class exchAPI
         Dim vs As New StringBuilder
         Dim currentMarketBook As Hashtable
         Dim indexp, indexr As Integer
-        Dim backPrice, layPrice, jackPot As Decimal
+        Dim backPrice, layPrice, actualSpValue As Decimal
         Dim actualSp As String
         Dim currentRunner As Hashtable
         Dim currentExchnage As Hashtable
@@ -78,9 +78,9 @@ Partial Public Class exchAPI
                             Else
                                 layPrice = 0
                             End If
-                            jackPot = 0
+                            actualSpValue = 0
                             If Not IsNothing(currentPriceSize("actualSP")) Then
-                                jackPot = Math.Round(getVal(currentPriceSize("actualSP")), 2)
+                                actualSpValue = Math.Round(getVal(currentPriceSize("actualSP")), 2)
                                 currentPricesAvailableTaken = currentPriceSize("backStakeTaken")
                                 currentTradedVol = currentPriceSize("layLiabilityTaken")
                                 If currentPricesAvailableTaken.Count > 0 Then
@@ -96,8 +96,8 @@ Partial Public Class exchAPI
                                 End If
                             End If
                             ' A zero actual SP is output as an empty field.
-                            If jackPot <> 0 Then
-                                actualSp = jackPot.ToString
+                            If actualSpValue <> 0 Then
+                                actualSp = actualSpValue.ToString
                             Else
                                 actualSp = ""
                             End If
