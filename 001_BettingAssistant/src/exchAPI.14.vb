@@ -22,7 +22,7 @@ Partial Public Class exchAPI
         Dim horseRacingPlaceMarket As Boolean
         Dim r As Integer, nr As Integer
         Dim mIdIndex As Integer
-        Dim nonDoglegName As String
+        Dim normalisedName As String
 
         ' Every slot is created up front so callers always get an object per requested id, even
         ' when the lookup fails or the Catch ends it part way.
@@ -148,9 +148,9 @@ Partial Public Class exchAPI
                                 runners(r) = New Runner()
                                 runners(r).handicap = 0 'betdaq doesn't (yet?) offer asian markets
                                 runners(r).name = Trim(betdaqMarketInfo.Markets(k).Selections(i).Name)
-                                nonDoglegName = normaliseHorseName(runners(r).name)
-                                If metaData.ContainsKey(nonDoglegName) Then
-                                    runners(r).metaData = metaData(nonDoglegName)
+                                normalisedName = normaliseHorseName(runners(r).name)
+                                If metaData.ContainsKey(normalisedName) Then
+                                    runners(r).metaData = metaData(normalisedName)
                                     If runners(r).metaData.ContainsKey("COLOURS_FILENAME") Then
                                         marketData.hasSilks = True
 
@@ -276,7 +276,7 @@ endOfLookup:
         Dim horseRacingPlaceMarket As Boolean
         Dim r As Integer, nr As Integer
         Dim mIdIndex As Integer
-        Dim nonDoglegName As String
+        Dim normalisedName As String
 
         For i = 0 To (res.Length - 1) Step 1
             res(i) = New GetMarketResp()
@@ -385,9 +385,9 @@ endOfLookup:
                                 runners(r) = New Runner()
                                 runners(r).handicap = 0 'betdaq doesn't (yet?) offer asian markets
                                 runners(r).name = Trim(valreniaMarketInfo.Markets(k).Selections(i).Name)
-                                nonDoglegName = normaliseHorseName(runners(r).name)
-                                If metaData.ContainsKey(nonDoglegName) Then
-                                    runners(r).metaData = metaData(nonDoglegName)
+                                normalisedName = normaliseHorseName(runners(r).name)
+                                If metaData.ContainsKey(normalisedName) Then
+                                    runners(r).metaData = metaData(normalisedName)
                                     If runners(r).metaData.ContainsKey("COLOURS_FILENAME") Then
                                         marketData.hasSilks = True
 
