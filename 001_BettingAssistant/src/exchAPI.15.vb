@@ -462,7 +462,7 @@ Partial Public Class exchAPI
             Dim isWantedOrder As Boolean
 
 
-            Dim unmatchedStakeDec As Decimal
+            Dim requestedStake As Decimal
 
             Dim allFound As Boolean = False
             For i = 0 To betIds.Length - 1
@@ -538,12 +538,12 @@ Partial Public Class exchAPI
                     ' Requested stake is the placed size less whatever was cancelled, voided or
                     ' lapsed, e.g. size 10, cancelled 3, voided 0, lapsed 0 gives 7. Comparing it
                     ' with sizeRemaining below decides U versus M.
-                    unmatchedStakeDec = CType(responseItem("priceSize")("size") - responseItem("sizeCancelled") - responseItem("sizeVoided") - responseItem("sizeLapsed"), Decimal)
+                    requestedStake = CType(responseItem("priceSize")("size") - responseItem("sizeCancelled") - responseItem("sizeVoided") - responseItem("sizeLapsed"), Decimal)
                     item.avgPrice = CType(responseItem("averagePriceMatched"), Double)
                     item.matchedSize = CType(responseItem("sizeMatched"), Double)
                     item.remainingSize = CType(responseItem("sizeRemaining"), Double)
                     item.price = CType(responseItem("priceSize")("price"), Double)
-                    item.requestedSize = CType(unmatchedStakeDec, Double)
+                    item.requestedSize = CType(requestedStake, Double)
                     item.matchedDate = CType(responseItem("matchedDate"), Date)
                     item.placedDate = CType(responseItem("placedDate"), Date)
                     item.customerOrderRef = CType(responseItem("customerOrderRef"), String)
@@ -566,7 +566,7 @@ Partial Public Class exchAPI
                             ' Nothing matched yet when all of the still-live stake remains, e.g.
                             ' requested 7 and remaining 7 gives U; remaining 5 means 2 matched, so
                             ' M.
-                            If unmatchedStakeDec = responseItem("sizeRemaining") Then
+                            If requestedStake = responseItem("sizeRemaining") Then
                                 item.betStatus = BetStatusEnum.U
                             Else
                                 item.betStatus = BetStatusEnum.M
