@@ -42,7 +42,7 @@ Partial Public Class exchAPI
                 ' Requested size less cancelled, voided and lapsed parts. For example, size 10
                 ' with 2 cancelled gives 8; if sizeRemaining is 3, then 5 has matched and the bet
                 ' is part-matched.
-                Dim sizeUnMatched As Decimal = betSize - sizeCancelled - sizeVoided - sizeLapsed
+                Dim sizeRequested As Decimal = betSize - sizeCancelled - sizeVoided - sizeLapsed
                 Dim muBet As New MUBet
                 muBet.betId = bet.Item("betId")
                 ' An unrecognised side leaves betType unset, but the bet is still recorded.
@@ -82,7 +82,7 @@ Partial Public Class exchAPI
                                 Case "EXECUTABLE" 'Not going to rely on this status to determine matched
                                     ' Nothing has matched only when everything still live is also
                                     ' still remaining.
-                                    If sizeUnMatched = sizeRemaining Then
+                                    If sizeRequested = sizeRemaining Then
                                         muBet.betStatus = BetStatusEnum.U
                                     Else
                                         muBet.betStatus = BetStatusEnum.MU
@@ -94,7 +94,7 @@ Partial Public Class exchAPI
                         Case "LIMIT_ON_CLOSE"
                             muBet.betCategoryType = BetCategoryTypeEnum.L
                             muBet.betPersistenceType = BetPersistenceTypeEnum.NONE
-                            If sizeUnMatched = sizeRemaining Then
+                            If sizeRequested = sizeRemaining Then
                                 muBet.betStatus = BetStatusEnum.U
                             Else
                                 muBet.betStatus = BetStatusEnum.M
@@ -102,7 +102,7 @@ Partial Public Class exchAPI
                         Case "MARKET_ON_CLOSE"
                             muBet.betCategoryType = BetCategoryTypeEnum.M
                             muBet.betPersistenceType = BetPersistenceTypeEnum.NONE
-                            If sizeUnMatched = sizeRemaining Then
+                            If sizeRequested = sizeRemaining Then
                                 muBet.betStatus = BetStatusEnum.U
                             Else
                                 muBet.betStatus = BetStatusEnum.M
