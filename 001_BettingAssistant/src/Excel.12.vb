@@ -28,16 +28,16 @@ Partial Public Class Excel
     ''' </summary>
     Private Sub ExcelUpdateThread(triggersOnly As Boolean)
         SyncLock tb.excelSync
-            Dim raceComplete As Boolean = False
-            Dim marketName As String = ""
+            Dim triggerError As Boolean = False
+            Dim offsetMatchedFlag As String = ""
             Dim xlrange As Object = Nothing
             Dim xlrangeBelowSelection As Object = Nothing
             Dim triggersRange As Object = Nothing
             Dim bottomRange As Object = Nothing
             Dim triggerRefreshRange As Object = Nothing
             Dim newBets As ExcelBetParams = Nothing
-            Dim multiSelect As ExcelUpdateBetParams = Nothing
-            Dim repriceBeginningsRunner As Integer = 0
+            Dim updateBetParams As ExcelUpdateBetParams = Nothing
+            Dim updateBetNo As Integer = 0
             Try
                 If tb.excelSheet = "" Then
                     tb.excelActivityLogAdd("Excel not updated. sheet name is blank.")
@@ -58,7 +58,7 @@ Partial Public Class Excel
                 ' This must be compared before prevMarketId is overwritten on the next line, or a
                 ' market change would never be seen.
                 Dim marketChanged As Boolean = currentMarketId <> prevMarketId
-                Dim updateType As String = ""
+                Dim retryErrorMsg As String = ""
                 ' From here on, conversions on this thread format and parse numbers and dates with
                 ' en-US rules.
                 Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.CreateSpecificCulture("en-US")
@@ -165,23 +165,23 @@ Partial Public Class Excel
                             setColumnHeaders(arrayData, xlrange)
                         End If
                         If tb.enableTriggeredBetting Then
-                            setTriggerColumnHeaders(triggersArray, triggersRange, lastSelectionRow, lastSelectionColumn, numberTriggerColumns, updateType)
+                            setTriggerColumnHeaders(triggersArray, triggersRange, lastSelectionRow, lastSelectionColumn, numberTriggerColumns, retryErrorMsg)
                             triggerRefreshRange = getXLRange(rowColToExcelRef(lastSelectionRow + 1, lastSelectionColumn + 16), rowColToExcelRef(lastSelectionRow + 1, lastSelectionColumn + 16), "Getting refresh rate cell", Nothing)
-                            processSpecialTriggers(triggerRefreshRange, updateType)
+                            processSpecialTriggers(triggerRefreshRange, retryErrorMsg)
                         End If
                         If triggersOnly = False Then
                             setOddsCells(arrayData)
-                            removeSurplusRows(xlrangeBelowSelection, numberTriggerColumns, areSelectionColumn, lastSelectionColumn, updateType)
+                            removeSurplusRows(xlrangeBelowSelection, numberTriggerColumns, areSelectionColumn, lastSelectionColumn, retryErrorMsg)
                             If tb.enableTriggeredBetting Then
-                                blankSupplementaryColumns(bottomRange, arrayData, numberTriggerColumns, updateType)
+                                blankSupplementaryColumns(bottomRange, arrayData, numberTriggerColumns, retryErrorMsg)
                             End If
                         End If
                         If triggersOnly = False Then
                             ' setCells returns error text. Any text is raised so that the catch
                             ' below skips the whole trigger phase.
-                            updateType = setCells(xlrange, arrayData, "Writing odds")
-                            If updateType <> "" Then
-                                Throw New Exception(updateType)
+                            retryErrorMsg = setCells(xlrange, arrayData, "Writing odds")
+                            If retryErrorMsg <> "" Then
+                                Throw New Exception(retryErrorMsg)
                             End If
                         End If
 
@@ -197,9 +197,9 @@ Partial Public Class Excel
                             ' columns 4 to 8 of the array, are copied into betArray as columns 1
                             ' to 5. Example: origin column C reads S:Z and keeps V:Z.
                             triggersRange = getXLRange(rowColToExcelRef(lastSelectionRow + 4, lastSelectionColumn + 16), rowColToExcelRef(lastSelectionRow + 4 + (numberRunners - 1), lastSelectionColumn + 16 + numberTriggerColumns), "Reading triggers, bet ref, bet time, matched odds, matched stake, P&L and additional columns", Nothing)
-                            triggersArray = getCells(triggersRange, updateType, "Reading triggers, bet ref, bet time, matched odds, matched stake, P&L and additional columns")
-                            If updateType <> "" Then
-                                Throw New Exception(updateType)
+                            triggersArray = getCells(triggersRange, retryErrorMsg, "Reading triggers, bet ref, bet time, matched odds, matched stake, P&L and additional columns")
+                            If retryErrorMsg <> "" Then
+                                Throw New Exception(retryErrorMsg)
                             Else
                                 For ctr = 1 To numberRunners
                                     For ctr2 = 4 To numberTriggerColumns + 1
@@ -210,34 +210,34 @@ Partial Public Class Excel
                             ' This is the write-back range: origin column +19 to +23, matching the
                             ' five betArray columns.
                             triggersRange = getXLRange(rowColToExcelRef(lastSelectionRow + 4, lastSelectionColumn + 19), rowColToExcelRef(lastSelectionRow + 4 + (numberRunners - 1), lastSelectionColumn + 16 + numberTriggerColumns), "Getting range for bet ref, bet time, matched odds, matched stake, P&L and additional columns", Nothing)
-                            If updateType <> "" Then
-                                Throw New Exception(updateType)
+                            If retryErrorMsg <> "" Then
+                                Throw New Exception(retryErrorMsg)
                             Else
-                                Dim betBeginningsCount As Integer = 0
+                                Dim betNo As Integer = 0
                                 ' -1 means no runner asked for a reprice. The Finally block calls
                                 ' updateBets only when this has changed.
-                                repriceBeginningsRunner = -1
+                                updateBetNo = -1
                                 For runnerCtr As Integer = 0 To numberRunners - 1
                                     Dim xlRow As Integer = runnerCtr
                                     clearRefsAfterMarketChange(betArray, runnerCtr)
-                                    Dim existingBetIsCancelled As String = ""
+                                    Dim xlRef As String = ""
                                     ' The cancelled status is found first because the steps that
                                     ' follow take it as input.
-                                    checkIfBetCancelled(betArray, runnerCtr, existingBetIsCancelled)
-                                    updateAverageOddsMatched(betArray, runnerCtr, existingBetIsCancelled)
+                                    checkIfBetCancelled(betArray, runnerCtr, xlRef)
+                                    updateAverageOddsMatched(betArray, runnerCtr, xlRef)
                                     updateProfitAndLoss(betArray, runnerCtr, xlRow)
                                     updateClosingStatus(betArray, runnerCtr, xlRow)
-                                    updateSupplementaryData(betArray, runnerCtr, xlRow, existingBetIsCancelled, marketName)
-                                    processTrigger(betArray, triggersArray, runnerCtr, xlRow, raceComplete, newBets, multiSelect, betBeginningsCount, repriceBeginningsRunner, marketName)
+                                    updateSupplementaryData(betArray, runnerCtr, xlRow, xlRef, offsetMatchedFlag)
+                                    processTrigger(betArray, triggersArray, runnerCtr, xlRow, triggerError, newBets, updateBetParams, betNo, updateBetNo, offsetMatchedFlag)
                                 Next
-                                updateType = setCells(triggersRange, betArray, "Writing ref, bet time, matched odds, matched stake, P&L and additional columns")
-                                If updateType <> "" Then
-                                    Throw New Exception("Writing ref, bet time, matched odds, matched stake and P&L columns." & vbCrLf & updateType)
+                                retryErrorMsg = setCells(triggersRange, betArray, "Writing ref, bet time, matched odds, matched stake, P&L and additional columns")
+                                If retryErrorMsg <> "" Then
+                                    Throw New Exception("Writing ref, bet time, matched odds, matched stake and P&L columns." & vbCrLf & retryErrorMsg)
                                 End If
                                 ' betPlaced does not mean a bet was placed. It only allows the
                                 ' Finally block to place newBets once the trigger columns were
-                                ' written and the race is not complete.
-                                If raceComplete = False Then
+                                ' written and no trigger raised an error.
+                                If triggerError = False Then
                                     betPlaced = True
                                 End If
                                 ' These are reset only after a successful write. After an error
@@ -281,8 +281,8 @@ Partial Public Class Excel
                                     End If
                                 End If
                             End If
-                            If Not repriceBeginningsRunner = -1 And betPlaced = True Then
-                                updateBets(multiSelect)
+                            If Not updateBetNo = -1 And betPlaced = True Then
+                                updateBets(updateBetParams)
                             End If
                         Catch ex As Exception
                             logDiagnostic(tb, ex.ToString, Nothing)
