@@ -145,8 +145,6 @@ Partial Public Class Excel
                             tb.excelActivityLogAdd("Excel not updated. Origin cell is blank.")
                             Return
                         End If
-                        ' This holds the origin row, not a column, and is passed on as such.
-                        Dim areSelectionColumn As Integer = lastSelectionRow
                         ' VB bounds are upper limits, so this is (numberRunners + 4) rows by 16
                         ' columns, the same as the range below. Example: 10 runners gives 14 by
                         ' 16.
@@ -171,7 +169,7 @@ Partial Public Class Excel
                         End If
                         If triggersOnly = False Then
                             setOddsCells(arrayData)
-                            removeSurplusRows(xlrangeBelowSelection, numberTriggerColumns, areSelectionColumn, lastSelectionColumn, retryErrorMsg)
+                            removeSurplusRows(xlrangeBelowSelection, numberTriggerColumns, lastSelectionRow, lastSelectionColumn, retryErrorMsg)
                             If tb.enableTriggeredBetting Then
                                 blankSupplementaryColumns(bottomRange, arrayData, numberTriggerColumns, retryErrorMsg)
                             End If
@@ -218,17 +216,16 @@ Partial Public Class Excel
                                 ' updateBets only when this has changed.
                                 updateBetNo = -1
                                 For runnerCtr As Integer = 0 To numberRunners - 1
-                                    Dim xlRow As Integer = runnerCtr
                                     clearRefsAfterMarketChange(betArray, runnerCtr)
                                     Dim xlRef As String = ""
                                     ' The cancelled status is found first because the steps that
                                     ' follow take it as input.
                                     checkIfBetCancelled(betArray, runnerCtr, xlRef)
                                     updateAverageOddsMatched(betArray, runnerCtr, xlRef)
-                                    updateProfitAndLoss(betArray, runnerCtr, xlRow)
-                                    updateClosingStatus(betArray, runnerCtr, xlRow)
-                                    updateSupplementaryData(betArray, runnerCtr, xlRow, xlRef, offsetMatchedFlag)
-                                    processTrigger(betArray, triggersArray, runnerCtr, xlRow, triggerError, newBets, updateBetParams, betNo, updateBetNo, offsetMatchedFlag)
+                                    updateProfitAndLoss(betArray, runnerCtr, runnerCtr)
+                                    updateClosingStatus(betArray, runnerCtr, runnerCtr)
+                                    updateSupplementaryData(betArray, runnerCtr, runnerCtr, xlRef, offsetMatchedFlag)
+                                    processTrigger(betArray, triggersArray, runnerCtr, runnerCtr, triggerError, newBets, updateBetParams, betNo, updateBetNo, offsetMatchedFlag)
                                 Next
                                 retryErrorMsg = setCells(triggersRange, betArray, "Writing ref, bet time, matched odds, matched stake, P&L and additional columns")
                                 If retryErrorMsg <> "" Then
