@@ -18,14 +18,14 @@ Partial Public Class Excel
             Dim Keep As Byte = 0 '0=allow unmatched bets 1=keep IP bets 3=keep IP Cont bets
             Dim trigger As String = Str1(wCellsT(r + 1, 1))
 
-            Dim trigger_Renamed As String
+            Dim fullTrigger As String
             Dim cancelBetSuccess As Boolean
             Dim p As Integer
             Dim d As String
 
             ' Keeps the full trigger text with its suffixes for logs and bet descriptions, because
             ' trigger is stripped below.
-            trigger_Renamed = trigger
+            fullTrigger = trigger
 
             cancelBetSuccess = True
             Dim trigTickPercent As Boolean = False
@@ -416,8 +416,8 @@ Partial Public Class Excel
                                             betParams.trigInPlayAllowed(betNo) = trigInPlay
                                             ' trigBetDescription is indexed from betNo - 1, unlike
                                             ' the other arrays.
-                                            betParams.trigBetDescription(betNo - 1) = "Excel trigger:" & trigger_Renamed & ", Odds:" & betParams.trigOdds(betNo) & " Stake:" & betParams.trigStake(betNo) & " Tick offset:" & betParams.trigTickOffset(betNo) & " Fill or kill:" & betParams.trigFillKill(betNo)
-                                            logDiagnostic(tb, "Excel bet triggered:" & trigger_Renamed & ", Odds:" & betParams.trigOdds(betNo) & ", Stake:" & betParams.trigStake(betNo) & ", Selection:" & betParams.selecName(betNo), Nothing)
+                                            betParams.trigBetDescription(betNo - 1) = "Excel trigger:" & fullTrigger & ", Odds:" & betParams.trigOdds(betNo) & " Stake:" & betParams.trigStake(betNo) & " Tick offset:" & betParams.trigTickOffset(betNo) & " Fill or kill:" & betParams.trigFillKill(betNo)
+                                            logDiagnostic(tb, "Excel bet triggered:" & fullTrigger & ", Odds:" & betParams.trigOdds(betNo) & ", Stake:" & betParams.trigStake(betNo) & ", Selection:" & betParams.selecName(betNo), Nothing)
                                         Else
                                             ' no trades placed - odds or stake not valid
                                             wCellsT1(r + 1, 1) = ""
@@ -486,8 +486,8 @@ Partial Public Class Excel
                                             betParams.trigStopLossTicksAsPerc(betNo) = trigStopLossTicksAsPerc
                                             betParams.keepBet(betNo) = Keep
                                             betParams.trigInPlayAllowed(betNo) = trigInPlay
-                                            betParams.trigBetDescription(betNo - 1) = "Excel trigger:" & trigger_Renamed & ", Odds:" & betParams.trigOdds(betNo) & " Stake:" & betParams.trigStake(betNo) & " Tick offset:" & betParams.trigTickOffset(betNo) & " Fill or kill:" & betParams.trigFillKill(betNo)
-                                            logDiagnostic(tb, "Excel bet triggered:" & trigger_Renamed & ", Odds:" & betParams.trigOdds(betNo) & ", Stake:" & betParams.trigStake(betNo) & ", Selection:" & betParams.selecName(betNo), Nothing)
+                                            betParams.trigBetDescription(betNo - 1) = "Excel trigger:" & fullTrigger & ", Odds:" & betParams.trigOdds(betNo) & " Stake:" & betParams.trigStake(betNo) & " Tick offset:" & betParams.trigTickOffset(betNo) & " Fill or kill:" & betParams.trigFillKill(betNo)
+                                            logDiagnostic(tb, "Excel bet triggered:" & fullTrigger & ", Odds:" & betParams.trigOdds(betNo) & ", Stake:" & betParams.trigStake(betNo) & ", Selection:" & betParams.selecName(betNo), Nothing)
                                         Else
                                             ' no trades placed - odds or stake not valid
                                             wCellsT1(r + 1, 1) = ""
@@ -535,7 +535,7 @@ Partial Public Class Excel
                                     Dim bet As MUBet
                                     If betsData.ContainsKey(betref) Then bet = betsData(betref) Else bet = Nothing
                                     If Not IsNothing(bet) Then
-                                        logDiagnostic(tb, "Excel cancel triggered: " & trigger_Renamed & ", Ref:" & FCflag, Nothing)
+                                        logDiagnostic(tb, "Excel cancel triggered: " & fullTrigger & ", Ref:" & FCflag, Nothing)
                                         cancelBetSuccess = cancelBetByRef(Replace(Replace(FCflag, "P", ""), "N", ""), bet.size, Not cancelBetKO)
                                         If tb.excelUpdateBalanceOnTrigger Then updateBalanceCells()
                                     Else
@@ -565,10 +565,10 @@ Partial Public Class Excel
                                     If cancelAllIPEx Then r1 = "EXIP"
 
                                     If cancelAllMarket Then
-                                        logDiagnostic(tb, "Excel cancel all market bets triggered: " & trigger_Renamed, Nothing)
+                                        logDiagnostic(tb, "Excel cancel all market bets triggered: " & fullTrigger, Nothing)
                                         cancelBetSuccess = cancelAllMarketBets(Not cancelBetKO)
                                     Else
-                                        logDiagnostic(tb, "Excel cancel bets for selection triggered: " & trigger_Renamed & ", Selection:" & getPricesGridItem(id, "Selection"), Nothing)
+                                        logDiagnostic(tb, "Excel cancel bets for selection triggered: " & fullTrigger & ", Selection:" & getPricesGridItem(id, "Selection"), Nothing)
                                         cancelBetSuccess = cancelBetBySelection(getPricesGridItem(id, "Selection"), r1, Not cancelBetKO)
                                     End If
 
