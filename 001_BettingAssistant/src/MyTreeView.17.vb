@@ -292,12 +292,12 @@ Partial Public Class MyTreeView
             Dim a As Integer = -1
             Dim startPos As Integer = 1
             Dim endPos As Integer
-            Dim cosnt As String = "p.m_M("
+            Dim marketIdPrefix As String = "p.m_M("
             Dim marketId As String
 
             If res <> "" Then
                 Do
-                    startPos = InStr(startPos, res, cosnt)
+                    startPos = InStr(startPos, res, marketIdPrefix)
                     If startPos <> 0 Then
 
                         ' Skips past the six characters of "p.m_M(", so "p.m_M(12345,..." yields
