@@ -37,9 +37,9 @@ Partial Public Class Excel
                             If tb.marketDetails.runners(i).handicap = 0 Then
                                 ' The handicap is appended only when it is nonzero, matching
                                 ' selectionName below, so bets and prices carry the same names.
-                                handicapSelections.Add(CStr(id), tb.marketDetails.runners(i).name)
+                                handicapSelections.Add(id, tb.marketDetails.runners(i).name)
                             Else
-                                handicapSelections.Add(CStr(id), tb.marketDetails.runners(i).name & " " & tb.marketDetails.runners(i).handicap.ToString)
+                                handicapSelections.Add(id, tb.marketDetails.runners(i).name & " " & tb.marketDetails.runners(i).handicap.ToString)
                             End If
                             If tempTable.ContainsKey(id) Then
                                 tempPrices = tempTable(id)
