@@ -7,7 +7,7 @@ Partial Public Class Excel
         ' The same lock guards releaseExcelThread, so the Excel objects cannot be released while
         ' this method is reading or writing them.
         SyncLock tb.excelSync
-            Dim newRefreshRate
+            Dim refreshRateCell
             Try
                 Dim retVal As String
                 Dim orderTrigger As String
@@ -63,9 +63,9 @@ Partial Public Class Excel
                     End If
                 Next
                 ' The control cell is one row below and 16 columns to the right of r, c.
-                newRefreshRate = getXLRange(rowColToExcelRef(r + 1, c + 16), rowColToExcelRef(r + 1, c + 16), "Getting refresh rate cell", Nothing)
+                refreshRateCell = getXLRange(rowColToExcelRef(r + 1, c + 16), rowColToExcelRef(r + 1, c + 16), "Getting refresh rate cell", Nothing)
                 Dim v
-                v = getCellValue(newRefreshRate, 1, 1, "Reading refresh rate cell")
+                v = getCellValue(refreshRateCell, 1, 1, "Reading refresh rate cell")
                 orderTrigger = ""
                 If Not IsNothing(v) Then
                     ' The raw text is checked here because the letter suffixes must be read before
@@ -87,11 +87,11 @@ Partial Public Class Excel
                 End If
                 If v = -1D Then
                     tb.excelActivityLogAdd("Next market triggered (-1 trigger)")
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     tb.excelTriggerNextMarket = True
                 End If
                 If v = -2D Then
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     tb.excelTriggerPrevMarket = True
                 End If
                 ' -3.xx and -4.xx both refresh markets. args(0) is True only for the -4 range, and
@@ -111,33 +111,33 @@ Partial Public Class Excel
                     args(2) = orderTrigger
                     'If it's false, we have NOT invoked the main form and received the go ahead to run so we need to sleep
                     'On waking up we re-invoke the main form
-                    Dim mfi As Boolean
+                    Dim invokeSuccessful As Boolean
                     ' MainForm.Invoke blocks until the UI thread runs completeRefreshMarkets. A
                     ' False result means it was not allowed to run yet, so the call is retried
                     ' once a second while excelSync stays held.
                     Do
                         tb.excelActivityLogAdd("completeRefreshMarkets invokeBegin")
-                        mfi = MainForm.Invoke(d1, args)
+                        invokeSuccessful = MainForm.Invoke(d1, args)
                         tb.excelActivityLogAdd("completeRefreshMarkets invokeEnd")
-                        If mfi = False Then
+                        If invokeSuccessful = False Then
                             Thread.Sleep(1000)
                         End If
-                    Loop Until mfi = True
+                    Loop Until invokeSuccessful = True
                     ' The cell is cleared only after the refresh has been accepted, so the code
                     ' stays visible until then.
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                 End If
                 If v = -5D Then
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     tb.excelTriggerFirstMarket = True
                 End If
                 If v = -7D Then
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     'clear all auto bets on next market
                     clearBetOutcomes()
                 End If
                 If v = -8D Then
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     ' For -8, a failed clear raises an exception before the delete runs, so an
                     ' entry is never deleted while its trigger remains in the cell. The empty
                     ' Catch ends the pass.
@@ -159,7 +159,7 @@ Partial Public Class Excel
                                 exchAPI.bqStream.subscribeAllMarkets()
                         End Select
                     End If
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     updateStatusBar()
                     v = Nothing
                 End If
@@ -173,18 +173,18 @@ Partial Public Class Excel
                                 exchAPI.bqStream.stopStreaming()
                         End Select
                     End If
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     updateStatusBar()
                     v = Nothing
                 End If
                 If ss = "FULL-STREAM-ON" Then
                     setFullStream(True)
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     v = Nothing
                 End If
                 If ss = "FULL-STREAM-OFF" Then
                     setFullStream(False)
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     v = Nothing
                 End If
                 If ss = "ORDER-STREAM-ON" And False Then
@@ -192,7 +192,7 @@ Partial Public Class Excel
                         My.Settings.streamOrders = True
                         exchAPI.bfOrderStream.subscribeOrders()
                     End If
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     updateStatusBar()
                     v = Nothing
                 End If
@@ -201,7 +201,7 @@ Partial Public Class Excel
                         My.Settings.streamOrders = False
                         exchAPI.bfOrderStream.stopStreaming(False)
                     End If
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     updateStatusBar()
                     v = Nothing
                 End If
@@ -219,7 +219,7 @@ Partial Public Class Excel
                         My.Settings.streamOrders = True
                         exchAPI.bfOrderStream.subscribeOrders()
                     End If
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     updateStatusBar()
                     v = Nothing
                 End If
@@ -237,13 +237,13 @@ Partial Public Class Excel
                         My.Settings.streamOrders = False
                         exchAPI.bfOrderStream.stopStreaming(False)
                     End If
-                    retVal = setCell(newRefreshRate, "", "Clearing refresh rate cell")
+                    retVal = setCell(refreshRateCell, "", "Clearing refresh rate cell")
                     updateStatusBar()
                     v = Nothing
                 End If
             Catch ex As Exception
             Finally
-                NAR(newRefreshRate)
+                NAR(refreshRateCell)
             End Try
         End SyncLock
     End Sub
