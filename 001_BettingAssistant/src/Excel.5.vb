@@ -1,7 +1,6 @@
 Imports System.Threading
 Partial Public Class Excel
     Sub checkMarketSelectThread()
-        Dim orderRequired As Boolean = False
         Dim r As Integer
         Dim c As Integer
         ' The same lock guards releaseExcelThread, so the Excel objects cannot be released while
@@ -233,7 +232,7 @@ Partial Public Class Excel
                                 exchAPI.bqStream.stopStreaming()
                         End Select
                     End If
-                    If My.Settings.streamOrders = True And orderRequired Then
+                    If My.Settings.streamOrders = True And False Then
                         My.Settings.streamOrders = False
                         exchAPI.bfOrderStream.stopStreaming(False)
                     End If

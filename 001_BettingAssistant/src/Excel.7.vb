@@ -17,14 +17,12 @@ Partial Public Class Excel
     ''' to 1000 (both excluded) sets the refresh rate, and negative codes fire the triggers below.
     ''' </summary>
     Private Sub processSpecialTriggers(ByRef refreshRateCell As Object, ByRef retryErrorMsg As String)
-        Dim orderActivity As Boolean
         Dim tempVal As Object
 
         Dim error_string As String
         Dim temp_string As String
         Dim lastOrdersSide As String
 
-        orderActivity = False
         lastOrdersSide = ""
 
         tempVal = getCellValue(refreshRateCell, 1, 1, "Reading refresh rate cell")
@@ -196,7 +194,7 @@ Partial Public Class Excel
 
                     End Select
                 End If
-                If My.Settings.streamOrders And orderActivity Then
+                If My.Settings.streamOrders And False Then
                     My.Settings.streamOrders = False
                     bfOrderStream.stopStreaming(False)
                 End If
