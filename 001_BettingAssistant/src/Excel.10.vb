@@ -8,14 +8,14 @@ Partial Public Class Excel
     ''' block or adding one in the middle shifts every later column.
     ''' </summary>
     Private Sub updateSupplementaryData(wCellsT1 As Object, r As Int32, id As Int32, ByRef ref As String, ByRef offsetMatchedFlag As String)
-        ' The flag reads backwards. It is set True only in the Catch, and the loop repeats while
+        ' The flag is set True only in the Catch, and the loop repeats while
         ' it is True. Any exception waits 10 ms and rewrites the whole row from column 6, for at
         ' most 100 passes. The method returns after a pass with no exception, or once the passes
         ' are used up.
-        Dim done As Boolean
+        Dim retry As Boolean
         Dim attempts As Int32 = 0
         Do
-            done = False
+            retry = False
             Try
                 ' While this flag is set, nothing is written and the cells keep their previous
                 ' values.
@@ -274,10 +274,10 @@ Partial Public Class Excel
                 attempts = attempts + 1
                 If attempts < 100 Then
                     Thread.Sleep(10)
-                    done = True
+                    retry = True
                 End If
             End Try
-        Loop Until done = False
+        Loop Until retry = False
     End Sub
 
     ''' <summary>
@@ -286,21 +286,21 @@ Partial Public Class Excel
     ''' </summary>
     Private Function getPricesGridItem(row As Int32, itemName As String) As String
         Dim val As String = ""
-        Dim done As Boolean
+        Dim retry As Boolean
         ' An exception reading the cell waits 10 ms and tries again, for as long as the read keeps
         ' failing. The row count is checked again on every attempt. If rows are removed in the
         ' meantime, the result is "".
         Do
-            done = False
+            retry = False
             If tb.BetsData.Rows.Count > row Then
                 Try
                     val = tb.BetsData.Rows(row)(itemName).ToString
                 Catch ex As Exception
-                    done = True
+                    retry = True
                     Thread.Sleep(10)
                 End Try
             End If
-        Loop Until done = False
+        Loop Until retry = False
         Return val
     End Function
 
