@@ -92,9 +92,9 @@ Partial Public Class Excel
                     w = Split(LineInput(1), "|")
                     ' Field 0 is the bet ref and becomes the list key. Field 1 is read but not
                     ' used.
-                    Dim marketName As String = w(0)
+                    Dim ref As String = w(0)
                     If w.Length >= 2 Then
-                        Dim getMarketName As String = w(1)
+                        Dim marketName As String = w(1)
                     End If
                     If w.Length >= 3 Then
                         selecName = w(2)
@@ -114,7 +114,7 @@ Partial Public Class Excel
                     Else
                         ausMarket = False
                     End If
-                    addLogRef(marketName, mktId, ausMarket, selecName)
+                    addLogRef(ref, mktId, ausMarket, selecName)
                 Loop
                 FileClose(1)
             End If
