@@ -36,20 +36,20 @@ Partial Public Class Excel
                 Dim ausFlag As String
                 Dim itm As ExcelResultBetId
                 Dim c1 As Integer
-                Dim logFolder As String
+                Dim logFile As String
                 ' The file name depends on profile, workbook and sheet, so each sheet keeps its
                 ' own list. loadLogRefs builds the same name.
                 If currentProfile = "Default" Then
-                    logFolder = logPath & "\" & "Excel_" & "BetRefs" & "_" & tb.excelWorkBook & "_" & tb.excelSheet & ".txt"
+                    logFile = logPath & "\" & "Excel_" & "BetRefs" & "_" & tb.excelWorkBook & "_" & tb.excelSheet & ".txt"
                 Else
-                    logFolder = logPath & "\" & "Excel_" & currentProfile & "_" & "BetRefs" & "_" & tb.excelWorkBook & "_" & tb.excelSheet & ".txt"
+                    logFile = logPath & "\" & "Excel_" & currentProfile & "_" & "BetRefs" & "_" & tb.excelWorkBook & "_" & tb.excelSheet & ".txt"
                 End If
 
                 ' Without both a workbook and a sheet name nothing is written, so an existing file
                 ' is left as it was.
                 If tb.excelWorkBook <> "" And tb.excelSheet <> "" Then
                     ' Output mode replaces the whole file with the current list.
-                    FileOpen(1, logFolder, OpenMode.Output, OpenAccess.Write)
+                    FileOpen(1, logFile, OpenMode.Output, OpenAccess.Write)
                     For c1 = 0 To logRefs.Count - 1
                         itm = logRefs.GetByIndex(c1)
                         If itm.ausMarket Then
@@ -72,22 +72,22 @@ Partial Public Class Excel
     Public Sub loadLogRefs()
         Try
             Dim mktId As String
-            Dim logFolder As String
+            Dim logFile As String
             Dim w As String() = Nothing
             Dim ausFlag As String = ""
             Dim ausMarket As Boolean
             Dim selecName As String = ""
             If currentProfile = "Default" Then
-                logFolder = logPath & "\" & "Excel_" & "BetRefs" & "_" & tb.excelWorkBook & "_" & tb.excelSheet & ".txt"
+                logFile = logPath & "\" & "Excel_" & "BetRefs" & "_" & tb.excelWorkBook & "_" & tb.excelSheet & ".txt"
             Else
-                logFolder = logPath & "\" & "Excel_" & currentProfile & "_" & "BetRefs" & "_" & tb.excelWorkBook & "_" & tb.excelSheet & ".txt"
+                logFile = logPath & "\" & "Excel_" & currentProfile & "_" & "BetRefs" & "_" & tb.excelWorkBook & "_" & tb.excelSheet & ".txt"
             End If
             mktId = ""
-            If File.Exists(logFolder) Then
+            If File.Exists(logFile) Then
                 ' The list is cleared only when a saved file exists. Otherwise the refs already
                 ' held are kept.
                 logRefs.Clear()
-                FileOpen(1, logFolder, OpenMode.Input, OpenAccess.Read)
+                FileOpen(1, logFile, OpenMode.Input, OpenAccess.Read)
                 Do While Not EOF(1)
                     w = Split(LineInput(1), "|")
                     ' Field 0 is the bet ref and becomes the list key. Field 1 is read but not
