@@ -125,17 +125,17 @@ Partial Public Class Excel
     Private Sub clearBetOutcomes()
         Try
             If logRefs.Count > 0 Then
-                Dim iRaceRows As Integer = 5
+                Dim lastResultColumn As Integer = 5
                 If tb.excelIncludePreSettled Then
-                    iRaceRows = 9
+                    lastResultColumn = 9
                 End If
                 Dim xlRange As Object
-                ' The array has Count rows and iRaceRows+1 columns, all Nothing. For 3 refs
+                ' The array has Count rows and lastResultColumn+1 columns, all Nothing. For 3 refs
                 ' without pre-settled columns that is 3 x 6, matching the range from A2, so
                 ' writing it blanks the data rows and leaves the header.
-                Dim outcomeResults(logRefs.Count - 1, iRaceRows) As Object
+                Dim outcomeResults(logRefs.Count - 1, lastResultColumn) As Object
 
-                xlRange = getXLRange("A2", rowColToExcelRef(logRefs.Count + 1, iRaceRows + 1), "Getting bet results range", Me.xlResultsWS)
+                xlRange = getXLRange("A2", rowColToExcelRef(logRefs.Count + 1, lastResultColumn + 1), "Getting bet results range", Me.xlResultsWS)
                 setCells(xlRange, outcomeResults, "Clearing bet results")
                 ' The refs are dropped only after the sheet rows have been blanked.
                 logRefs.Clear()
@@ -160,7 +160,7 @@ Partial Public Class Excel
             Dim betIds() As String = Nothing
             Dim betsIndexed As New Hashtable
             Dim betIx As Integer = -1
-            Dim iRaceRows As Integer
+            Dim lastResultColumn As Integer
             Dim xlRange As Object
             Dim itm As ExcelResultBetId
             Dim getBetsReq() As String = Nothing
@@ -178,15 +178,15 @@ Partial Public Class Excel
                 End If
             Next
             logDiagnostic(tb, "Logging Excel bet results for:" & tb.currentMarket & ", refs:" & refs, Nothing)
-            iRaceRows = 5
+            lastResultColumn = 5
             If tb.excelIncludePreSettled Then
-                iRaceRows = 9
+                lastResultColumn = 9
             End If
 
-            ' Row 0 is the header and rows 1..Count hold the bets. iRaceRows is the last column
+            ' Row 0 is the header and rows 1..Count hold the bets. lastResultColumn is the last column
             ' index, so there are 6 or 10 columns.
-            ReDim outcomeResults(logRefs.Count, iRaceRows)
-            ReDim results(logRefs.Count, iRaceRows)
+            ReDim outcomeResults(logRefs.Count, lastResultColumn)
+            ReDim results(logRefs.Count, lastResultColumn)
             Dim rslt() As GetBetResp = Nothing
 
             ' Excel, workbook and results sheet are looked up once and then kept in fields for
@@ -238,7 +238,7 @@ Partial Public Class Excel
                 outcomeResults(0, 8) = "Matched Odds"
                 outcomeResults(0, 9) = "Matched Stake"
             End If
-            xlRange = getXLRange("A1", rowColToExcelRef(logRefs.Count + 1, iRaceRows + 1), "Getting bet results range", Me.xlResultsWS)
+            xlRange = getXLRange("A1", rowColToExcelRef(logRefs.Count + 1, lastResultColumn + 1), "Getting bet results range", Me.xlResultsWS)
             If IsNothing(xlRange) Then
                 logDiagnostic(tb, "logBetOutcomes(). Failed to get bet results range", Nothing)
             End If
