@@ -243,8 +243,8 @@ Partial Public Class Excel
                 logDiagnostic(tb, "logBetOutcomes(). Failed to get bet results range", Nothing)
             End If
 
-            Dim rslt2 As String = ""
-            results = getCells(xlRange, rslt2, "Reading current bet results")
+            Dim retryErrorMsg As String = ""
+            results = getCells(xlRange, retryErrorMsg, "Reading current bet results")
             Dim betId As String
             Dim betRslt As String
             Dim s As String
