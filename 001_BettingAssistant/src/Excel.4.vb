@@ -388,8 +388,8 @@ Partial Public Class Excel
 
     Private Sub getLogRefsSelecNames()
         Try
-            Dim getBetCountriesReq() As String = Nothing
-            Dim betCountriesHt As New Hashtable
+            Dim getBetsReq() As String = Nothing
+            Dim betSelectionsHt As New Hashtable
             Dim runnerNamesHt As New Hashtable
             Dim MktResp As GetMarketResp
             Dim betsResp() As GetBetResp
@@ -417,12 +417,12 @@ Partial Public Class Excel
                     itm = logRefs.GetByIndex(c1)
                     If itm.selectionName = "" And itm.ausMarket = ausMarket Then
                         ix = ix + 1
-                        ReDim Preserve getBetCountriesReq(ix)
-                        getBetCountriesReq(ix) = itm.id
+                        ReDim Preserve getBetsReq(ix)
+                        getBetsReq(ix) = itm.id
                     End If
                 Next
                 If ix <> -1 Then
-                    betsResp = exchAPI.getBets(getBetCountriesReq, ausMarket, False)
+                    betsResp = exchAPI.getBets(getBetsReq, ausMarket, False)
                     For c1 = 0 To betsResp.Length - 1
                         If Not IsNothing(betsResp(c1)) Then
                             If Not IsNothing(betsResp(c1).bet) Then
@@ -432,7 +432,7 @@ Partial Public Class Excel
                                     ' When the bet carries no name, its runner is keyed as
                                     ' selectionId_handicap, the same key used for runnerNamesHt
                                     ' below.
-                                    betCountriesHt.Add(betsResp(c1).bet.betId.ToString, betsResp(c1).bet.selectionId.ToString & "_" & betsResp(c1).bet.handicap.ToString)
+                                    betSelectionsHt.Add(betsResp(c1).bet.betId.ToString, betsResp(c1).bet.selectionId.ToString & "_" & betsResp(c1).bet.handicap.ToString)
                                     ' Each market is fetched once, keyed by market id and its
                                     ' Australian flag joined with "_".
                                     marketDetails = logRefs.Item(betsResp(c1).bet.betId.ToString).marketId & "_" & logRefs.Item(betsResp(c1).bet.betId.ToString).ausMarket.ToString
@@ -464,7 +464,7 @@ Partial Public Class Excel
                 For c1 = 0 To logRefs.Count - 1
                     itm = logRefs.GetByIndex(c1)
                     If itm.selectionName = "" Then
-                        selecId = betCountriesHt.Item(itm.id.ToString)
+                        selecId = betSelectionsHt.Item(itm.id.ToString)
                         selecName = Nothing
                         If Not IsNothing(selecId) Then selecName = runnerNamesHt.Item(selecId)
                         ' Runners missing from the market reply leave the selection name blank.
