@@ -373,8 +373,8 @@ Partial Public Class Excel
             updateActionLabel("Excel bet placement error. Attempted to log bets from latest list.", Color.Red)
             Dim i, j, k As Integer
             Dim cellValue As String = ""
-            Dim bigBets As New Hashtable
-            Dim cancelledBets As New Hashtable
+            Dim matchedBets As New Hashtable
+            Dim unmatchedBets As New Hashtable
             Dim currRow As Integer
             Dim currCol As Integer
             excelRefToRowCol(tb.excelCell, currRow, currCol)
@@ -411,14 +411,14 @@ Partial Public Class Excel
             ' Fetches current bets again so that bets placed just now can be found.
             tb.refreshBetsObj.requestRefreshWait("", "")
             If Not IsNothing(tb.refreshBetsObj.currentBets) Then
-                ' bigBets holds matched (M) bets and cancelledBets unmatched (U) ones, both keyed
+                ' matchedBets holds matched (M) bets and unmatchedBets unmatched (U) ones, both keyed
                 ' by bet id.
                 For Each bet In tb.refreshBetsObj.currentBets
                     If bet.betStatus = BetStatusEnum.M Then
-                        bigBets.Add(bet.betId.ToString, bet)
+                        matchedBets.Add(bet.betId.ToString, bet)
                     End If
                     If bet.betStatus = BetStatusEnum.U Then
-                        cancelledBets.Add(bet.betId.ToString, bet)
+                        unmatchedBets.Add(bet.betId.ToString, bet)
                     End If
                 Next
             End If
@@ -433,13 +433,13 @@ Partial Public Class Excel
                         If Not IsNothing(tb.refreshBetsObj.currentBets) Then
                             For Each bet In tb.refreshBetsObj.currentBets
                                 ' A bet id listed both as M and as U has been part matched, so
-                                ' leaving out cancelledBets keeps this pass to fully matched bets.
+                                ' leaving out unmatchedBets keeps this pass to fully matched bets.
                                 ' Handicap is not compared here. Selection id, bet type and an id
                                 ' above the latest ref from before placement decide the match, and
                                 ' an empty latestBetRefs lets any id qualify.
                                 If bet.selectionId = CDbl(betParams.selec(i)) And _
                                 (bet.betStatus = BetStatusEnum.M) And _
-                                    Not cancelledBets.ContainsKey(bet.betId.ToString) _
+                                    Not unmatchedBets.ContainsKey(bet.betId.ToString) _
                                     AndAlso (bet.betId.ToString > betParams.latestBetRefs(i) And
                                             bet.betType.ToString = betParams.lastBetType(i)) Then
                                     For k = 1 To selecValues.Length
@@ -486,7 +486,7 @@ Partial Public Class Excel
                                                     pendingReduceSizeMatched = latestRefs(k, 1).ToString = "PENDINGR"
                                                     ' A U bet that also has an M entry has been part
                                                     ' matched, hence the P suffix.
-                                                    If bigBets.ContainsKey(bet.betId.ToString) Then
+                                                    If matchedBets.ContainsKey(bet.betId.ToString) Then
                                                         If Not pendingReduceSizeMatched Then
                                                             latestRefs(k, 1) = bet.betId.ToString & "P"
                                                         Else
