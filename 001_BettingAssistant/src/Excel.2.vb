@@ -279,7 +279,7 @@ Partial Public Class Excel
             Dim i As Integer
             Dim latestRefsFull As Boolean = True
             Dim pendingReduceSizeMatched As Boolean = False
-            Dim cellValue As String = ""
+            Dim retryErrorMsg As String = ""
             Dim currRow As Integer
             Dim currCol As Integer
             excelRefToRowCol(tb.excelCell, currRow, currCol)
@@ -296,14 +296,14 @@ Partial Public Class Excel
             End If
             Dim latestRefs(numberRunners, 4) As Object
             Dim selecValues(numberRunners, 1) As Object
-            ' getCells returns a 1-based array and puts any error text in cellValue. An empty
-            ' cellValue means the read worked.
-            selecValues = getCells(selecRange, cellValue, "Log bet refs (reading selections)")
-            If cellValue <> "" Then
+            ' getCells returns a 1-based array and puts any error text in retryErrorMsg. An empty
+            ' retryErrorMsg means the read worked.
+            selecValues = getCells(selecRange, retryErrorMsg, "Log bet refs (reading selections)")
+            If retryErrorMsg <> "" Then
                 Throw New Exception("Log bet refs (error reading selections)")
             End If
-            latestRefs = getCells(refsRange, cellValue, "Log bet refs (reading bet ref cells)")
-            If cellValue <> "" Then
+            latestRefs = getCells(refsRange, retryErrorMsg, "Log bet refs (reading bet ref cells)")
+            If retryErrorMsg <> "" Then
                 Throw New Exception("Log bet refs (error reading bet ref cells)")
             End If
 
@@ -372,7 +372,7 @@ Partial Public Class Excel
         Try
             updateActionLabel("Excel bet placement error. Attempted to log bets from latest list.", Color.Red)
             Dim i, j, k As Integer
-            Dim cellValue As String = ""
+            Dim retryErrorMsg As String = ""
             Dim matchedBets As New Hashtable
             Dim unmatchedBets As New Hashtable
             Dim currRow As Integer
@@ -389,12 +389,12 @@ Partial Public Class Excel
 
             Dim latestRefs(numberRunners, 1) As Object
             Dim selecValues(numberRunners, 1) As Object
-            selecValues = getCells(selecRange, cellValue, "Log bet refs (reading selections)")
-            If cellValue <> "" Then
+            selecValues = getCells(selecRange, retryErrorMsg, "Log bet refs (reading selections)")
+            If retryErrorMsg <> "" Then
                 Throw New Exception("Log bet refs (error reading selections)")
             End If
-            latestRefs = getCells(refsRange, cellValue, "Log bet refs (reading bet ref cells)")
-            If cellValue <> "" Then
+            latestRefs = getCells(refsRange, retryErrorMsg, "Log bet refs (reading bet ref cells)")
+            If retryErrorMsg <> "" Then
                 Throw New Exception("Log bet refs (error reading bet ref cells)")
             End If
 
