@@ -209,22 +209,22 @@ Partial Public Class MyTreeView
         ' i starts at -1, so the first hit grows arr to one element. If nothing matches, arr stays
         ' Nothing.
         Dim i As Integer = -1
-        Dim aa As eventTreeNode = Nothing
+        Dim nde As eventTreeNode = Nothing
         Dim show As Boolean
-        For Each aaa As DictionaryEntry In allNodes
-            aa = aaa.Value
-            show = isDateOk(aa, "", filterByTime, fromTime, toTime)
+        For Each kvp As DictionaryEntry In allNodes
+            nde = kvp.Value
+            show = isDateOk(nde, "", filterByTime, fromTime, toTime)
             ' The scores lookup runs only for markets that already passed the date check. It is
             ' keyed by the parent event id as a string.
             If withScores And show Then
-                show = exchAPI.betfairTennisScores.availableEvents.ContainsKey(aa.bfEvent.parentId.ToString)
+                show = exchAPI.betfairTennisScores.availableEvents.ContainsKey(nde.bfEvent.parentId.ToString)
             End If
             ' Only "Match Odds" markets under a Tennis path are kept. The exact comparison means
             ' "match odds" would not match.
-            If InStr(aa.path, "Tennis") <> 0 And aa.bfEvent.eventName = "Match Odds" And show Then
+            If InStr(nde.path, "Tennis") <> 0 And nde.bfEvent.eventName = "Match Odds" And show Then
                 i = i + 1
                 ReDim Preserve arr(i)
-                arr(i) = aa
+                arr(i) = nde
             End If
         Next
         ' The list, Nothing when empty, goes to apiObj together with the excludeBelowTotalMatched
@@ -235,23 +235,23 @@ Partial Public Class MyTreeView
     Private Function getAllInPlayTennisBetdaq(ByVal options As String, ByVal filterByTime As Boolean, ByVal fromTime As Date, ByVal toTime As Date) As eventTreeNode()
         Dim arr() As eventTreeNode = Nothing
         Dim i As Integer = -1
-        Dim aa As eventTreeNode
+        Dim nde As eventTreeNode
         Dim show As Boolean
-        For Each aaa As DictionaryEntry In allNodes
-            aa = aaa.Value
-            show = isDateOk(aa, options, filterByTime, fromTime, toTime)
+        For Each kvp As DictionaryEntry In allNodes
+            nde = kvp.Value
+            show = isDateOk(nde, options, filterByTime, fromTime, toTime)
             ' A market is kept only if its path has a " VS. ", " VS ", " V " or " V. " separator,
             ' checked in upper case. The spaces stop a "v" inside a name such as "Davis" from
             ' counting. The market must also be named "Winner" in any case, be flagged to turn
             ' in-play, and pass the date check.
-            If InStr(aa.path, "Tennis") <> 0 And _
-                (InStr(aa.path.ToUpper, " VS. ") <> 0 Or InStr(aa.path.ToUpper, " VS ") <> 0 Or _
-                InStr(aa.path.ToUpper, " V ") <> 0 Or InStr(aa.path.ToUpper, " V. ") <> 0) And _
-                aa.bfEvent.eventName.ToUpper = "WINNER" And aa.bfEvent.turnInPlay And show Then
+            If InStr(nde.path, "Tennis") <> 0 And _
+                (InStr(nde.path.ToUpper, " VS. ") <> 0 Or InStr(nde.path.ToUpper, " VS ") <> 0 Or _
+                InStr(nde.path.ToUpper, " V ") <> 0 Or InStr(nde.path.ToUpper, " V. ") <> 0) And _
+                nde.bfEvent.eventName.ToUpper = "WINNER" And nde.bfEvent.turnInPlay And show Then
 
                 i = i + 1
                 ReDim Preserve arr(i)
-                arr(i) = aa
+                arr(i) = nde
             End If
         Next
         ' Returns Nothing, not an empty array, when no market qualifies.
