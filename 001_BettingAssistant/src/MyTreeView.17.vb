@@ -462,7 +462,7 @@ Partial Public Class MyTreeView
     End Function
     Private Sub addCustomCouponMenuItems()
         Try
-            Dim couponCodeAUS As String
+            Dim couponSection As String
             Dim tmpPath As String
             Dim couponCode As String
             Dim couponDescr As String
@@ -490,16 +490,16 @@ Partial Public Class MyTreeView
                             ' A record with fewer than three fields throws; items added before it
                             ' stay and the remaining records are skipped.
                             Dim eventData() As String = Split(nde, "|")
-                            couponCodeAUS = eventData(0)
+                            couponSection = eventData(0)
                             ' The "*" is stripped before comparing, and the stripped name is what
                             ' goes into the Tag.
-                            If Mid(couponCodeAUS, 1, 1) = "*" Then couponCodeAUS = Mid(couponCodeAUS, 2)
+                            If Mid(couponSection, 1, 1) = "*" Then couponSection = Mid(couponSection, 2)
                             couponDescr = eventData(1)
                             ' Doubling "&" makes the menu show a literal ampersand instead of a
                             ' mnemonic underline.
                             couponDescr = Replace(couponDescr, "&", "&&")
                             couponCode = eventData(2)
-                            If tmpPath.ToUpper() = couponCodeAUS.ToUpper Then
+                            If tmpPath.ToUpper() = couponSection.ToUpper Then
                                 newmnu = New MenuItem(couponDescr)
                                 newmnu.MenuItems.Add("Open", AddressOf customMenuItems_Click)
                                 newmnu.MenuItems.Add("Open in new tab", AddressOf customMenuItems_Click)
@@ -507,7 +507,7 @@ Partial Public Class MyTreeView
                                 newmnu.MenuItems.Add("Delete", AddressOf customMenuItems_Click)
                                 ' The Tag holds "section|code" for customMenuItems_Click. The "Add
                                 ' custom coupon" item's Tag holds only the section.
-                                newmnu.Tag = couponCodeAUS & "|" & couponCode
+                                newmnu.Tag = couponSection & "|" & couponCode
                                 ContextMenu.MenuItems.Add(newmnu)
                                 customMenuItems.Add(newmnu)
                             End If
