@@ -309,14 +309,13 @@ Partial Public Class MyTreeView
 
 
     ''' <summary>
-    ''' getType is fixed at 2, so this returns getAllAUSHorseRacingWinBetdaq("", True), and options
+    ''' The selector is fixed at 2, so this returns getAllAUSHorseRacingWinBetdaq("", True), and options
     ''' is not passed on.
     ''' </summary>
     Function getAllAUSHorseRacingPlace(ByVal options As String) As eventTreeNode()
         Dim node As eventTreeNode
 
-        Dim [getType] As Integer = 2
-        Select Case [getType]
+        Select Case 2
             Case 1
                 Dim todayEventNodes() As eventTreeNode = Nothing
                 Dim eventTreeIndex As Integer = -1
@@ -392,12 +391,11 @@ Partial Public Class MyTreeView
 
     End Function
     ''' <summary>
-    ''' getType is fixed at 2, so the result comes from getAllUSHorseRacingWinBetdaq with options
+    ''' The selector is fixed at 2, so the result comes from getAllUSHorseRacingWinBetdaq with options
     ''' and False.
     ''' </summary>
     Function getAllUSHorseRacingWin(ByVal options As String) As eventTreeNode()
-        Dim [getType] As Integer = 2
-        Select Case [getType]
+        Select Case 2
             Case 1
                 Return getAllHorseRacingBetfair(options, """WIN""", """US""")
             Case 2
