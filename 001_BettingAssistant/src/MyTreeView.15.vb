@@ -183,13 +183,12 @@ Partial Public Class MyTreeView
     End Function
 
     ''' <summary>
-    ''' thisOption is fixed at 2, so this always returns getAllAUSGreyhoundsWinBetdaq(options, True,
+    ''' The selector is fixed at 2, so this always returns getAllAUSGreyhoundsWinBetdaq(options, True,
     ''' False).
     ''' </summary>
     Public Function getAllAUSGreyhoundsPlace(ByVal options As String) As eventTreeNode()
-        Dim thisOption As Integer = 2
 
-        Select Case thisOption
+        Select Case 2
 
             Case 1
                 Return getAllAUSGreyhoundsPlaceBetfair(options)
@@ -359,12 +358,11 @@ Partial Public Class MyTreeView
 
     End Function
     ''' <summary>
-    ''' thisOption is fixed at 2, so this always returns getAllUKGreyhoundsWinBetdaq(options, True,
+    ''' The selector is fixed at 2, so this always returns getAllUKGreyhoundsWinBetdaq(options, True,
     ''' False).
     ''' </summary>
     Public Function getAllUKGreyhoundsPlace(ByVal options As String) As eventTreeNode()
-        Dim thisOption As Integer = 2
-        Select Case thisOption
+        Select Case 2
             Case 1
                 Return getAllGreyhounds(options, """PLACE""", """GB""")
             Case 2
