@@ -157,7 +157,7 @@ Partial Public Class MyTreeView
 
         Dim sAr() As String
 
-        Dim allNodes() As eventTreeNode = Nothing
+        Dim inPlayNodes() As eventTreeNode = Nothing
         Dim en2 As eventTreeNode
         Dim counter As Integer = -1
 
@@ -176,8 +176,8 @@ Partial Public Class MyTreeView
                         en2 = getNodeByMarketId(sAr(0), True)
                         If Not IsNothing(en2) Then
                             counter += 1
-                            ReDim Preserve allNodes(counter)
-                            allNodes(counter) = en2
+                            ReDim Preserve inPlayNodes(counter)
+                            inPlayNodes(counter) = en2
                         End If
 
                     End If
@@ -191,7 +191,7 @@ Partial Public Class MyTreeView
             logDiagnostic(Nothing, ex.ToString(), Nothing)
         End Try
 
-        Return allNodes
+        Return inPlayNodes
 
     End Function
 
