@@ -54,7 +54,7 @@ Partial Public Class Excel
                 If logExcelDiagnosticData Then
                     logDiagnostic(tb, "****************** Begin Excel Update ******************", Nothing)
                 End If
-                Dim betPlaced As Boolean = False
+                Dim placeBetsAllowed As Boolean = False
                 ' This must be compared before prevMarketId is overwritten on the next line, or a
                 ' market change would never be seen.
                 Dim marketChanged As Boolean = currentMarketId <> prevMarketId
@@ -231,11 +231,11 @@ Partial Public Class Excel
                                 If retryErrorMsg <> "" Then
                                     Throw New Exception("Writing ref, bet time, matched odds, matched stake and P&L columns." & vbCrLf & retryErrorMsg)
                                 End If
-                                ' betPlaced does not mean a bet was placed. It only allows the
+                                ' placeBetsAllowed only allows the
                                 ' Finally block to place newBets once the trigger columns were
                                 ' written and no trigger raised an error.
                                 If triggerError = False Then
-                                    betPlaced = True
+                                    placeBetsAllowed = True
                                 End If
                                 ' These are reset only after a successful write. After an error
                                 ' they stay set, so the next refresh repeats the market-change
@@ -256,11 +256,11 @@ Partial Public Class Excel
                         Catch
                         End Try
                     Finally
-                        ' This runs even after an exception above. In that case betPlaced is still
+                        ' This runs even after an exception above. In that case placeBetsAllowed is still
                         ' False, so no bets are placed and no reprice is sent.
                         Try
                             If Not IsNothing(newBets) Then
-                                If newBets.betType.Length > 1 And betPlaced = True Then
+                                If newBets.betType.Length > 1 And placeBetsAllowed = True Then
                                     tb.refreshBetsActive = True    '01/01/2015. Added to try to prevent logLatestRefsImmediate failing with Red X after betting
                                     getLatestBetRefs(newBets)
                                     placeMultiBets(newBets)
@@ -278,7 +278,7 @@ Partial Public Class Excel
                                     End If
                                 End If
                             End If
-                            If Not updateBetNo = -1 And betPlaced = True Then
+                            If Not updateBetNo = -1 And placeBetsAllowed = True Then
                                 updateBets(updateBetParams)
                             End If
                         Catch ex As Exception
