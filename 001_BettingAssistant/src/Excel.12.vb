@@ -9,17 +9,17 @@ Partial Public Class Excel
     ''' </summary>
     Private Sub updateBalanceCells()
         BetfairBalance.updateBalanceThread()
-        Dim balanceDict(0, 4)
+        Dim balanceValues(0, 4)
         Dim lastBalanceRow As Integer
         Dim lastBalanceColumn As Integer
-        balanceDict(0, 0) = "Balance:"
-        balanceDict(0, 1) = BetfairBalance.UKBalance
-        balanceDict(0, 3) = "Exposure:"
-        balanceDict(0, 4) = BetfairBalance.UKExposure
+        balanceValues(0, 0) = "Balance:"
+        balanceValues(0, 1) = BetfairBalance.UKBalance
+        balanceValues(0, 3) = "Exposure:"
+        balanceValues(0, 4) = BetfairBalance.UKExposure
         excelRefToRowCol(tb.excelCell, lastBalanceRow, lastBalanceColumn)
-        Dim balanceData As Object = getXLRange(rowColToExcelRef(lastBalanceRow + 1, lastBalanceColumn + 7), rowColToExcelRef(lastBalanceRow + 1, lastBalanceColumn + 11), "Getting balance range*", Nothing)
-        setCells(balanceData, balanceDict, "Update Balance")
-        NAR(balanceData)
+        Dim balanceRange As Object = getXLRange(rowColToExcelRef(lastBalanceRow + 1, lastBalanceColumn + 7), rowColToExcelRef(lastBalanceRow + 1, lastBalanceColumn + 11), "Getting balance range*", Nothing)
+        setCells(balanceRange, balanceValues, "Update Balance")
+        NAR(balanceRange)
     End Sub
 
     ''' <summary>
