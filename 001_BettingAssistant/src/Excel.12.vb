@@ -336,16 +336,16 @@ Partial Public Class Excel
     ''' </summary>
     Private Sub findLastMyBetsRow()
         Try
-            Dim lastSelectionRow As Integer = 1
+            Dim myBetsRow As Integer = 1
             Dim cellData As Object
             Dim excelRange As Object
             Do
-                lastSelectionRow += 1
-                excelRange = getXLRange(rowColToExcelRef(lastSelectionRow, 1), rowColToExcelRef(lastSelectionRow, 1), "Getting MyBets range", myBetsWS)
+                myBetsRow += 1
+                excelRange = getXLRange(rowColToExcelRef(myBetsRow, 1), rowColToExcelRef(myBetsRow, 1), "Getting MyBets range", myBetsWS)
                 cellData = getCellValue(excelRange, 1, 1, "Getting my bets cell value")
                 NAR(excelRange)
             Loop Until Str1(cellData) = ""
-            myBetsPrevRowCount = lastSelectionRow - 2
+            myBetsPrevRowCount = myBetsRow - 2
         Catch ex As Exception
         End Try
     End Sub
