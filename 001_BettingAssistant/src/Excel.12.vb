@@ -10,14 +10,14 @@ Partial Public Class Excel
     Private Sub updateBalanceCells()
         BetfairBalance.updateBalanceThread()
         Dim balanceValues(0, 4)
-        Dim lastBalanceRow As Integer
-        Dim lastBalanceColumn As Integer
+        Dim originRow As Integer
+        Dim originColumn As Integer
         balanceValues(0, 0) = "Balance:"
         balanceValues(0, 1) = BetfairBalance.UKBalance
         balanceValues(0, 3) = "Exposure:"
         balanceValues(0, 4) = BetfairBalance.UKExposure
-        excelRefToRowCol(tb.excelCell, lastBalanceRow, lastBalanceColumn)
-        Dim balanceRange As Object = getXLRange(rowColToExcelRef(lastBalanceRow + 1, lastBalanceColumn + 7), rowColToExcelRef(lastBalanceRow + 1, lastBalanceColumn + 11), "Getting balance range*", Nothing)
+        excelRefToRowCol(tb.excelCell, originRow, originColumn)
+        Dim balanceRange As Object = getXLRange(rowColToExcelRef(originRow + 1, originColumn + 7), rowColToExcelRef(originRow + 1, originColumn + 11), "Getting balance range*", Nothing)
         setCells(balanceRange, balanceValues, "Update Balance")
         NAR(balanceRange)
     End Sub
@@ -138,10 +138,10 @@ Partial Public Class Excel
                         If tb.excelExportQuickPick And Not IsNothing(quickPickWS) And Not triggersOnly Then
                             exportQuickPick()
                         End If
-                        Dim lastSelectionRow As Integer
-                        Dim lastSelectionColumn As Integer
-                        excelRefToRowCol(tb.excelCell, lastSelectionRow, lastSelectionColumn)
-                        If lastSelectionRow = 0 Or lastSelectionColumn = 0 Then
+                        Dim originRow As Integer
+                        Dim originColumn As Integer
+                        excelRefToRowCol(tb.excelCell, originRow, originColumn)
+                        If originRow = 0 Or originColumn = 0 Then
                             tb.excelActivityLogAdd("Excel not updated. Origin cell is blank.")
                             Return
                         End If
@@ -151,25 +151,25 @@ Partial Public Class Excel
                         Dim arrayData(numberRunners + 3, 15)
 
                         If triggersOnly = False Then
-                            xlrange = getXLRange(tb.excelCell, rowColToExcelRef(lastSelectionRow + (numberRunners + 3), lastSelectionColumn + 15), "Getting selection range*", Nothing)
+                            xlrange = getXLRange(tb.excelCell, rowColToExcelRef(originRow + (numberRunners + 3), originColumn + 15), "Getting selection range*", Nothing)
                             If IsNothing(xlrange) Then
                                 releaseExcel()
                             End If
                             If updateAfterMarketChanged Then
                                 ' Fetched only on the first update after a market change.
                                 ' Otherwise it stays Nothing when passed to removeSurplusRows.
-                                xlrangeBelowSelection = getXLRange(rowColToExcelRef(lastSelectionRow + (numberRunners + 4), lastSelectionColumn), rowColToExcelRef(lastSelectionRow + (numberRunners + 4), lastSelectionColumn + 15), "Getting selection range below last selection", Nothing)
+                                xlrangeBelowSelection = getXLRange(rowColToExcelRef(originRow + (numberRunners + 4), originColumn), rowColToExcelRef(originRow + (numberRunners + 4), originColumn + 15), "Getting selection range below last selection", Nothing)
                             End If
                             setColumnHeaders(arrayData, xlrange)
                         End If
                         If tb.enableTriggeredBetting Then
-                            setTriggerColumnHeaders(triggersArray, triggersRange, lastSelectionRow, lastSelectionColumn, numberTriggerColumns, retryErrorMsg)
-                            triggerRefreshRange = getXLRange(rowColToExcelRef(lastSelectionRow + 1, lastSelectionColumn + 16), rowColToExcelRef(lastSelectionRow + 1, lastSelectionColumn + 16), "Getting refresh rate cell", Nothing)
+                            setTriggerColumnHeaders(triggersArray, triggersRange, originRow, originColumn, numberTriggerColumns, retryErrorMsg)
+                            triggerRefreshRange = getXLRange(rowColToExcelRef(originRow + 1, originColumn + 16), rowColToExcelRef(originRow + 1, originColumn + 16), "Getting refresh rate cell", Nothing)
                             processSpecialTriggers(triggerRefreshRange, retryErrorMsg)
                         End If
                         If triggersOnly = False Then
                             setOddsCells(arrayData)
-                            removeSurplusRows(xlrangeBelowSelection, numberTriggerColumns, lastSelectionRow, lastSelectionColumn, retryErrorMsg)
+                            removeSurplusRows(xlrangeBelowSelection, numberTriggerColumns, originRow, originColumn, retryErrorMsg)
                             If tb.enableTriggeredBetting Then
                                 blankSupplementaryColumns(bottomRange, arrayData, numberTriggerColumns, retryErrorMsg)
                             End If
@@ -187,14 +187,14 @@ Partial Public Class Excel
 
                         If tb.enableTriggeredBetting Then
                             Dim betArray(,)
-                            excelRefToRowCol(tb.excelCell, lastSelectionRow, lastSelectionColumn)
+                            excelRefToRowCol(tb.excelCell, originRow, originColumn)
                             sw.Reset()
                             sw.Start()
                             betArray = xlCreateRangeArray(GetType(Object), numberRunners, numberTriggerColumns - 2)
                             ' Reads 8 columns, from origin column +16 to +23. Only the last five,
                             ' columns 4 to 8 of the array, are copied into betArray as columns 1
                             ' to 5. Example: origin column C reads S:Z and keeps V:Z.
-                            triggersRange = getXLRange(rowColToExcelRef(lastSelectionRow + 4, lastSelectionColumn + 16), rowColToExcelRef(lastSelectionRow + 4 + (numberRunners - 1), lastSelectionColumn + 16 + numberTriggerColumns), "Reading triggers, bet ref, bet time, matched odds, matched stake, P&L and additional columns", Nothing)
+                            triggersRange = getXLRange(rowColToExcelRef(originRow + 4, originColumn + 16), rowColToExcelRef(originRow + 4 + (numberRunners - 1), originColumn + 16 + numberTriggerColumns), "Reading triggers, bet ref, bet time, matched odds, matched stake, P&L and additional columns", Nothing)
                             triggersArray = getCells(triggersRange, retryErrorMsg, "Reading triggers, bet ref, bet time, matched odds, matched stake, P&L and additional columns")
                             If retryErrorMsg <> "" Then
                                 Throw New Exception(retryErrorMsg)
@@ -207,7 +207,7 @@ Partial Public Class Excel
                             End If
                             ' This is the write-back range: origin column +19 to +23, matching the
                             ' five betArray columns.
-                            triggersRange = getXLRange(rowColToExcelRef(lastSelectionRow + 4, lastSelectionColumn + 19), rowColToExcelRef(lastSelectionRow + 4 + (numberRunners - 1), lastSelectionColumn + 16 + numberTriggerColumns), "Getting range for bet ref, bet time, matched odds, matched stake, P&L and additional columns", Nothing)
+                            triggersRange = getXLRange(rowColToExcelRef(originRow + 4, originColumn + 19), rowColToExcelRef(originRow + 4 + (numberRunners - 1), originColumn + 16 + numberTriggerColumns), "Getting range for bet ref, bet time, matched odds, matched stake, P&L and additional columns", Nothing)
                             If retryErrorMsg <> "" Then
                                 Throw New Exception(retryErrorMsg)
                             Else
