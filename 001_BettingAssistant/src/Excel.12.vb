@@ -218,8 +218,8 @@ Partial Public Class Excel
                                 For runnerCtr As Integer = 0 To numberRunners - 1
                                     clearRefsAfterMarketChange(betArray, runnerCtr)
                                     Dim xlRef As String = ""
-                                    ' The cancelled status is found first because the steps that
-                                    ' follow take it as input.
+                                    ' checkIfBetCancelled runs first because it fills xlRef, which the steps that
+                                    ' follow take as input.
                                     checkIfBetCancelled(betArray, runnerCtr, xlRef)
                                     updateAverageOddsMatched(betArray, runnerCtr, xlRef)
                                     updateProfitAndLoss(betArray, runnerCtr, runnerCtr)
