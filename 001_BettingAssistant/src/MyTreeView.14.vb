@@ -28,7 +28,7 @@ Partial Public Class MyTreeView
         ' Starts at -1 so the first match lands at index 0.
         Dim listIndex As Integer = -1
 
-        Dim dateYesterday As Date = DateAdd(DateInterval.Day, 1, Now)
+        Dim tomorrow As Date = DateAdd(DateInterval.Day, 1, Now)
 
         '---------------------------------------------
 
@@ -152,7 +152,7 @@ Partial Public Class MyTreeView
         Dim listOfMarketsFiltered() As eventTreeNode = Nothing
         Dim listIndex As Integer = -1
 
-        Dim dateYesterday As Date = DateAdd(DateInterval.Day, 1, Now)
+        Dim tomorrow As Date = DateAdd(DateInterval.Day, 1, Now)
 
         '---------------------------------------------
 
@@ -262,7 +262,7 @@ Partial Public Class MyTreeView
         Dim listOfMarketsFiltered() As eventTreeNode = Nothing
         Dim listIndex As Integer = -1
 
-        Dim dateYesterday As Date = DateAdd(DateInterval.Day, 1, Now)
+        Dim tomorrow As Date = DateAdd(DateInterval.Day, 1, Now)
 
         '---------------------------------------------
 
@@ -360,7 +360,7 @@ Partial Public Class MyTreeView
         Dim listOfMarketsFiltered() As eventTreeNode = Nothing
         Dim listIndex As Integer = -1
 
-        Dim dateYesterday As Date = DateAdd(DateInterval.Day, 1, Now)
+        Dim tomorrow As Date = DateAdd(DateInterval.Day, 1, Now)
 
         '---------------------------------------------
 
