@@ -5,9 +5,9 @@ Partial Public Class MyTreeView
         Dim nde As eventTreeNode = Nothing
         Dim tmpSngl() As eventTreeNode = Nothing
         Dim a As Integer = -1
-        Dim choosenDate As DateTime
+        Dim tomorrow As DateTime
 
-        choosenDate = DateAdd(DateInterval.Day, 1, Now)
+        tomorrow = DateAdd(DateInterval.Day, 1, Now)
         Dim strTmp() As String
 
         Dim currentDay As String = Format(Now.Day, "00")
@@ -16,21 +16,21 @@ Partial Public Class MyTreeView
         If currentDay.Length = 2 And Mid(currentDay, 1, 1) = "0" Then
             currentDay = Mid(currentDay, 2)
         End If
-        Dim choosenDay As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
-        If choosenDay.Length = 2 And Mid(choosenDay, 1, 1) = "0" Then
-            choosenDay = Mid(choosenDay, 2)
+        Dim tomorrowDay As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
+        If tomorrowDay.Length = 2 And Mid(tomorrowDay, 1, 1) = "0" Then
+            tomorrowDay = Mid(tomorrowDay, 2)
         End If
         Dim previousDay As String = Format(DateAdd(DateInterval.Day, -1, Now).Day, "00")
         If previousDay.Length = 2 And Mid(previousDay, 1, 1) = "0" Then
             previousDay = Mid(previousDay, 2)
         End If
-        Dim choosenDayPlus2 As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
-        If choosenDayPlus2.Length = 2 And Mid(choosenDayPlus2, 1, 1) = "0" Then
-            choosenDayPlus2 = Mid(choosenDayPlus2, 2)
+        Dim twoDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
+        If twoDaysAheadDay.Length = 2 And Mid(twoDaysAheadDay, 1, 1) = "0" Then
+            twoDaysAheadDay = Mid(twoDaysAheadDay, 2)
         End If
-        Dim choosenDayPlus3 As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
-        If choosenDayPlus3.Length = 2 And Mid(choosenDayPlus3, 1, 1) = "0" Then
-            choosenDayPlus3 = Mid(choosenDayPlus3, 2)
+        Dim threeDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
+        If threeDaysAheadDay.Length = 2 And Mid(threeDaysAheadDay, 1, 1) = "0" Then
+            threeDaysAheadDay = Mid(threeDaysAheadDay, 2)
         End If
 
         Dim pathBitNum As Integer
@@ -49,13 +49,13 @@ Partial Public Class MyTreeView
                 pathBitNum = strTmp.Length - 1
 
                 ' The last path segment must contain one of five day numbers, from yesterday to
-                ' three days ahead. DateAdd wraps months, so on the 31st choosenDay is "1".
+                ' three days ahead. DateAdd wraps months, so on the 31st tomorrowDay is "1".
                 If hasDayNumber(strTmp(pathBitNum), currentDay) _
                     Or (hasDayNumber(strTmp(pathBitNum), currentDay) _
-                    Or hasDayNumber(strTmp(pathBitNum), choosenDay) _
+                    Or hasDayNumber(strTmp(pathBitNum), tomorrowDay) _
                     Or hasDayNumber(strTmp(pathBitNum), previousDay) _
-                    Or hasDayNumber(strTmp(pathBitNum), choosenDayPlus2) _
-                    Or hasDayNumber(strTmp(pathBitNum), choosenDayPlus3)) Then
+                    Or hasDayNumber(strTmp(pathBitNum), twoDaysAheadDay) _
+                    Or hasDayNumber(strTmp(pathBitNum), threeDaysAheadDay)) Then
 
                     addIt = False
                     ' "A" forces inclusion even when quickPickOnlyToday is on and the event is not
@@ -117,30 +117,30 @@ Partial Public Class MyTreeView
         Dim nde As eventTreeNode = Nothing
         Dim tmpSngl() As eventTreeNode = Nothing
         Dim a As Integer = -1
-        Dim choosenDate As DateTime
+        Dim tomorrow As DateTime
 
-        choosenDate = DateAdd(DateInterval.Day, 1, Now)
+        tomorrow = DateAdd(DateInterval.Day, 1, Now)
         Dim strTmp() As String
 
         Dim currentDay As String = Format(Now.Day, "00")
         If currentDay.Length = 2 And Mid(currentDay, 1, 1) = "0" Then
             currentDay = Mid(currentDay, 2)
         End If
-        Dim choosenDay As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
-        If choosenDay.Length = 2 And Mid(choosenDay, 1, 1) = "0" Then
-            choosenDay = Mid(choosenDay, 2)
+        Dim tomorrowDay As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
+        If tomorrowDay.Length = 2 And Mid(tomorrowDay, 1, 1) = "0" Then
+            tomorrowDay = Mid(tomorrowDay, 2)
         End If
         Dim previousDay As String = Format(DateAdd(DateInterval.Day, -1, Now).Day, "00")
         If previousDay.Length = 2 And Mid(previousDay, 1, 1) = "0" Then
             previousDay = Mid(previousDay, 2)
         End If
-        Dim choosenDayPlus2 As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
-        If choosenDayPlus2.Length = 2 And Mid(choosenDayPlus2, 1, 1) = "0" Then
-            choosenDayPlus2 = Mid(choosenDayPlus2, 2)
+        Dim twoDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
+        If twoDaysAheadDay.Length = 2 And Mid(twoDaysAheadDay, 1, 1) = "0" Then
+            twoDaysAheadDay = Mid(twoDaysAheadDay, 2)
         End If
-        Dim choosenDayPlus3 As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
-        If choosenDayPlus3.Length = 2 And Mid(choosenDayPlus3, 1, 1) = "0" Then
-            choosenDayPlus3 = Mid(choosenDayPlus3, 2)
+        Dim threeDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
+        If threeDaysAheadDay.Length = 2 And Mid(threeDaysAheadDay, 1, 1) = "0" Then
+            threeDaysAheadDay = Mid(threeDaysAheadDay, 2)
         End If
 
         For Each de As DictionaryEntry In allNodes
@@ -154,10 +154,10 @@ Partial Public Class MyTreeView
                             Then
                 If (hasDayNumber(strTmp(3), currentDay) _
                     Or hasDayNumber(strTmp(3), currentDay) _
-                    Or hasDayNumber(strTmp(3), choosenDay) _
+                    Or hasDayNumber(strTmp(3), tomorrowDay) _
                     Or hasDayNumber(strTmp(3), previousDay) _
-                    Or hasDayNumber(strTmp(3), choosenDayPlus2) _
-                    Or hasDayNumber(strTmp(3), choosenDayPlus3)) Then
+                    Or hasDayNumber(strTmp(3), twoDaysAheadDay) _
+                    Or hasDayNumber(strTmp(3), threeDaysAheadDay)) Then
 
                     Dim addIt As Boolean = False
                     If options = "A" Then
