@@ -22,32 +22,32 @@ Partial Public Class MyTreeView
         Dim ourNodesPath As String()
 
         ' do the day names
-        Dim theDay1 As String = Format(Now.Day, "00")
+        Dim todayDay As String = Format(Now.Day, "00")
         ' Strips a single leading zero so the day matches race-day text written without padding.
         ' For example, day 7 formats as "07" and becomes "7", while day 12 stays "12".
-        If theDay1.Length = 2 And Mid(theDay1, 1, 1) = "0" Then
-            theDay1 = Mid(theDay1, 2)
+        If todayDay.Length = 2 And Mid(todayDay, 1, 1) = "0" Then
+            todayDay = Mid(todayDay, 2)
         End If
 
         ' DateAdd handles month ends. On the 31st, tomorrow is "1" and two days ahead is "2".
-        Dim theDay2 As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
-        If theDay2.Length = 2 And Mid(theDay2, 1, 1) = "0" Then
-            theDay2 = Mid(theDay2, 2)
+        Dim tomorrowDay As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
+        If tomorrowDay.Length = 2 And Mid(tomorrowDay, 1, 1) = "0" Then
+            tomorrowDay = Mid(tomorrowDay, 2)
         End If
 
-        Dim theDay3 As String = Format(DateAdd(DateInterval.Day, -1, Now).Day, "00")
-        If theDay3.Length = 2 And Mid(theDay3, 1, 1) = "0" Then
-            theDay3 = Mid(theDay3, 2)
+        Dim yesterdayDay As String = Format(DateAdd(DateInterval.Day, -1, Now).Day, "00")
+        If yesterdayDay.Length = 2 And Mid(yesterdayDay, 1, 1) = "0" Then
+            yesterdayDay = Mid(yesterdayDay, 2)
         End If
 
-        Dim theDay4 As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
-        If theDay4.Length = 2 And Mid(theDay4, 1, 1) = "0" Then
-            theDay4 = Mid(theDay4, 2)
+        Dim twoDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
+        If twoDaysAheadDay.Length = 2 And Mid(twoDaysAheadDay, 1, 1) = "0" Then
+            twoDaysAheadDay = Mid(twoDaysAheadDay, 2)
         End If
 
-        Dim theDay5 As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
-        If theDay5.Length = 2 And Mid(theDay5, 1, 1) = "0" Then
-            theDay5 = Mid(theDay5, 2)
+        Dim threeDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
+        If threeDaysAheadDay.Length = 2 And Mid(threeDaysAheadDay, 1, 1) = "0" Then
+            threeDaysAheadDay = Mid(threeDaysAheadDay, 2)
         End If
 
         For Each kvp As DictionaryEntry In allNodes
@@ -61,7 +61,7 @@ Partial Public Class MyTreeView
                 ' The day strings are matched as whole numbers in the fourth path segment. Together
                 ' they cover yesterday through three days ahead. ourNodesPath(3) is only read
                 ' here, after the length is known to be 4.
-                If hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay2) Or hasDayNumber(ourNodesPath(3), theDay3) Or hasDayNumber(ourNodesPath(3), theDay4) Or hasDayNumber(ourNodesPath(3), theDay5) Then
+                If hasDayNumber(ourNodesPath(3), todayDay) Or hasDayNumber(ourNodesPath(3), todayDay) Or hasDayNumber(ourNodesPath(3), tomorrowDay) Or hasDayNumber(ourNodesPath(3), yesterdayDay) Or hasDayNumber(ourNodesPath(3), twoDaysAheadDay) Or hasDayNumber(ourNodesPath(3), threeDaysAheadDay) Then
                     Dim addIt As Boolean = False
 
                     ' "A" sets addIt, but the settings check below can also set it. The "T" branch
@@ -118,29 +118,29 @@ Partial Public Class MyTreeView
         Dim ourNodesPath As String()
 
         ' do the day names
-        Dim theDay1 As String = Format(Now.Day, "00")
-        If theDay1.Length = 2 And Mid(theDay1, 1, 1) = "0" Then
-            theDay1 = Mid(theDay1, 2)
+        Dim todayDay As String = Format(Now.Day, "00")
+        If todayDay.Length = 2 And Mid(todayDay, 1, 1) = "0" Then
+            todayDay = Mid(todayDay, 2)
         End If
 
-        Dim theDay2 As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
-        If theDay2.Length = 2 And Mid(theDay2, 1, 1) = "0" Then
-            theDay2 = Mid(theDay2, 2)
+        Dim tomorrowDay As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
+        If tomorrowDay.Length = 2 And Mid(tomorrowDay, 1, 1) = "0" Then
+            tomorrowDay = Mid(tomorrowDay, 2)
         End If
 
-        Dim theDay3 As String = Format(DateAdd(DateInterval.Day, -1, Now).Day, "00")
-        If theDay3.Length = 2 And Mid(theDay3, 1, 1) = "0" Then
-            theDay3 = Mid(theDay3, 2)
+        Dim yesterdayDay As String = Format(DateAdd(DateInterval.Day, -1, Now).Day, "00")
+        If yesterdayDay.Length = 2 And Mid(yesterdayDay, 1, 1) = "0" Then
+            yesterdayDay = Mid(yesterdayDay, 2)
         End If
 
-        Dim theDay4 As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
-        If theDay4.Length = 2 And Mid(theDay4, 1, 1) = "0" Then
-            theDay4 = Mid(theDay4, 2)
+        Dim twoDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
+        If twoDaysAheadDay.Length = 2 And Mid(twoDaysAheadDay, 1, 1) = "0" Then
+            twoDaysAheadDay = Mid(twoDaysAheadDay, 2)
         End If
 
-        Dim theDay5 As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
-        If theDay5.Length = 2 And Mid(theDay5, 1, 1) = "0" Then
-            theDay5 = Mid(theDay5, 2)
+        Dim threeDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
+        If threeDaysAheadDay.Length = 2 And Mid(threeDaysAheadDay, 1, 1) = "0" Then
+            threeDaysAheadDay = Mid(threeDaysAheadDay, 2)
         End If
         For Each kvp As DictionaryEntry In allNodes
             thisNode = kvp.Value
@@ -148,7 +148,7 @@ Partial Public Class MyTreeView
             ' Win markets only: the node text must not contain "TO BE PLACED".
             If InStr(thisNode.path.ToUpper, "GREYHOUND RACING") <> 0 And InStr(thisNode.path.ToUpper, "NZL") <> 0 And ourNodesPath.Length = 4 And InStr(thisNode.Text.ToUpper, "TO BE PLACED") = 0 And Not IsNothing(thisNode.bfEvent.startTime) Then
 
-                If hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay2) Or hasDayNumber(ourNodesPath(3), theDay3) Or hasDayNumber(ourNodesPath(3), theDay4) Or hasDayNumber(ourNodesPath(3), theDay5) Then
+                If hasDayNumber(ourNodesPath(3), todayDay) Or hasDayNumber(ourNodesPath(3), todayDay) Or hasDayNumber(ourNodesPath(3), tomorrowDay) Or hasDayNumber(ourNodesPath(3), yesterdayDay) Or hasDayNumber(ourNodesPath(3), twoDaysAheadDay) Or hasDayNumber(ourNodesPath(3), threeDaysAheadDay) Then
                     Dim addIt As Boolean = False
 
                     If options = "A" Then
@@ -214,29 +214,29 @@ Partial Public Class MyTreeView
 
         Dim ourNodesPath As String()
         ' do the day names
-        Dim theDay1 As String = Format(Now.Day, "00")
-        If theDay1.Length = 2 And Mid(theDay1, 1, 1) = "0" Then
-            theDay1 = Mid(theDay1, 2)
+        Dim todayDay As String = Format(Now.Day, "00")
+        If todayDay.Length = 2 And Mid(todayDay, 1, 1) = "0" Then
+            todayDay = Mid(todayDay, 2)
         End If
 
-        Dim theDay2 As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
-        If theDay2.Length = 2 And Mid(theDay2, 1, 1) = "0" Then
-            theDay2 = Mid(theDay2, 2)
+        Dim tomorrowDay As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
+        If tomorrowDay.Length = 2 And Mid(tomorrowDay, 1, 1) = "0" Then
+            tomorrowDay = Mid(tomorrowDay, 2)
         End If
 
-        Dim theDay3 As String = Format(DateAdd(DateInterval.Day, -1, Now).Day, "00")
-        If theDay3.Length = 2 And Mid(theDay3, 1, 1) = "0" Then
-            theDay3 = Mid(theDay3, 2)
+        Dim yesterdayDay As String = Format(DateAdd(DateInterval.Day, -1, Now).Day, "00")
+        If yesterdayDay.Length = 2 And Mid(yesterdayDay, 1, 1) = "0" Then
+            yesterdayDay = Mid(yesterdayDay, 2)
         End If
 
-        Dim theDay4 As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
-        If theDay4.Length = 2 And Mid(theDay4, 1, 1) = "0" Then
-            theDay4 = Mid(theDay4, 2)
+        Dim twoDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
+        If twoDaysAheadDay.Length = 2 And Mid(twoDaysAheadDay, 1, 1) = "0" Then
+            twoDaysAheadDay = Mid(twoDaysAheadDay, 2)
         End If
 
-        Dim theDay5 As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
-        If theDay5.Length = 2 And Mid(theDay5, 1, 1) = "0" Then
-            theDay5 = Mid(theDay5, 2)
+        Dim threeDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
+        If threeDaysAheadDay.Length = 2 And Mid(threeDaysAheadDay, 1, 1) = "0" Then
+            threeDaysAheadDay = Mid(threeDaysAheadDay, 2)
         End If
 
         For Each kvp As DictionaryEntry In allNodes
@@ -247,7 +247,7 @@ Partial Public Class MyTreeView
             ' "TO BE PLACED".
             If InStr(thisNode.path.ToUpper, "GREYHOUND RACING") <> 0 And InStr(thisNode.path.ToUpper, "AUS") <> 0 And ourNodesPath.Length = 4 And InStr(thisNode.Text.ToUpper, "TO BE PLACED") <> 0 And Not IsNothing(thisNode.bfEvent.startTime) Then
 
-                If hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay2) Or hasDayNumber(ourNodesPath(3), theDay3) Or hasDayNumber(ourNodesPath(3), theDay4) Or hasDayNumber(ourNodesPath(3), theDay5) Then
+                If hasDayNumber(ourNodesPath(3), todayDay) Or hasDayNumber(ourNodesPath(3), todayDay) Or hasDayNumber(ourNodesPath(3), tomorrowDay) Or hasDayNumber(ourNodesPath(3), yesterdayDay) Or hasDayNumber(ourNodesPath(3), twoDaysAheadDay) Or hasDayNumber(ourNodesPath(3), threeDaysAheadDay) Then
                     Dim addIt As Boolean = False
                     If options = "A" Then
                         addIt = True
@@ -294,29 +294,29 @@ Partial Public Class MyTreeView
 
         Dim ourNodesPath As String()
         ' do the day names
-        Dim theDay1 As String = Format(Now.Day, "00")
-        If theDay1.Length = 2 And Mid(theDay1, 1, 1) = "0" Then
-            theDay1 = Mid(theDay1, 2)
+        Dim todayDay As String = Format(Now.Day, "00")
+        If todayDay.Length = 2 And Mid(todayDay, 1, 1) = "0" Then
+            todayDay = Mid(todayDay, 2)
         End If
 
-        Dim theDay2 As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
-        If theDay2.Length = 2 And Mid(theDay2, 1, 1) = "0" Then
-            theDay2 = Mid(theDay2, 2)
+        Dim tomorrowDay As String = Format(DateAdd(DateInterval.Day, 1, Now).Day, "00")
+        If tomorrowDay.Length = 2 And Mid(tomorrowDay, 1, 1) = "0" Then
+            tomorrowDay = Mid(tomorrowDay, 2)
         End If
 
-        Dim theDay3 As String = Format(DateAdd(DateInterval.Day, -1, Now).Day, "00")
-        If theDay3.Length = 2 And Mid(theDay3, 1, 1) = "0" Then
-            theDay3 = Mid(theDay3, 2)
+        Dim yesterdayDay As String = Format(DateAdd(DateInterval.Day, -1, Now).Day, "00")
+        If yesterdayDay.Length = 2 And Mid(yesterdayDay, 1, 1) = "0" Then
+            yesterdayDay = Mid(yesterdayDay, 2)
         End If
 
-        Dim theDay4 As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
-        If theDay4.Length = 2 And Mid(theDay4, 1, 1) = "0" Then
-            theDay4 = Mid(theDay4, 2)
+        Dim twoDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 2, Now).Day, "00")
+        If twoDaysAheadDay.Length = 2 And Mid(twoDaysAheadDay, 1, 1) = "0" Then
+            twoDaysAheadDay = Mid(twoDaysAheadDay, 2)
         End If
 
-        Dim theDay5 As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
-        If theDay5.Length = 2 And Mid(theDay5, 1, 1) = "0" Then
-            theDay5 = Mid(theDay5, 2)
+        Dim threeDaysAheadDay As String = Format(DateAdd(DateInterval.Day, 3, Now).Day, "00")
+        If threeDaysAheadDay.Length = 2 And Mid(threeDaysAheadDay, 1, 1) = "0" Then
+            threeDaysAheadDay = Mid(threeDaysAheadDay, 2)
         End If
 
         For Each kvp As DictionaryEntry In allNodes
@@ -326,7 +326,7 @@ Partial Public Class MyTreeView
             ' The four-segment check guarantees ourNodesPath(3) exists for the day match below.
             If InStr(thisNode.path.ToUpper, "GREYHOUND RACING") <> 0 And InStr(thisNode.path.ToUpper, "NZL") <> 0 And ourNodesPath.Length = 4 And InStr(thisNode.Text.ToUpper, "TO BE PLACED") <> 0 And Not IsNothing(thisNode.bfEvent.startTime) Then
 
-                If hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay1) Or hasDayNumber(ourNodesPath(3), theDay2) Or hasDayNumber(ourNodesPath(3), theDay3) Or hasDayNumber(ourNodesPath(3), theDay4) Or hasDayNumber(ourNodesPath(3), theDay5) Then
+                If hasDayNumber(ourNodesPath(3), todayDay) Or hasDayNumber(ourNodesPath(3), todayDay) Or hasDayNumber(ourNodesPath(3), tomorrowDay) Or hasDayNumber(ourNodesPath(3), yesterdayDay) Or hasDayNumber(ourNodesPath(3), twoDaysAheadDay) Or hasDayNumber(ourNodesPath(3), threeDaysAheadDay) Then
                     Dim addIt As Boolean = False
                     If options = "A" Then
                         addIt = True
