@@ -23,9 +23,9 @@ Public Class BetfairPopupChart
         Dim pointerA As Integer, pointerB As Integer
         Dim tempString As String
         Try
-            ' The selector is the constant 2, so only the empty Case 2 runs and no cookie is
+            ' compileExchange is 2, so only the empty Case 2 runs and no cookie is
             ' changed.
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     ' Each flag is only ever set, never cleared, so each branch runs at most once
                     ' per form instance.

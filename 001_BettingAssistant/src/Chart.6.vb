@@ -303,7 +303,7 @@ Partial Public Class Chart
 
         chartTypeMenu = popupMenu.MenuItems.Add("Chart Type")
         If Not ladder Then
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     chartTypeMenu.MenuItems.Add("Betfair Price Over Time", AddressOf chartTypeMenuSelected)
                 Case 2, 3

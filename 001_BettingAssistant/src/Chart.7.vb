@@ -164,7 +164,7 @@ Partial Public Class Chart
         Dim currText As String = ""
         Select Case graphType
             Case 0
-                Select Case 2
+                Select Case compileExchange
                     Case 1
                         currText = "Betfair Price Over Time"
                     Case 2, 3

@@ -30,7 +30,7 @@ Public Class DataGridViewCheckedListBoxCell
             Select Case CType(OwningColumn, DataGridViewCheckedListBoxColumn).listType
                 Case DataGridViewCheckedListBoxColumn.listTypeEnum.markets
                     ' initialise the listbox values
-                    Select Case 2
+                    Select Case compileExchange
                         Case 1
                             checkedList.Items.Add("All UK Win (Horse Racing)")
                             checkedList.Items.Add("All UK Place (Horse Racing)")
@@ -116,7 +116,7 @@ Public Class DataGridViewCheckedListBoxCell
                     End Select
 
                 Case DataGridViewCheckedListBoxColumn.listTypeEnum.additionalColumns
-                    Select Case 2
+                    Select Case compileExchange
                         Case 1
                             checkedList.Items.Add("SP")
                             checkedList.Items.Add("Saddle cloth")

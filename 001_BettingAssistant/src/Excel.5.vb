@@ -151,7 +151,7 @@ Partial Public Class Excel
                 If ss = "PRICE-STREAM-ON" Then
                     If My.Settings.streamPrices = False Then
                         My.Settings.streamPrices = True
-                        Select Case 2
+                        Select Case compileExchange
                             Case 1
                                 exchAPI.bfStream.subscribeAllMarkets()
                             Case 2
@@ -165,7 +165,7 @@ Partial Public Class Excel
                 If ss = "PRICE-STREAM-OFF" Then
                     If My.Settings.streamPrices = True Then
                         My.Settings.streamPrices = False
-                        Select Case 2
+                        Select Case compileExchange
                             Case 1
                                 exchAPI.bfStream.stopStreaming(False)
                             Case 2
@@ -207,7 +207,7 @@ Partial Public Class Excel
                 If ss = "ALL-STREAM-ON" Then
                     If My.Settings.streamPrices = False Then
                         My.Settings.streamPrices = True
-                        Select Case 2
+                        Select Case compileExchange
                             Case 1
                                 exchAPI.bfStream.subscribeAllMarkets()
                             Case 2
@@ -225,7 +225,7 @@ Partial Public Class Excel
                 If ss = "ALL-STREAM-OFF" Then
                     If My.Settings.streamPrices = True Then
                         My.Settings.streamPrices = False
-                        Select Case 2
+                        Select Case compileExchange
                             Case 1
                                 exchAPI.bfStream.stopStreaming(False)
                             Case 2

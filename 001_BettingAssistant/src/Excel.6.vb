@@ -162,7 +162,7 @@ Partial Public Class Excel
         Try
             ' Only Case 2 runs, so the checkbox changes only when betdaqStreamingRegistered is
             ' True.
-            Select Case 2
+            Select Case compileExchange
 
                 Case 1
                     tb.fullStreamCheckBox.Checked = fullStreamOn

@@ -445,7 +445,7 @@ Public Class ExcelQuickLink
         InitializeComponent()
         If currentProfile <> "Default" Then
 
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     profileFileName = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\BA_Excel_Workbooks_" & currentProfile & ".txt"
                 Case 2
@@ -455,7 +455,7 @@ Public Class ExcelQuickLink
             End Select
 
         Else
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     profileFileName = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\BA_Excel_Workbooks.txt"
                 Case 2

@@ -309,13 +309,13 @@ Partial Public Class MyTreeView
 
 
     ''' <summary>
-    ''' The selector is fixed at 2, so this returns getAllAUSHorseRacingWinBetdaq("", True), and options
+    ''' compileExchange is 2, so this returns getAllAUSHorseRacingWinBetdaq("", True), and options
     ''' is not passed on.
     ''' </summary>
     Function getAllAUSHorseRacingPlace(ByVal options As String) As eventTreeNode()
         Dim node As eventTreeNode
 
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Dim todayEventNodes() As eventTreeNode = Nothing
                 Dim eventTreeIndex As Integer = -1
@@ -391,11 +391,11 @@ Partial Public Class MyTreeView
 
     End Function
     ''' <summary>
-    ''' The selector is fixed at 2, so the result comes from getAllUSHorseRacingWinBetdaq with options
+    ''' compileExchange is 2, so the result comes from getAllUSHorseRacingWinBetdaq with options
     ''' and False.
     ''' </summary>
     Function getAllUSHorseRacingWin(ByVal options As String) As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return getAllHorseRacingBetfair(options, """WIN""", """US""")
             Case 2

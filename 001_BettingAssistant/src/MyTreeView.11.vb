@@ -207,12 +207,12 @@ Partial Public Class MyTreeView
         Return events
     End Function
     ''' <summary>
-    ''' With the selector fixed at 2, this returns Betdaq place markets. placeDesc is used only by
+    ''' With compileExchange at 2, this returns Betdaq place markets. placeDesc is used only by
     ''' the Betfair search.
     ''' </summary>
     Public Function getAllUSHorseRacingPlace(options As String, placeDesc As String) As eventTreeNode()
         Dim events As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 events = getAllUSHorseRacingPlaceBetfair(options, placeDesc)
             Case 2
@@ -290,12 +290,12 @@ Partial Public Class MyTreeView
         Return events
     End Function
     ''' <summary>
-    ''' With the selector fixed at 2, this returns the Betdaq search with empty options, so only the
+    ''' With compileExchange at 2, this returns the Betdaq search with empty options, so only the
     ''' user settings and the name exclusion decide.
     ''' </summary>
     Public Function getAllUAEHorseRacingWin(options As String) As eventTreeNode()
         Dim events As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 events = getAllUAEHorseRacingWinBetfair(options)
             Case 2
@@ -314,7 +314,7 @@ Partial Public Class MyTreeView
     ''' </summary>
     Public Function getAllUAEHorseRacingPlace(options As String) As eventTreeNode()
         Dim events As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 events = getAllUAEHorseRacingPlaceBetfair(options)
             Case 2
@@ -327,7 +327,7 @@ Partial Public Class MyTreeView
     End Function
     Public Function getAllFRAHorseRacingWin(options As String) As eventTreeNode()
         Dim events As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 events = getAllHorseRacingBetfair(options, Chr(34) & "WIN" & Chr(34), Chr(34) & "FR" & Chr(34))
             Case 2
@@ -338,12 +338,12 @@ Partial Public Class MyTreeView
         Return events
     End Function
     ''' <summary>
-    ''' With the selector fixed at 2, the result is Nothing, which callers see the same way as a
+    ''' With compileExchange at 2, the result is Nothing, which callers see the same way as a
     ''' search with no matches.
     ''' </summary>
     Public Function getAllSINHorseRacingWin(options As String) As eventTreeNode()
         Dim events As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 events = getAllHorseRacingBetfair(options, Chr(34) & "WIN" & Chr(34), Chr(34) & "SG" & Chr(34))
             Case 2
@@ -353,7 +353,7 @@ Partial Public Class MyTreeView
     End Function
     Public Function getAllSINHorseRacingPlace(options As String) As eventTreeNode()
         Dim events As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 events = getAllHorseRacingBetfair(options, Chr(34) & "PLACE" & Chr(34), Chr(34) & "SG" & Chr(34))
             Case 2
@@ -362,11 +362,11 @@ Partial Public Class MyTreeView
         Return events
     End Function
     ''' <summary>
-    ''' With the selector fixed at 2, the result is Nothing, the same as a search with no matches.
+    ''' With compileExchange at 2, the result is Nothing, the same as a search with no matches.
     ''' </summary>
     Public Function getAllSWEHorseRacingWin(options As String) As eventTreeNode()
         Dim events As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 events = getAllHorseRacingBetfair(options, Chr(34) & "WIN" & Chr(34), Chr(34) & "SE" & Chr(34))
             Case 2
@@ -378,7 +378,7 @@ Partial Public Class MyTreeView
     End Function
     Public Function getAllSWEHorseRacingPlace(options As String) As eventTreeNode()
         Dim events As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 events = getAllHorseRacingBetfair(options, Chr(34) & "PLACE" & Chr(34), Chr(34) & "SE" & Chr(34))
             Case 2

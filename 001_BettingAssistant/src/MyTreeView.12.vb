@@ -108,12 +108,12 @@ Partial Public Class MyTreeView
         '' if options = "T" then returns All events for only TODAY
         ''
         ''''''''''''''''''''''''''''''''''''''''''''''''''
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Dim subNodes() As eventTreeNode = getAllHorseRacingBetfair(options, """PLACE""", """FR""")
                 Return subNodes
             Case 2
-                ' The selector is the constant 2, so this branch is the one taken. The Betdaq
+                ' compileExchange is 2, so this branch is the one taken. The Betdaq
                 ' lister builds the list, with True as its second argument.
                 Dim subNodes() As eventTreeNode = getAllFRAHorseRacingWinBetdaq(options, True)
                 Return subNodes
@@ -378,12 +378,12 @@ Partial Public Class MyTreeView
         '' if options = "T" then returns All events for only TODAY
         ''
         ''''''''''''''''''''''''''''''''''''''''''''''''''
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Dim subNodes() As eventTreeNode = getAllHorseRacingBetfair(options, """WIN""", """ZA""")
                 Return subNodes
             Case 2
-                ' The selector is the constant 2, so this branch is the one taken. The Betdaq
+                ' compileExchange is 2, so this branch is the one taken. The Betdaq
                 ' lister builds the list, with False as its second argument.
                 Dim subNodes() As eventTreeNode = getAllRSAHorseRacingWinBetdaq(options, False)
                 Return subNodes

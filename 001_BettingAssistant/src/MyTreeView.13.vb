@@ -84,10 +84,10 @@ Partial Public Class MyTreeView : Inherits TreeView
     End Function
 
     Public Function getAllRSAHorseRacingPlace(options As String) As eventTreeNode()
-        ' The selector is the constant 2, so this returns the Betdaq win lookup with True as its
+        ' compileExchange is 2, so this returns the Betdaq win lookup with True as its
         ' second argument. The NZL and greyhound wrappers pass True in the same position for place
         ' markets.
-        Select Case 2
+        Select Case compileExchange
 
             Case = 1
 
@@ -165,11 +165,11 @@ Partial Public Class MyTreeView : Inherits TreeView
     End Function
 
     ''' <summary>
-    ''' The selector is fixed at 2, so the Betdaq call gets an empty options string and the options
+    ''' compileExchange is 2, so the Betdaq call gets an empty options string and the options
     ''' argument is not passed on.
     ''' </summary>
     Public Function getAllNZLHorseRacingWin(options As String) As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case = 1
                 Return getAllNZLHorseRacingWinBetfair(options)
             Case = 2
@@ -242,11 +242,11 @@ Partial Public Class MyTreeView : Inherits TreeView
     End Function
 
     ''' <summary>
-    ''' The selector is fixed at 2, so this returns the Betdaq NZL lookup with True for place and an
+    ''' compileExchange is 2, so this returns the Betdaq NZL lookup with True for place and an
     ''' empty options string.
     ''' </summary>
     Public Function getAllNZLHorseRacingPlace(options As String) As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case = 1
                 Return getAllNZLHorseRacingPlaceBetfair(options)
             Case = 2
@@ -316,11 +316,11 @@ Partial Public Class MyTreeView : Inherits TreeView
 
 
     ''' <summary>
-    ''' The selector is fixed at 2, so results come from the Betdaq UK lookup with both flags False.
+    ''' compileExchange is 2, so results come from the Betdaq UK lookup with both flags False.
     ''' In this path, options is passed through.
     ''' </summary>
     Public Function getAllUKGreyhoundsWin(options As String) As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case = 1
                 Return getAllGreyhounds(options, """WIN""", """GB""")
             Case = 2
@@ -333,12 +333,12 @@ Partial Public Class MyTreeView : Inherits TreeView
     End Function
 
     ''' <summary>
-    ''' With the selector fixed at 2, only "AU" and "IE" (including their quote characters) return
+    ''' With compileExchange at 2, only "AU" and "IE" (including their quote characters) return
     ''' nodes. Any other country, GB included, or any market type other than quoted WIN or PLACE
     ''' returns Nothing. The second Betdaq argument is True for place markets.
     ''' </summary>
     Public Function getAllGreyhounds(options As String, marketType As String, country As String) As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case = 1
                 Return getAllGreyhoundsBetfair(options, marketType, country)
             Case = 2

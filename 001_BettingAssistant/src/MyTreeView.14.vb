@@ -450,9 +450,9 @@ Partial Public Class MyTreeView
     End Function
     Public Function getAllAUSGreyhoundsWin(options As String) As eventTreeNode()
 
-        ' The selector is the constant 2. So this always returns the Betdaq AUS win list with
+        ' compileExchange is 2. So this always returns the Betdaq AUS win list with
         ' place and forecast off.
-        Select Case 2
+        Select Case compileExchange
             Case = 1
                 Return getAllAUSGreyhoundsWinBetfair(options)
             Case = 2

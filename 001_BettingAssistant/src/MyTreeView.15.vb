@@ -183,12 +183,12 @@ Partial Public Class MyTreeView
     End Function
 
     ''' <summary>
-    ''' The selector is fixed at 2, so this always returns getAllAUSGreyhoundsWinBetdaq(options, True,
+    ''' compileExchange is 2, so this always returns getAllAUSGreyhoundsWinBetdaq(options, True,
     ''' False).
     ''' </summary>
     Public Function getAllAUSGreyhoundsPlace(ByVal options As String) As eventTreeNode()
 
-        Select Case 2
+        Select Case compileExchange
 
             Case 1
                 Return getAllAUSGreyhoundsPlaceBetfair(options)
@@ -358,11 +358,11 @@ Partial Public Class MyTreeView
 
     End Function
     ''' <summary>
-    ''' The selector is fixed at 2, so this always returns getAllUKGreyhoundsWinBetdaq(options, True,
+    ''' compileExchange is 2, so this always returns getAllUKGreyhoundsWinBetdaq(options, True,
     ''' False).
     ''' </summary>
     Public Function getAllUKGreyhoundsPlace(ByVal options As String) As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return getAllGreyhounds(options, """PLACE""", """GB""")
             Case 2

@@ -100,7 +100,7 @@ Partial Public Class MyTreeView
     Public Function getAllUKGreyhoundsForecast(ByVal options As String) As eventTreeNode()
 
         ' LIMIT GREY FORECAST MARKETS
-        Select Case 2
+        Select Case compileExchange
             Case targetBookmaker.Betfair
                 Return getAllUKGreyhoundsForecastBetfair(options)
             Case targetBookmaker.Betdaq
@@ -214,7 +214,7 @@ Partial Public Class MyTreeView
     End Function
 
     Public Function getAllInPlayMLBBaseball(ByVal options As String, ByVal filterByTime As Boolean, ByVal fromTime As DateTime, ByVal toTime As Date) As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case targetBookmaker.Betfair
                 Return getAllInPlayMLBBaseballBetfair(options, filterByTime, fromTime, toTime)
             Case targetBookmaker.Betdaq

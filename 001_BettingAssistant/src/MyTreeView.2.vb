@@ -190,7 +190,7 @@ Partial Public Class MyTreeView
                 ' Empty or one-character lines, such as the one left after a trailing separator,
                 ' are skipped.
                 If marketsArr(i).Length > 1 Then
-                    Select Case 2
+                    Select Case compileExchange
                         Case 1
                             parts = Split(marketsArr(i), "~")
                             pathParts = Split(parts(6), "/")
@@ -406,7 +406,7 @@ Partial Public Class MyTreeView
                                 nodeIndex = nodeIndex + 1
                                 foundEvent = New BetfairEvent
                                 foundEvent.eventName = parts(1)
-                                Select Case 2
+                                Select Case compileExchange
                                     Case 1
                                         foundEvent.venue = marketTree(marketTree.Length - 1)
                                     Case 2, 3

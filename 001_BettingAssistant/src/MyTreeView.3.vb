@@ -144,7 +144,7 @@ Partial Public Class MyTreeView
                 populateTopLevelNodes()
 
 
-                Select Case 2
+                Select Case compileExchange
                     Case 1
                         Me.TopNode.Tag.Text = "Betfair"
                     Case 2

@@ -192,7 +192,7 @@ Partial Public Class MyTreeView
     ''' Returns the tennis match markets in the chosen time window, or Nothing when none qualify.
     ''' </summary>
     Public Function getAllInPlayTennis(ByVal withScores As Boolean, ByVal filterByTime As Boolean, ByVal fromTime As Date, ByVal toTime As Date) As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return Me.getAllInPlayTennisBetfair(withScores, filterByTime, fromTime, toTime)
             Case 2

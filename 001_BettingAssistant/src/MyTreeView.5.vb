@@ -35,11 +35,11 @@ Partial Public Class MyTreeView
 
 
     ''' <summary>
-    ''' The selector is the constant 2, so this always delegates to the Betdaq variant. Changing the
+    ''' compileExchange is 2, so this always delegates to the Betdaq variant. Changing the
     ''' constant is what switches provider.
     ''' </summary>
     Public Function getAllInSoccerCorrectScore(ByVal options As String, ByVal filterByTime As Boolean, ByVal fromTime As Date, ByVal toTime As Date) As eventTreeNode()
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return getAllInSoccerCorrectScoreBetfair(options, filterByTime, fromTime, toTime)
             Case 2
@@ -133,10 +133,10 @@ Partial Public Class MyTreeView
 
         For i = 0 To nde.relatedEvents.Count - 1
             nde2 = nde.relatedEvents(i)
-            ' The selector is the constant 2, so only the "1St Half - Result" name is tested. The
+            ' compileExchange is 2, so only the "1St Half - Result" name is tested. The
             ' comparison is exact and case-sensitive, and the first related event that matches is
             ' returned.
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     If nde2.bfEvent.eventName = "Half Time" Then
                         Return nde2
@@ -168,9 +168,9 @@ Partial Public Class MyTreeView
 
         For i = 0 To nde.relatedEvents.Count - 1
             nde2 = nde.relatedEvents(i)
-            ' The selector is the constant 2, so only names whose first 10 characters are
+            ' compileExchange is 2, so only names whose first 10 characters are
             ' "Under/Over" qualify.
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     If Mid(nde2.bfEvent.eventName, 1, 10) = "Over/Under" _
                         And InStr(nde2.bfEvent.eventName, ou) Then
@@ -252,8 +252,8 @@ Partial Public Class MyTreeView
                                     , ByVal filterByTime As Boolean _
                                     , ByVal fromTime As Date _
                                     , ByVal toTime As Date) As eventTreeNode()
-        ' The selector is the constant 2, so this always delegates to the Betdaq variant.
-        Select Case 2
+        ' compileExchange is 2, so this always delegates to the Betdaq variant.
+        Select Case compileExchange
             Case 1
                 Return getAllInPlaySoccerBetfair(includeHalfTime, includeNotInPlay, includeUnmanaged, onlyUnmanaged, options, filterByTime, fromTime, toTime)
             Case 2
@@ -409,13 +409,13 @@ Partial Public Class MyTreeView
     End Function
 
     ''' <summary>
-    ''' The selector is the constant 2, so this always delegates to the Betdaq variant.
+    ''' compileExchange is 2, so this always delegates to the Betdaq variant.
     ''' </summary>
     Public Function getAllInPlaySoccerCustom(ByVal filterByTime As Boolean _
                                     , ByVal fromTime As Date _
                                     , ByVal toTime As Date) As eventTreeNode()
 
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return getAllInPlaySoccerCustomBetfair(filterByTime, fromTime, toTime)
             Case 2
@@ -580,9 +580,9 @@ Partial Public Class MyTreeView
                                     , ByVal filterByTime As Boolean _
                                     , ByVal fromTime As Date _
                                     , ByVal toTime As Date) As eventTreeNode()
-        ' The selector is the constant 2, so this always delegates to the Betdaq variant, and
+        ' compileExchange is 2, so this always delegates to the Betdaq variant, and
         ' goals is passed through unchanged.
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return getAllOverUnderSoccerBetfair(goals, filterByTime, fromTime, toTime)
             Case 2

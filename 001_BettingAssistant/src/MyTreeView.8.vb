@@ -309,7 +309,7 @@ Partial Public Class MyTreeView : Inherits TreeView
 
         ' The constant always selects Case 2, so this calls the Betdaq UAE-style routine with
         ' placeMarket True.
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return getAllHorseRacingBetfair(options, """PLACE""", """GB""")
             Case 2
@@ -423,7 +423,7 @@ Partial Public Class MyTreeView : Inherits TreeView
 
         ' The constant always selects Case 2. False asks for win markets rather than place
         ' markets.
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return getAllHorseRacingBetfair(options, """WIN""", """IE""")
             Case 2

@@ -83,8 +83,8 @@ Partial Public Class MyTreeView
     '' </summary>
     Public Function getAllIREHorseRacingPlace(ByVal options As String) As eventTreeNode()
         Dim allTN() As eventTreeNode = Nothing
-        ' The constant 2 always selects the second branch, so the other cases never run.
-        Select Case 2
+        ' compileExchange (2) always selects the second branch, so the other cases never run.
+        Select Case compileExchange
             Case 1
                 allTN = getAllHorseRacingBetfair(options, """PLACE""", """IE""")
             Case 2
@@ -239,9 +239,9 @@ Partial Public Class MyTreeView
 
     Public Function getAllAUSHorseRacingWin(options As String) As eventTreeNode()
         Dim allTN() As eventTreeNode = Nothing
-        ' The constant 2 always selects the second branch. That call receives an empty string, not
+        ' compileExchange (2) always selects the second branch. That call receives an empty string, not
         ' options.
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 allTN = getAllHorseRacingBetfair(options, """WIN""", """AU""")
             Case 2

@@ -408,7 +408,7 @@ Public Class NewBet
 
     Private Sub OddsSelect_ValueChanged(sender As Object, e As EventArgs) Handles OddsSelect.ValueChanged
         If Not asianMarket And Not tb.lineMarket Then
-            Select Case 2
+            Select Case compileExchange
                 Case 1 'OLD VERSION
                     Select Case OddsSelect.Value
                         Case 1 To 1.99D
@@ -454,7 +454,7 @@ Public Class NewBet
 
             End Select
 
-            Select Case 2
+            Select Case compileExchange
                 Case 1 'vecchia versione
                     Select Case OddsSelect.Value
                         Case 1.98D

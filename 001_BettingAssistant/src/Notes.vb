@@ -171,8 +171,8 @@ Public Class Notes
         sport_ = sport
         Select Case sport
             Case sportEnum.HorseRacing
-                ' Only the Case 2 branch runs, since the selector is the constant 2.
-                Select Case 2
+                ' Only the Case 2 branch runs, since compileExchange is 2.
+                Select Case compileExchange
                     Case 1
                         fname = My.Settings.horseNotesFolder & "\BA_Horse_Notes.xml"
                     Case 2
@@ -181,7 +181,7 @@ Public Class Notes
                         fname = My.Settings.horseNotesFolder & "\BA_Valrenia_Horse_Notes.xml"
                 End Select
             Case sportEnum.Greyhounds
-                Select Case 2
+                Select Case compileExchange
                     Case 1
                         fname = My.Settings.horseNotesFolder & "\BA_Greyhound_Notes.xml"
                     Case 2
@@ -190,7 +190,7 @@ Public Class Notes
                         fname = My.Settings.horseNotesFolder & "\BA_Valrenia_Greyhound_Notes.xml"
                 End Select
             Case sportEnum.Golf
-                Select Case 2
+                Select Case compileExchange
                     Case 1
                         fname = My.Settings.horseNotesFolder & "\BA_Golf_Notes.xml"
                     Case 2

@@ -108,10 +108,10 @@ Public Class PlaceBetForm
 
         If currentTab.binaryMarket = False Then
             If currentTab.asianMarket = False And currentTab.lineMarket = False Then
-                ' The selector is the constant 2, so only the Case 2, 3 ladder runs. The step size
+                ' compileExchange is 2, so only the Case 2, 3 ladder runs. The step size
                 ' is chosen from the value before the next spin, e.g. 0.05 anywhere from 3 to
                 ' 3.95.
-                Select Case 2
+                Select Case compileExchange
                     Case 1
                         Select Case oddsInput.Value
                             Case 1 To 1.99D
@@ -173,7 +173,7 @@ Public Class PlaceBetForm
         ' snapped to 2.99, the top of the 0.01 band. oldValue separates this from a value of 2.95
         ' typed directly.
         If currentTab.binaryMarket = False And currentTab.asianMarket = False Then
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     Select Case oddsInput.Value
                         Case 1.98D

@@ -89,10 +89,10 @@ Partial Public Class Preferences
             My.Settings.prices_API = Prices_API.Checked
             My.Settings.listBets_API = ListBets_API.Checked
             My.Settings.placeBets_API = PlaceBets_API.Checked
-            ' The selector is the constant 2, so only the Case 2, 3 branch runs. The stored chart
+            ' compileExchange is 2, so only the Case 2, 3 branch runs. The stored chart
             ' number is always one above the list index, so the first entry (index 0) is saved as
             ' 1.
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     My.Settings.defaultLadderChart = DefaultLadderChart.SelectedIndex
                 Case 2, 3

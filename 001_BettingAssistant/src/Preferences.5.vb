@@ -223,9 +223,9 @@ Partial Public Class Preferences
             ListBets_API.Checked = My.Settings.listBets_API
             PlaceBets_API.Checked = My.Settings.placeBets_API
 
-            ' Select Case 2 always takes the Case 2, 3 branch, so the one-based mapping below is
+            ' Select Case compileExchange always takes the Case 2, 3 branch, so the one-based mapping below is
             ' the one in force.
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     DefaultLadderChart.SelectedIndex = My.Settings.defaultLadderChart
                 Case 2, 3

@@ -47,7 +47,7 @@ Public Class Profiles
                 ListBox1.Items.RemoveAt(iNames)
                 ' delete the stored file
                 Dim fileName As String = ""
-                Select Case 2
+                Select Case compileExchange
                     Case 1
                         fileName = Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) + "\Raldador Software\Betting Assistant\user_" + profile + ".config"
                     Case 2

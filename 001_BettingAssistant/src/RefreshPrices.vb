@@ -85,7 +85,7 @@ Public Class RefreshPrices
                 ' VB string comparison treats Nothing and "" as equal, so switching between them
                 ' changes nothing.
                 If Value <> _currentMarketId Then
-                    Select Case 2
+                    Select Case compileExchange
                         Case 1
                             If Not IsNothing(exchAPI.bfStream) Then
                                 exchAPI.bfStream.unsubscribeMarket(_currentMarketId, False, -1)

@@ -56,8 +56,8 @@ Partial Public Class RemoteLib
             If Not pricesUpdatedCallBack_.Contains(value) Then
                 pricesUpdatedCallBack_.Add(value)
                 If My.Settings.streamPrices Then
-                    ' The selector is the constant 2, so only the bqStream branch runs.
-                    Select Case 2
+                    ' compileExchange is 2, so only the bqStream branch runs.
+                    Select Case compileExchange
                         Case 1
                             exchAPI.bfStream.comInterfaceConnected = True                   'Tell the price streaming object to start providing us with updates
                         Case 2
@@ -75,7 +75,7 @@ Partial Public Class RemoteLib
                 ' Streaming to this interface stops only when the last price callback has been
                 ' removed.
                 If My.Settings.streamPrices And pricesUpdatedCallBack_.Count = 0 Then
-                    Select Case 2
+                    Select Case compileExchange
                         Case 1
                             exchAPI.bfStream.comInterfaceConnected = False                  'Tell the price streaming object to stop providing us with updates
                         Case 2

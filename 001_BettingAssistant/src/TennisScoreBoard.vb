@@ -16,7 +16,7 @@ Public Class TennisScoreBoard
     End Sub
 
     Private Sub TennisScoreBoard_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 AddHandler tennisScoresRefresher.scoresUpdated, AddressOf scoresUpdated
                 AddHandler exchAPI.betfairTennisScores.marketSubscribed, AddressOf refreshMarkets

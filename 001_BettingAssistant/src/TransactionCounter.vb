@@ -230,8 +230,8 @@ Public Class TransactionCounter
 
     Public Sub saveTransactionLog()
         Try
-            ' The selector is the literal 2, so only the Case 2 folders are purged.
-            Select Case 2
+            ' compileExchange is 2, so only the Case 2 folders are purged.
+            Select Case compileExchange
                 Case 1
                     deleteOldFiles(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Raldador Software\Betting Assistant\Transaction Logs")
                     deleteOldFiles(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Raldador Software\Betting Assistant\Diagnostic Logs")
@@ -247,7 +247,7 @@ Public Class TransactionCounter
             ' Old files are purged even when saving is switched off.
             If My.Settings.saveTransactionLog Then
                 Dim folderName As String = ""
-                Select Case 2
+                Select Case compileExchange
                     Case 1
                         folderName = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Raldador Software\Betting Assistant\Transaction Logs"
                     Case 2
@@ -311,7 +311,7 @@ Public Class TransactionCounter
     Private Sub archiveDiagnosticLog()
         Try
             Dim folderName As String = ""
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     folderName = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Raldador Software\Betting Assistant\Diagnostic Logs"
                 Case 2

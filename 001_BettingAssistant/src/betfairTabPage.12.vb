@@ -22,7 +22,7 @@ Partial Public Class betfairTabPage
             RemoveHandler throttleLimitChanged, AddressOf throttleChanged
             RemoveHandler pricesPanelTableLayoutPanel.gridAddedOrRemoved, AddressOf gridAddedOrRemoved
             RemoveHandler EO.Base.Runtime.Exception, AddressOf webBrowserException
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     RemoveHandler BetfairOrderStream.ordersUpdated, AddressOf requestBetsRefresh
                     RemoveHandler PricesStream.pricesUpdated, AddressOf pricesStreamUpdated

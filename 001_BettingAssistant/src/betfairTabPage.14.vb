@@ -250,7 +250,7 @@ Partial Public Class betfairTabPage
                     ' The owner is set before Show, so the chart stays above the main form.
                     popup.Owner = MainForm
                     popup.Show()
-                    Select Case 2
+                    Select Case compileExchange
                         Case 1 'live betfair screen
                             popup.showChart("https://graphs.betfair.com/#/" & marketDetails.completeMarketId & "/" & marketDetails.runners(r).selectionId & "/" & marketDetails.runners(r).handicap, currentMarket)
                         Case 2 'betdaq screen
@@ -276,7 +276,7 @@ Partial Public Class betfairTabPage
 
     Private Sub ladderChartClick(ByVal r As Integer)
         Try
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     Dim popup As New SelectionChart(Me)
                     popup.idx = r

@@ -299,7 +299,7 @@ Partial Public Class betfairTabPage
                 For i = TabControl2.TabCount - 1 To 0 Step -1
                     thisTabPage = TabControl2.TabPages(i)
                     thisMarket(i) = thisTabPage.currentMarketId
-                    Select Case 2
+                    Select Case compileExchange
                         Case 1
                             thisTabPage.deleteCouponMarket(True, False)
                         Case 2, 3

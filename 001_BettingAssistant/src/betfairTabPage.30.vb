@@ -256,7 +256,7 @@ Partial Public Class betfairTabPage
                     ' Streams were already resubscribed for the reloaded coupon, so the
                     ' unsubscribe block below is skipped.
                     unsubStream = False
-                    Select Case 2
+                    Select Case compileExchange
                         Case 1
                             bfStream.unsubscribeMarket(oldMarketId, True, -1)
                         Case 2
@@ -273,7 +273,7 @@ Partial Public Class betfairTabPage
             If Not IsNothing(exchInterface) Then exchInterface.selectCouponMarket(True)
             closing = True
             If unsubStream Then
-                Select Case 2
+                Select Case compileExchange
                     Case 1 : bfStream.unsubscribeMarket(Me.currentMarketId, resubStream, thisTabIndex)
                     Case 2 : If My.Settings.streamPrices Then bqStream.subscribeAllMarkets()
                 End Select

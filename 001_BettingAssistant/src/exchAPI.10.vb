@@ -447,7 +447,7 @@ Partial Public Class exchAPI
 
 
     ''' <summary>
-    ''' The Select uses the constant 2, so this always returns getAccountFundsBetdaq(). ausWallet
+    ''' The Select uses compileExchange, which is 2, so this always returns getAccountFundsBetdaq(). ausWallet
     ''' and logResponse only affect the Betfair branch.
     ''' </summary>
     Public Function getAccountFunds(ByVal ausWallet As Boolean, Optional ByVal logResponse As Boolean = False) As GetAccountFundsResp
@@ -459,7 +459,7 @@ Partial Public Class exchAPI
         'With Betdaq and Valrenia, amendments to balances are only every update at help centre processing times,
         'so the balance - liability figure is more useful in determining stake size
 
-        Select Case 2 ' 1 = Betfair, 2 = Betdaq, 3 = Valrenia
+        Select Case compileExchange ' 1 = Betfair, 2 = Betdaq, 3 = Valrenia
             Case 1
                 Return getAccountFundsBetfair(ausWallet, logResponse, 30000)
             Case 2

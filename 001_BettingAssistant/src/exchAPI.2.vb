@@ -138,7 +138,7 @@ Partial Public Class exchAPI
 
     Public Sub logout()
 
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 logoutBetfair()
             Case 2
@@ -266,7 +266,7 @@ Partial Public Class exchAPI
         ' Orders are registered as pending before they are sent, so they are tracked while
         ' placement is in progress.
         pendingId = addPendingOrders(orders, pendingOrdersId)
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return placeOrdersBetfair(marketId, ausMarket, orders, timeOut, pendingId)
             Case 2

@@ -160,7 +160,7 @@ Partial Public Class exchAPI
     ''' Cancels the given bets on the exchange in use.
     ''' </summary>
     Public Function cancelOrders(marketId As String, ausMarket As Boolean, orders As CancelBets(), timeOut As Integer) As CancelBetsResp
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return cancelOrdersBetfair(marketId, ausMarket, orders, timeOut)
             Case 2
@@ -177,7 +177,7 @@ Partial Public Class exchAPI
     ''' stream flags only concern the Betfair branch, which this build does not have.
     ''' </summary>
     Public Function getCurrentBets(ByVal marketId As String, ByVal settledSelecIds As Hashtable, ByVal betIds() As Long, ByVal ausMarket As Boolean, ByVal tb As betfairTabPage, ByVal timeout As Integer, ByRef resultCode As String, ByVal waitForNextRefresh As Boolean, ByVal initialBets As Boolean) As MUBet()
-        Select Case 2
+        Select Case compileExchange
             Case 2
                 If waitForNextRefresh Then waitForNextBetdaqListOrders()
                 Return getCurrentBetsBetdaq(marketId, betIds, ausMarket, tb, timeout, resultCode)
@@ -197,7 +197,7 @@ Partial Public Class exchAPI
     ''' is not needed).
     ''' </summary>
     Private Shared Sub betsRefreshTimerElapsed(ByVal state As Object)
-        Select Case 2
+        Select Case compileExchange
             Case 2
                 refreshBetdaqBets()
             Case 3

@@ -344,8 +344,8 @@ Partial Public Class exchAPI
     End Sub
 
     Public Function getEventTypes(ByVal locale As String) As GetEventTypesResp
-        ' The selector is the constant 2, so only getEventTypesBetdaq runs and locale is unused.
-        Select Case 2
+        ' compileExchange is 2, so only getEventTypesBetdaq runs and locale is unused.
+        Select Case compileExchange
             Case 1
                 getEventTypes = getEventTypesBetfair(locale)
             Case 2

@@ -188,9 +188,9 @@ Partial Public Class exchAPI
                                      timeout As Integer, ByRef resultCode As String, ladderDepth As Integer,
                                      Optional waitForTradedVolume As Boolean = False) As String
 
-        ' The selector is the constant 2, so every call goes to getPricesBetdaq and the other
+        ' compileExchange is 2, so every call goes to getPricesBetdaq and the other
         ' branches are never reached.
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return getPricesBetfair(marketId, ausMarket, includeFullDepth, includeTradedVol, tb, timeout, resultCode, ladderDepth)
             Case 2

@@ -326,12 +326,12 @@ Partial Public Class exchAPI
     End Sub
 
     ''' <summary>
-    ''' The selector is the constant 2, so only the Betdaq branch ever runs and Return Nothing is
+    ''' compileExchange is 2, so only the Betdaq branch ever runs and Return Nothing is
     ''' never reached.
     ''' </summary>
     Public Function login(ByVal userName As String, ByVal password As String) As LoginResp
         'API login.
-        Select Case 2
+        Select Case compileExchange
             Case 1
                 Return loginBetfair(userName, password, False)
             Case 2

@@ -554,7 +554,7 @@ Public Class RefreshSilks
                     forecastPrice(currentIndex) = ""
                 End If
 
-                Select Case 2
+                Select Case compileExchange
                     Case 1
                         horseForm(currentIndex) = "Jockey: " & jockey(currentIndex) & vbLf & "Trainer: " & trainer(currentIndex) & vbLf & "Owner: " & owner(currentIndex) & vbLf & "Age/weight: " & ageWeight(currentIndex) & vbLf & "Jockey claim: " & jockeyClaim(currentIndex) & vbLf & "Bred: " & bred(currentIndex) & vbLf & "Dam: " & dam(currentIndex) & vbLf & "Sire: " & sire(currentIndex) & vbLf & "DamSire: " & damSire(currentIndex) & vbLf & "Colour/Sex: " & colourSex(currentIndex) & vbLf & "Form: " & horsePastForm(currentIndex) & vbLf & "Official rating: " & officialRating(currentIndex) & vbLf & "Forecast price: " & forecastPrice(currentIndex) & vbLf & "Days since last run: " & daysSinceLastRun(currentIndex) & vbLf & "Wearing: " & wearing(currentIndex) & vbLf & "Stall draw: " & stallDraw(currentIndex)
                     Case 2, 3
