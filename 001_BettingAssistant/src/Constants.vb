@@ -1,5 +1,5 @@
 ''' <summary>
-''' The exchange API this build calls (exchAPI.5.vb cancelOrdersByMarket and the like). The
+''' The exchange API this build calls (exchAPI.CancelOrdersByMarket.vb cancelOrdersByMarket and the like). The
 ''' Betdaq build calls the Betdaq API.
 ''' </summary>
 Public NotInheritable Class Constants

@@ -53,7 +53,7 @@ Public Enum enumProgramType
 End Enum
 
 ''' <summary>
-''' The site whose markets the coupon loaders fetch (MyTreeView.17.vb). The Valrenia build goes
+''' The site whose markets the coupon loaders fetch (MyTreeView.ContextMenu.vb). The Valrenia build goes
 ''' through the Betdaq loaders, as BetdaqHK.
 ''' </summary>
 Public Enum targetBookmaker
@@ -73,7 +73,7 @@ End Enum
 
 ''' <summary>
 ''' My.Settings.defaultInterface, the interface a new tab opens with: 0 the grid, 1 the ladder
-''' (Preferences.4.vb; MyListBox and MyTreeView.18 switch a new tab on 1).
+''' (Preferences.Save.vb; MyListBox and MyTreeView.Coupons switch a new tab on 1).
 ''' </summary>
 Public Enum interfaceType
     Web = 1
@@ -90,7 +90,7 @@ End Enum
 
 ''' <summary>
 ''' COM is the grid (0): on it the bets refresh finds each selection by the grid's rows and then
-''' repaints the grid (betfairTabPage.22.vb).
+''' repaints the grid (betfairTabPage.UpdateMyBets.vb).
 ''' </summary>
 Public Enum ENUMbetfairInterfaceType
     COM = 0

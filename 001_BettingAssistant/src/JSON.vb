@@ -3,7 +3,7 @@ Imports System.Globalization
 Imports System.Text
 
 ' The files reach this helper as JSON.JSON.JsonDecode, inside the root namespace
-' (Imports Betting_Assistant.JSON in Chart.5.vb).
+' (Imports Betting_Assistant.JSON in Chart.Axis.vb).
 Namespace JSON
 
     ''' <summary>

@@ -2,7 +2,7 @@ Namespace betdaq
 
     ''' <summary>
     ''' Market status codes as the API sends them in Status, the same codes the other price paths
-    ''' test by number (exchAPI.17.vb, betdaqStream.vb): 2 active, 3 suspended.
+    ''' test by number (exchAPI.CompressPrices.vb, betdaqStream.vb): 2 active, 3 suspended.
     ''' </summary>
     Public Enum enumMarketStatus As Short
         ACTIVE = 2
@@ -11,7 +11,7 @@ Namespace betdaq
 
     ''' <summary>
     ''' Selection status codes as the API sends them in Status. As the other price paths read them
-    ''' (exchAPI.17.vb, betdaqStream.vb), 4 is a non-runner and 1, 2, 3, 5, 6, 8 and 9 are listed
+    ''' (exchAPI.CompressPrices.vb, betdaqStream.vb), 4 is a non-runner and 1, 2, 3, 5, 6, 8 and 9 are listed
     ''' as runners (2 active).
     ''' </summary>
     Public Enum enumRunnerStatus As Short

@@ -91,7 +91,7 @@ Namespace My
             End Set
         End Property
 
-        ' exchAPI.9 sets True unless disableRollUpStakes (default False)
+        ' exchAPI.GetPrices sets True unless disableRollUpStakes (default False)
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Configuration.SettingsProviderAttribute(GetType(Betting_Assistant.PortableSettingsProvider)), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
@@ -119,7 +119,7 @@ Namespace My
             End Set
         End Property
 
-        ' RollUpStakes 0..1000; 0 tested at exchAPI.9:267
+        ' RollUpStakes 0..1000; 0 tested in exchAPI.GetPrices getPrices
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Configuration.SettingsProviderAttribute(GetType(Betting_Assistant.PortableSettingsProvider)), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
@@ -3014,7 +3014,7 @@ Namespace My
             End Set
         End Property
 
-        ' exchange address before the server suffix (exchAPI.2.vb loginBetdaq)
+        ' exchange address before the server suffix (exchAPI.Login.vb loginBetdaq)
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Configuration.SettingsProviderAttribute(GetType(Betting_Assistant.PortableSettingsProvider)), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
@@ -3028,7 +3028,7 @@ Namespace My
             End Set
         End Property
 
-        ' exchange address for the .com2 server choice (exchAPI.2.vb loginBetdaq)
+        ' exchange address for the .com2 server choice (exchAPI.Login.vb loginBetdaq)
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Configuration.SettingsProviderAttribute(GetType(Betting_Assistant.PortableSettingsProvider)), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
