@@ -2156,7 +2156,7 @@ Public Class BetsManager
             For selecon = 0 To tb.marketDetails.runners.Length - 1
 
                 ' If not binary market, then check if runner is a potential winner
-                If tb.betfairInterfaceType = 0 Then
+                If tb.betfairInterfaceType = LayoutType.Grid Then
                     found = False
                     For i = 0 To tb.BetsData.Rows.Count - 1
                         If tb.BetsData.Rows(i).Item("Selection").ToString = tb.marketDetails.runners(selecon).name Then
@@ -2191,7 +2191,7 @@ Public Class BetsManager
             Next
 
             ' If binary offer display Place bets
-            If tb.showPlaceMarketSelected And tb.betfairInterfaceType = 0 Then
+            If tb.showPlaceMarketSelected And tb.betfairInterfaceType = LayoutType.Grid Then
 
                 ' Selection ids come from placeMarketDetails, but names and handicaps come from
                 ' marketDetails at the same index, so both lists must share runner order.
@@ -2259,7 +2259,7 @@ Public Class BetsManager
             For selecNo = 0 To tb.marketDetails.runners.Length - 1
 
                 ' If not binary market, then check if runner is a potential winner
-                If tb.betfairInterfaceType = 0 Then
+                If tb.betfairInterfaceType = LayoutType.Grid Then
                     found = False
                     For i = 0 To tb.BetsData.Rows.Count - 1
                         If tb.BetsData.Rows(i).Item("Selection").ToString = tb.marketDetails.runners(selecNo).name Then
@@ -2293,7 +2293,7 @@ Public Class BetsManager
             Next
 
             ' If binary market, then display place bets
-            If tb.showPlaceMarketSelected And tb.betfairInterfaceType = 0 Then
+            If tb.showPlaceMarketSelected And tb.betfairInterfaceType = LayoutType.Grid Then
 
                 For selecNo = 0 To tb.placeMarketDetails.runners.Length - 1
 

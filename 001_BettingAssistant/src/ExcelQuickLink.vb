@@ -685,7 +685,7 @@ Public Class ExcelQuickLink
                                     lastExcelQuickLinkTabNo = currentTabNo
                                     tb = getTabPage(currentTabNo)
                                     If Not IsNothing(tb) Then
-                                        If tb.betfairInterfaceType = 1 Then changeInterface(tb)
+                                        If tb.betfairInterfaceType = LayoutType.Ladder Then changeInterface(tb)
                                         factive = autoLoadMarkets(tb, False, DirectCast(.Cells("QuickPickMarkets"), DataGridViewCheckedListBoxCell).getCheckedItemsAsStringCollection)
                                         If .Cells("AutoSelectFirstMarket").Value And factive Then
                                             goFirstMarket(tb)

@@ -203,7 +203,7 @@ Partial Public Class betfairTabPage
         isCrossMatched = Not (isCrossMatched)
         ' Interface type 0 uses the grid. Any other value uses the ladder button and prices
         ' ladder.
-        If betfairInterfaceType = 0 Then
+        If betfairInterfaceType = LayoutType.Grid Then
             gridInterface.setXMButtonColour()
             requestRefresh()
         Else

@@ -168,7 +168,7 @@ Public Class GreyhoundInfo
                     rpPostPick = Mid(rpPostPick, 1, 5)
                     ' The data arrays are always filled. Labels are only written when the
                     ' interface type is 1.
-                    If tb.betfairInterfaceType = 1 Then
+                    If tb.betfairInterfaceType = LayoutType.Ladder Then
                         Me.Invoke(New setPostPickTextDeleg(AddressOf setPostPickText), New String() {"Post Pick " + Mid(t, p, p1 - p)})
                     End If
                 End If
@@ -178,7 +178,7 @@ Public Class GreyhoundInfo
                 getForm(t)
                 getForeCast(t)
                 getOddsCheckerURL()
-                If tb.betfairInterfaceType = 1 Then
+                If tb.betfairInterfaceType = LayoutType.Ladder Then
                     Me.Invoke(New setLoadingLabelVisibleDeleg(AddressOf setLoadingLabelVisible), New Object() {False})
                 End If
                 rpPricesUrl = "http://www.racingpost.com/greyhounds/card.sd#resultDay=" + d + "&raceId=" + raceId + "&top_black_tabs=1"
@@ -249,7 +249,7 @@ Public Class GreyhoundInfo
     End Sub
 
     Private Sub updateForm(ByVal n As Integer, ByVal f As String)
-        If tb.betfairInterfaceType = 1 Then
+        If tb.betfairInterfaceType = LayoutType.Ladder Then
             Controls("Form" + n.ToString).Text = f
         End If
     End Sub
@@ -289,7 +289,7 @@ Public Class GreyhoundInfo
                             lastCell = Replace(Replace(lastCell, "&nbsp;", ""), " ", "")                            
                             Dim f As Decimal = oddsToDecimal(lastCell)
                             If getDogNr(d) <> 0 Then
-                                If tb.betfairInterfaceType = 1 Then
+                                If tb.betfairInterfaceType = LayoutType.Ladder Then
                                     Me.Invoke(New updateForecastDeleg(AddressOf updateForecast), New String() {"ForecastPrice" + getDogNr(d).ToString, Format(f, "0.00")})
                                 End If
                                 rpForeCast(getDogNr(d) - 1) = f
@@ -357,7 +357,7 @@ Public Class GreyhoundInfo
                 p1 = InStr(p, t, """")
                 dogId(n) = Mid(t, p, p1 - p)
                 n = n + 1
-                If tb.betfairInterfaceType = 1 Then
+                If tb.betfairInterfaceType = LayoutType.Ladder Then
                     Me.Invoke(New updateBestTimeDeleg(AddressOf updateBestTime), New Object() {n, n.ToString + ". " + dog, drv})
                 End If
                 bestTimes(n - 1) = Val(drv)
@@ -411,7 +411,7 @@ Public Class GreyhoundInfo
                     Next
                     p1 = nextPos
                     n = n + 1
-                    If tb.betfairInterfaceType = 1 Then
+                    If tb.betfairInterfaceType = LayoutType.Ladder Then
                         Me.Invoke(New updateFormDeleg(AddressOf updateForm), New Object() {n, f})
                     End If
                     dogForm(n - 1) = f
@@ -637,10 +637,10 @@ Public Class GreyhoundInfo
         Array.Sort(dogRatings, New dogRatingSorter)
 
         For n = 0 To 5
-            If tb.betfairInterfaceType = 1 Then
+            If tb.betfairInterfaceType = LayoutType.Ladder Then
                 Me.Invoke(New setControlTextDeleg(AddressOf setControlText), New String() {"Rating" + (dogRatings(n).dogNr + 1).ToString, Format(dogRatings(n).rating, "0.00")})
             End If
-            If tb.betfairInterfaceType = 1 Then
+            If tb.betfairInterfaceType = LayoutType.Ladder Then
                 ' MF shows the dog's rank, 1 to 6, in the rating order.
                 Me.Invoke(New setControlTextDeleg(AddressOf setControlText), New String() {"MF" + (dogRatings(n).dogNr + 1).ToString, (n + 1).ToString})
             End If

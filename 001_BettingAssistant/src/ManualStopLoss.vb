@@ -187,7 +187,7 @@ Public Class ManualStopLoss
 
                 End Try
             End If
-            If tb.betfairInterfaceType = 0 Then
+            If tb.betfairInterfaceType = LayoutType.Grid Then
                 For c = 0 To tb.BetsData.Rows.Count - 1
                     If tb.BetsData.Rows(c).Item("SelectionId").ToString = selecId Then
                         setGridData(c, "BetStatus", "0")

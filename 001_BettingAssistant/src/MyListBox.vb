@@ -855,7 +855,7 @@ Public Class MyListBox : Inherits ListBox
                     tb.loadCouponProgFrm.ProgressBar1.Maximum = up
                     tb.loadCouponProgFrm.Text = "Opening Coupon ..."
 
-                    If tb.betfairInterfaceType = 1 Then tb.switchInterfaceClicked()
+                    If tb.betfairInterfaceType = LayoutType.Ladder Then tb.switchInterfaceClicked()
 
                     Dim t As New Thread(AddressOf tb.loadCouponThread)
                     t.IsBackground = True

@@ -250,7 +250,7 @@ Partial Public Class MyTreeView : Inherits TreeView
                     tb.loadCouponProgFrm.ProgressBar1.Value = 0
                     tb.loadCouponProgFrm.ProgressBar1.Maximum = marketLen
                     tb.loadCouponProgFrm.Text = "Opening Coupon ..."
-                    If tb.betfairInterfaceType = 1 Then
+                    If tb.betfairInterfaceType = LayoutType.Ladder Then
                         tb.switchInterfaceClicked()
                     End If
 

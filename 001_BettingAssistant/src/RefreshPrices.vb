@@ -321,7 +321,7 @@ Public Class RefreshPrices
                         'Consider optimising Decompress routines - bulk of refresh time.
                         marketPricesDecomp.decompressMarketPrices(marketPrices, tb, tb.asianMarket)
                     End If
-                    If showPlaceMarketSelected And tb.betfairInterfaceType = 0 Then
+                    If showPlaceMarketSelected And tb.betfairInterfaceType = LayoutType.Grid Then
                         Try
                             timedOut = False : sw.Reset() : sw.Start()
                             If My.Settings.fullMarketDepth = False Then prices = exchAPI.getPrices(placeMarketId, ausMarket, includeMarketDepth, includeTradedVolume, tb, timeout, errMsg, 3, False)
@@ -505,7 +505,7 @@ Public Class RefreshPrices
             End SyncLock
         End If
         If popUpChartVisible = False Then
-            If tb.betfairInterfaceType = 0 Then 'not very efficient in the case of MultiStake - the axtra depth won't be needed - to review in future versions.
+            If tb.betfairInterfaceType = LayoutType.Grid Then 'not very efficient in the case of MultiStake - the axtra depth won't be needed - to review in future versions.
                 If CDbl(tb.currentMarketId) = 0 Or My.Settings.refreshLadderFullDepth = False Or tb.ladderPopUpInstances = 0 Then checkIncludeMarketDepth = False
                 ' With ladder pop-ups open, the configured depth replaces 3.
                 If tb.ladderPopUpInstances <> 0 Then ladderDepth = My.Settings.ladderDepth
@@ -517,7 +517,7 @@ Public Class RefreshPrices
     End Function
     Private Function checkIncludeTradedVolume() As Boolean
         checkIncludeTradedVolume = True
-        If betfairInterfaceType = 0 Then
+        If betfairInterfaceType = LayoutType.Grid Then
             ' Traded volume is still requested when an Excel sheet wants the average matched price
             ' or that column is visible, even with no ladder pop-up.
             If (CDbl(currentMarketId) = 0 Or My.Settings.refreshLadderMarketVolume = False Or tb.ladderPopUpInstances = 0) And Not (tb.excelSheet <> "" And tb.includeAvgLastMatchedPriceInExcel) And My.Settings.avgMatchedPriceColVisible = False Then checkIncludeTradedVolume = False

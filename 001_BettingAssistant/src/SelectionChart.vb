@@ -163,7 +163,7 @@ Public Class SelectionChart
         ' When the place market is shown with interface type 0, each runner gets two entries, win
         ' then place. Entry 2n is runner n's win market and 2n+1 its place market, and
         ' SelectionCombo_SelectedIndexChanged decodes that layout.
-        If Not (tb.showPlaceMarketSelected And tb.betfairInterfaceType = 0) Then
+        If Not (tb.showPlaceMarketSelected And tb.betfairInterfaceType = LayoutType.Grid) Then
           SelectionCombo.items.Add(New SelectionComboItem(s, "", "", 0, ""))
         Else
           SelectionCombo.items.Add(New SelectionComboItem(s, "", "", 0, ""))
@@ -630,7 +630,7 @@ Public Class SelectionChart
       idx = SelectionCombo.SelectedIndex
       ChartPanel.setSelection = idx
       placeMarketSelection = False
-      If Not (tb.showPlaceMarketSelected And tb.betfairInterfaceType = 0) Then
+      If Not (tb.showPlaceMarketSelected And tb.betfairInterfaceType = LayoutType.Grid) Then
         selectionId = tb.marketDetails.runners(idx).selectionId
         handicap = tb.marketDetails.runners(idx).handicap
         currentMarketId = CInt(Val(tb.currentMarketId))

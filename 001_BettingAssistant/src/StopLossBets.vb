@@ -106,17 +106,17 @@ Public Class StopLossBets
     End Sub
     Private Function lastPriceMatched(ByVal idx As Integer) As Decimal
         ' Any other interface type returns 0.
-        If tb.betfairInterfaceType = 0 Then
+        If tb.betfairInterfaceType = LayoutType.Grid Then
             lastPriceMatched = getVal(tb.BetsData.Rows(idx).Item("lastMatched").ToString)
         End If
     End Function
     Private Function layOdds(ByVal idx As Integer) As Decimal
-        If tb.betfairInterfaceType = 0 Then
+        If tb.betfairInterfaceType = LayoutType.Grid Then
             layOdds = getVal(tb.BetsData.Rows(idx).Item("Lay Odds 1").ToString)
         End If
     End Function
     Private Function backOdds(ByVal idx As Integer) As Decimal
-        If tb.betfairInterfaceType = 0 Then
+        If tb.betfairInterfaceType = LayoutType.Grid Then
             backOdds = tb.getOdds(tb.BetsData.Rows(idx).Item("Back Odds 1").ToString)
         End If
     End Function

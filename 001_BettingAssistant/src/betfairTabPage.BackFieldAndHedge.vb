@@ -70,7 +70,7 @@ Partial Public Class betfairTabPage
             ' The bets are sent straight away when the new manager setting is off, when
             ' verification is off, or on interface type 1. Only a verified request on interface
             ' type 0 with the setting on goes to the bets manager panel.
-            If Not My.Settings.useNewBetsManager = True Or verifyBetsChecked = False Or betfairInterfaceType = 1 Then
+            If Not My.Settings.useNewBetsManager = True Or verifyBetsChecked = False Or betfairInterfaceType = LayoutType.Ladder Then
                 'old bets manager
                 If verifyBetsChecked = True Then
                     ' Any answer other than Yes leaves proceed False, and nothing is placed or
@@ -85,7 +85,7 @@ Partial Public Class betfairTabPage
                     refreshBetsActive = True
                     ' Interface type 0 builds the bets from the BetsData rows. Any other type
                     ' builds them from the runners flagged in ladderRunnerUpdated.
-                    If betfairInterfaceType = 0 Then
+                    If betfairInterfaceType = LayoutType.Grid Then
                         For i = 1 To totalMarkets
                             ' selecCount restarts at 0 on each pass, so a second pass writes over
                             ' the same array slots rather than appending to them.
@@ -287,7 +287,7 @@ Partial Public Class betfairTabPage
 
                     ' On interface type 0, a runner is queued only if a BetsData row has exactly
                     ' the same selection name. On other interface types every runner is queued.
-                    If betfairInterfaceType = 0 Then
+                    If betfairInterfaceType = LayoutType.Grid Then
                         add = False
                         For runnerCount = 0 To BetsData.Rows.Count - 1
                             If BetsData.Rows(runnerCount)("Selection").ToString = marketDetails.runners(runnerIndex).name Then
@@ -309,7 +309,7 @@ Partial Public Class betfairTabPage
 
                 ' Place-market bets are queued only on interface type 0 with the place market
                 ' shown. A row matches when its selection text ends in " (place)".
-                If showPlaceMarketSelected = True And betfairInterfaceType = 0 Then
+                If showPlaceMarketSelected = True And betfairInterfaceType = LayoutType.Grid Then
 
                     For runnerIndex = 0 To placeMarketDetails.runners.Length - 1
 

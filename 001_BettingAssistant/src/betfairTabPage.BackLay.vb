@@ -599,7 +599,7 @@ ExecuteBet:
     Public Sub updateBetsData(r As Integer, id As String, v As String)
         Try
             ' Writes only for interface type 0; for other types the call does nothing.
-            If betfairInterfaceType = 0 Then
+            If betfairInterfaceType = LayoutType.Grid Then
                 BetsData.Rows(r).Item(id) = v
             End If
         Catch ex As Exception
@@ -611,7 +611,7 @@ ExecuteBet:
 
         Try
             ' Returns an empty string for non-API interfaces, missing rows or missing columns.
-            If betfairInterfaceType = 0 Then
+            If betfairInterfaceType = LayoutType.Grid Then
                 Return BetsData.Rows(r).Item(id).ToString
             Else
                 Return ""

@@ -383,7 +383,7 @@ Partial Public Class betfairTabPage
                         If verboseDiagnostic Then logDiagnostic(Me, "Market not refreshed because market is closed. Market id:" & currentMarketId, Nothing)
                         ' A closed market still pushes data to Excel for interface type 0, but the
                         ' request display is updated only once per closure.
-                        If betfairInterfaceType = 0 Then
+                        If betfairInterfaceType = LayoutType.Grid Then
                             excelUpdate()
                         End If
                         If closedMarketRequestUpdated = False Then
@@ -557,7 +557,7 @@ Partial Public Class betfairTabPage
                             refreshLogAdd("Market not refreshed because market is closed")
 
                             If verboseDiagnostic Then logDiagnostic(Me, "Market not refreshed because market is closed. Market id:" & currentMarketId, Nothing)
-                            If betfairInterfaceType = 0 Then
+                            If betfairInterfaceType = LayoutType.Grid Then
                                 excelUpdate()
                             End If
                             If closedMarketRequestUpdated = False Then

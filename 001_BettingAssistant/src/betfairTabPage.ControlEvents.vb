@@ -706,7 +706,7 @@ Partial Public Class betfairTabPage
         Try
             ' The green-up figures are recalculated on hover only for interface type 0, so the
             ' grid shows current values before the click.
-            If betfairInterfaceType = 0 Then
+            If betfairInterfaceType = LayoutType.Grid Then
                 If selectedLayoutRow = 0 Then
                     prevRow = -1
                     calcGreenUpIndividual()

@@ -89,7 +89,7 @@ Partial Public Class betfairTabPage
             Case 8 : BetsData.DefaultView.Sort = "customSortIndex ASC"
         End Select
         ' Silks are refreshed only on the first sort of the grid interface (type 0).
-        If initialSort And betfairInterfaceType = 0 Then
+        If initialSort And betfairInterfaceType = LayoutType.Grid Then
             gridInterface.refreshSilks()
         End If
         initialSort = False
@@ -297,7 +297,7 @@ Partial Public Class betfairTabPage
             If xlLinkActive Or xlLinkActive1 Then MsgBox("Cannot switch to ladder interface when Excel logging is active.") : Exit Try
             If IsNothing(parentTabPage) Then
                 ' Leaving the grid (type 0) keeps the current market as the main coupon market.
-                If betfairInterfaceType = 0 Then
+                If betfairInterfaceType = LayoutType.Grid Then
                     Me.mainCouponMarketId = currentMarketId
                     Me.mainCouponMarketNode = currentMarketNode
 
@@ -305,20 +305,20 @@ Partial Public Class betfairTabPage
                 changeInterface(currentMarketId)
                 ' After the switch, the ladder (type 1) refreshes its bets directly. The grid
                 ' instead flags the bets as stale and requests a refresh.
-                If betfairInterfaceType = 1 Then
+                If betfairInterfaceType = LayoutType.Ladder Then
                     updateAllLadderBets()
                 Else
                     updateMyBetsFailed = True
                     requestBetsRefreshWaitReady()
                 End If
             Else
-                If parentTabPage.betfairInterfaceType = 0 Then
+                If parentTabPage.betfairInterfaceType = LayoutType.Grid Then
                     parentTabPage.mainCouponMarketId = parentTabPage.currentMarketId
                     parentTabPage.mainCouponMarketNode = parentTabPage.currentMarketNode
                     parentTabPage.goMarket(currentMarketNode, False, False, True, Nothing)
                 End If
                 parentTabPage.changeInterface(currentMarketId)
-                If parentTabPage.betfairInterfaceType = 1 Then
+                If parentTabPage.betfairInterfaceType = LayoutType.Ladder Then
                     parentTabPage.updateAllLadderBets()
                 Else
                     parentTabPage.updateMyBetsFailed = True

@@ -231,7 +231,7 @@ Partial Public Class betfairTabPage
 
                     ' Runs on the UI thread before the loader thread starts, so the interface
                     ' switch is done before any coupon tab is built.
-                    If Me.betfairInterfaceType = 1 Then
+                    If Me.betfairInterfaceType = LayoutType.Ladder Then
 
                         switchInterfaceClicked()
 
@@ -326,7 +326,7 @@ Partial Public Class betfairTabPage
 
                     End If
 
-                    If Me.betfairInterfaceType = 1 Then
+                    If Me.betfairInterfaceType = LayoutType.Ladder Then
 
                         switchInterfaceClicked()
 
@@ -602,7 +602,7 @@ Partial Public Class betfairTabPage
 
                         If count = 0 Then
 
-                            If Me.betfairInterfaceType = 1 Then
+                            If Me.betfairInterfaceType = LayoutType.Ladder Then
                                 Me.switchInterfaceClicked()
                             End If
 
@@ -772,7 +772,7 @@ Partial Public Class betfairTabPage
 
                     End If
 
-                    If Me.betfairInterfaceType = 1 Then
+                    If Me.betfairInterfaceType = LayoutType.Ladder Then
 
                         switchInterfaceClicked()
 
@@ -867,7 +867,7 @@ Partial Public Class betfairTabPage
 
                     End If
 
-                    If Me.betfairInterfaceType = 1 Then
+                    If Me.betfairInterfaceType = LayoutType.Ladder Then
 
                         switchInterfaceClicked()
 

@@ -67,7 +67,7 @@ Partial Public Class betfairTabPage
                     End If
 
                     ' A coupon is laid out in the grid, so a ladder view is switched back first.
-                    If betfairInterfaceType = 1 Then
+                    If betfairInterfaceType = LayoutType.Ladder Then
                         switchInterfaceClicked()
                     End If
                     ' The sorted array goes to loadCouponThread as its start parameter. It must
@@ -134,7 +134,7 @@ Partial Public Class betfairTabPage
                         Loop Until notSorted = False
                     End If
 
-                    If betfairInterfaceType = 1 Then
+                    If betfairInterfaceType = LayoutType.Ladder Then
                         switchInterfaceClicked()
                     End If
                     Dim initThread As New System.Threading.Thread(AddressOf Me.loadCouponThread)
@@ -197,7 +197,7 @@ Partial Public Class betfairTabPage
                         Loop Until notSorted = False
                     End If
 
-                    If betfairInterfaceType = 1 Then
+                    If betfairInterfaceType = LayoutType.Ladder Then
                         switchInterfaceClicked()
                     End If
                     Dim initThread As New System.Threading.Thread(AddressOf Me.loadCouponThread)
@@ -260,7 +260,7 @@ Partial Public Class betfairTabPage
                         Loop Until notSorted = False
                     End If
 
-                    If betfairInterfaceType = 1 Then
+                    If betfairInterfaceType = LayoutType.Ladder Then
                         switchInterfaceClicked()
                     End If
                     Dim initThread As New System.Threading.Thread(AddressOf Me.loadCouponThread)
@@ -464,7 +464,7 @@ Partial Public Class betfairTabPage
                 subMarket = thisRow.Item("SubMarket")
                 thisRow.Delete()
             End If
-            If betfairInterfaceType = 0 Then
+            If betfairInterfaceType = LayoutType.Grid Then
                 findrow(0) = selectionId
                 findrow(1) = subMarket
                 thisRow = BetsData.Rows.Find(findrow)
@@ -513,8 +513,8 @@ Partial Public Class betfairTabPage
 
             ' Ladder to grid: reload the coupon layout, then put back the stakes saved when the
             ' grid was left.
-            If betfairInterfaceType = 1 Then
-                betfairInterfaceType = 0
+            If betfairInterfaceType = LayoutType.Ladder Then
+                betfairInterfaceType = LayoutType.Grid
                 MainForm.MenuItem41.Checked = True
                 MainForm.MenuItem42.Checked = False
                 getMarketDetails(marketId, currentMarketNode, False, Nothing)
@@ -541,7 +541,7 @@ Partial Public Class betfairTabPage
                 ' then the stakes from before dutching, not the dutched amounts.
                 clearDutchSelections()
                 saveGridStakes()
-                betfairInterfaceType = 1
+                betfairInterfaceType = LayoutType.Ladder
                 MainForm.MenuItem42.Checked = True
                 MainForm.MenuItem41.Checked = False
                 getMarketDetails(marketId, currentMarketNode, False, Nothing)

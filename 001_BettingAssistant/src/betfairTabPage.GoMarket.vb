@@ -422,7 +422,7 @@ Partial Public Class betfairTabPage
                 End If
                 webBrowser.Dispose()
                 webBrowser = Nothing
-                If My.Settings.autoSelectLadderOnTabSelect And betfairInterfaceType = 0 Then
+                If My.Settings.autoSelectLadderOnTabSelect And betfairInterfaceType = LayoutType.Grid Then
                     switchInterfaceClicked()
                 End If
             End If
@@ -606,7 +606,7 @@ Partial Public Class betfairTabPage
                         betsManagerPanel.clearBets(True)
                     End If
 
-                    If (asianMarket Or rangeMarket Or lineMarket) And Not binaryMarket And betfairInterfaceType = 1 Then
+                    If (asianMarket Or rangeMarket Or lineMarket) And Not binaryMarket And betfairInterfaceType = LayoutType.Ladder Then
                         changeInterface(marketId)
                     End If
                     layFavSystemLayed = False

@@ -106,7 +106,7 @@ Partial Public Class betfairTabPage
 
             ' Incremented on every call, even when the user then declines.
             fieldBetId += 1
-            If My.Settings.useNewBetsManager = False Or verifyBetsChecked = False Or betfairInterfaceType = 1 Then
+            If My.Settings.useNewBetsManager = False Or verifyBetsChecked = False Or betfairInterfaceType = LayoutType.Ladder Then
                 'Lay the Field using old multibet funciton
                 If verifyBetsChecked Then
                     ' Liability is stake × (odds − 1), so stake 10 at odds 5 shows 40.00. Any
@@ -117,7 +117,7 @@ Partial Public Class betfairTabPage
                 End If
                 If placeBet = True Then
                     refreshBetsActive = True
-                    If betfairInterfaceType = 0 Then
+                    If betfairInterfaceType = LayoutType.Grid Then
                         For m = 1 To betEnd
                             ' c restarts for each market, so each multiBet call carries only that
                             ' market's runners. ReDim Preserve reshapes the arrays to the new
@@ -299,7 +299,7 @@ Partial Public Class betfairTabPage
                 Dim n, rowLoop As Integer
                 Dim placeBet2 As Boolean
                 For n = 0 To marketDetails.runners.Length - 1
-                    If betfairInterfaceType = 0 Then
+                    If betfairInterfaceType = LayoutType.Grid Then
                         ' On interface type 0 a runner is queued only if some BetsData row has the
                         ' same Selection name. Other interface types queue every runner.
                         placeBet2 = False
@@ -320,7 +320,7 @@ Partial Public Class betfairTabPage
                     End If
                 Next
 
-                If showPlaceMarketSelected And betfairInterfaceType = 0 Then
+                If showPlaceMarketSelected And betfairInterfaceType = LayoutType.Grid Then
                     ' Index n reads both placeMarketDetails and marketDetails. The place market
                     ' must therefore list runners in the same order as the win market and have no
                     ' more of them. Matching BetsData rows carry a " (place)" suffix on the name.

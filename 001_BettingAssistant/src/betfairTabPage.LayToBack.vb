@@ -299,7 +299,7 @@ Partial Public Class betfairTabPage
 
             Dim placeBet As Boolean = True
             If My.Settings.useNewBetsManager = False Or verifyBetsCheckBox.Checked = False _
-                Or betfairInterfaceType = 1 Then
+                Or betfairInterfaceType = LayoutType.Ladder Then
                 ' Confirmation is asked only on the direct path; declining places nothing.
                 If verifyBetsCheckBox.Checked Then
                     Dim confirmString As String

@@ -353,8 +353,8 @@ Partial Public Class betfairTabPage
             Text = currentMarket
             ' Asian markets are forced onto the grid interface, and the menu checks are updated to
             ' match.
-            If asianMarket And betfairInterfaceType = 1 Then
-                betfairInterfaceType = 0
+            If asianMarket And betfairInterfaceType = LayoutType.Ladder Then
+                betfairInterfaceType = LayoutType.Grid
                 MainForm.MenuItem41.Checked = True
                 MainForm.MenuItem42.Checked = False
             End If
@@ -407,7 +407,7 @@ Partial Public Class betfairTabPage
             ReDim toteDividendStatus(0)
             ReDim toteDividendStatus2(0)
 
-            If betfairInterfaceType = 0 Then
+            If betfairInterfaceType = LayoutType.Grid Then
                 createStandardControls(runnerCount, row2)
             Else
                 createLadderControls()
@@ -416,7 +416,7 @@ Partial Public Class betfairTabPage
             Dim bidx As Integer
             ' Grid mode keeps one slot per grid row, place rows included; ladder mode keeps one
             ' slot per runner. getSilks indexes the arrays the same way.
-            If betfairInterfaceType = 0 Then
+            If betfairInterfaceType = LayoutType.Grid Then
                 bidx = BetsData.Rows.Count - 1
             Else
                 bidx = marketDetails.runners.Length - 1
@@ -519,7 +519,7 @@ Partial Public Class betfairTabPage
             lineMarketInterval = marketDetails.interval 'double
             lineMarketUnit = marketDetails.marketUnit 'string
 
-            If betfairInterfaceType = 0 Then
+            If betfairInterfaceType = LayoutType.Grid Then
                 gridInterface.marketClosed = (marketDetails.marketStatus = MarketStatusEnum.CLOSED)
                 gridInterface.marketSuspended = (marketDetails.marketStatus = MarketStatusEnum.SUSPENDED)
                 gridInterface.initGrid()
@@ -650,7 +650,7 @@ Partial Public Class betfairTabPage
             Dim j As Integer
 
 
-            If betfairInterfaceType = 0 Then
+            If betfairInterfaceType = LayoutType.Grid Then
                 If showSilksPref Then
                     ' Rows are matched on their selectionId column. silkIndex records the matched
                     ' row for each silk entry; when two rows share a selection id, the later row

@@ -208,7 +208,7 @@ Partial Public Class betfairTabPage
                     Dim runnerData() As String = Split(parts(0), "~")
                     Dim backData() As String = Split(parts(1), "~")
                     Dim layData() As String = Split(parts(2), "~")
-                    If betfairInterfaceType = 1 Then showLadderRunnerPrices(runnerData, backData, layData)
+                    If betfairInterfaceType = LayoutType.Ladder Then showLadderRunnerPrices(runnerData, backData, layData)
                     For r As Integer = 0 To BetsData.Rows.Count - 1
                         If BetsData.Rows(r)("SelectionId").ToString = runnerData(0) And BetsData.Rows(r)("MarketId").ToString = currentMarketId Then
                             BetsData.Rows(r)("Back Odds 1") = New NumericString(priceText(backData, 0))
@@ -341,7 +341,7 @@ Partial Public Class betfairTabPage
                 End If
             Next
             Dim mp As DecompressedMarketPrices = refreshPricesObj.marketPricesDecomp
-            If betfairInterfaceType = 1 AndAlso (marketId = 0 Or Val(mp.marketId) = marketId) Then
+            If betfairInterfaceType = LayoutType.Ladder AndAlso (marketId = 0 Or Val(mp.marketId) = marketId) Then
                 SyncLock mp.runnerTableSync
                     For Each sp As SelectionPrices In mp.runnerTable.Values
                         If sp.selectionId.ToString = selecId Then backOdds = sp.backOdds(0) : layOdds = sp.layOdds(0) : Exit For

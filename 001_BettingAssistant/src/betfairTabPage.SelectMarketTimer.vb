@@ -79,7 +79,7 @@ Partial Public Class betfairTabPage
             marketOptionsSaved(marketIndex).openTrades = 0
             ' Outside trading mode, or with another interface type, only the id and a zero trade
             ' count are stored, so a later restore changes nothing.
-            If tradingModeCheckBox.Checked And betfairInterfaceType = 0 Then
+            If tradingModeCheckBox.Checked And betfairInterfaceType = LayoutType.Grid Then
                 For x As Integer = 0 To BetsData.Rows.Count - 1
                     ' A BetStatus of "0" or empty counts as no open trade; every other status is
                     ' saved.
