@@ -445,7 +445,7 @@ Public Class ExcelQuickLink
         InitializeComponent()
         If currentProfile <> "Default" Then
 
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     profileFileName = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\BA_Excel_Workbooks_" & currentProfile & ".txt"
                 Case 2
@@ -455,7 +455,7 @@ Public Class ExcelQuickLink
             End Select
 
         Else
-            Select Case 2
+            Select Case compileExchange
                 Case 1
                     profileFileName = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\BA_Excel_Workbooks.txt"
                 Case 2
@@ -685,7 +685,7 @@ Public Class ExcelQuickLink
                                     lastExcelQuickLinkTabNo = currentTabNo
                                     tb = getTabPage(currentTabNo)
                                     If Not IsNothing(tb) Then
-                                        If tb.betfairInterfaceType = 1 Then changeInterface(tb)
+                                        If tb.betfairInterfaceType = LayoutType.Ladder Then changeInterface(tb)
                                         factive = autoLoadMarkets(tb, False, DirectCast(.Cells("QuickPickMarkets"), DataGridViewCheckedListBoxCell).getCheckedItemsAsStringCollection)
                                         If .Cells("AutoSelectFirstMarket").Value And factive Then
                                             goFirstMarket(tb)

@@ -165,7 +165,7 @@ Public Class Main
                 End If
 
                 'values the dialog saved into the settings, kept across the profile switch
-                Dim server_ As String = My.Settings.betdaqServer
+                Dim betdaqServer As String = My.Settings.betdaqServer
                 Dim useProxy As Boolean = My.Settings.useProxyServer
                 Dim proxyServer As String = My.Settings.proxyServer
                 Dim proxyPort As Integer = My.Settings.proxyPort
@@ -181,7 +181,7 @@ Public Class Main
                     Continue Do
                 End If
 
-                My.Settings.betdaqServer = server_
+                My.Settings.betdaqServer = betdaqServer
                 My.Settings.useProxyServer = useProxy
                 My.Settings.proxyServer = proxyServer
                 My.Settings.proxyPort = proxyPort
@@ -309,7 +309,7 @@ Public Class Main
         For Each page As TabPage In TabControl1.TabPages
             If page.Name <> "PokerTabPage" Then
                 Dim tb As betfairTabPage = page
-                If tb.currentMarketId = CStr(node.bfEvent.eventId) Then
+                If tb.currentMarketId = node.bfEvent.eventId Then
                     TabControl1.SelectTab(tb)
                     Exit Sub
                 End If
@@ -364,8 +364,7 @@ Public Class Main
         If tb.betfairInterfaceType = betfairInterfaceTypes.Ladder Then
             tb.switchInterfaceClicked()
         End If
-        Dim newNo As Integer = tb.pricesPanelTableLayoutPanel.rowCount + 1
-        Dim bftp As New betfairTabPage(False, tb, newNo - 1, tb.gridInterface.Width)
+        Dim bftp As New betfairTabPage(False, tb, tb.pricesPanelTableLayoutPanel.rowCount, tb.gridInterface.Width)
         tb.TabControl2.TabPages.Add(bftp)
         tb.pricesPanelTableLayoutPanel.addGrid(bftp.gridInterface)
         tb.copyOptions(bftp)
@@ -664,7 +663,7 @@ Public Class Main
         Using b As New SolidBrush(col)
             Dim sf As New StringFormat
             sf.LineAlignment = StringAlignment.Center
-            sbdevent.Graphics.DrawString(sbdevent.Panel.Text, Me.Font, b, RectangleF.op_Implicit(sbdevent.Bounds), sf)
+            sbdevent.Graphics.DrawString(sbdevent.Panel.Text, Me.Font, b, sbdevent.Bounds, sf)
         End Using
     End Sub
 
