@@ -62,13 +62,13 @@ Partial Public Class Chart
                             MainForm.bfWeb.getFile(baseUrl + "/LoadRunnerInfoChartAction/?marketId=" + Me.marketId.ToString + "&selectionId=" + Me.selecId.ToString + "&handicap=" + Me.handicap.ToString + "&logarithmic=true", "xtsd.betfair.com").CopyTo(memStream)
                         End If
                         ' -1 marks success and ends the loop. Otherwise the count starts at 0 and
-                        ' rises per failure, so the 11th failure (more than topBorder) throws.
+                        ' rises per failure, so the 11th failure (more than 10) throws.
                         issueCount = -1
 
                     Catch ex As Exception
                         issueCount += 1
                         logDiagnostic(Nothing, ex.ToString, Nothing)
-                        If issueCount > topBorder Then Throw New Exception("Timed out")
+                        If issueCount > 10 Then Throw New Exception("Timed out")
                     End Try
                 Loop Until issueCount = -1
 

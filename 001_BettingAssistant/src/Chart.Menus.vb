@@ -496,10 +496,10 @@ Partial Public Class Chart
 
 
             Dim hStep As Integer
-            ' A range of 0.1 or more is split into topBorder (10) steps. A smaller range gets one
+            ' A range of 0.1 or more is split into 10 steps. A smaller range gets one
             ' step per 0.01, e.g. 0.05 gives 5 steps.
             If heightStep >= 0.1D Then
-                hStep = topBorder
+                hStep = 10
             Else
                 hStep = CInt(heightStep / 0.01D)
             End If
