@@ -7,7 +7,6 @@ Imports System.Configuration
 Public Class PortableSettingsProvider
     Inherits SettingsProvider
     Private Const SETTINGSROOT As String = "settings"
-    Private Const TPT As Integer = 2
 
     ''' <summary>
     ''' Shared by every instance. Holds the key that the cached document was loaded for, so a key
@@ -40,9 +39,9 @@ Public Class PortableSettingsProvider
     Public Overridable Function GetAppSettingsPath() As String
 
         Dim ap As String
-        ' TPT picks the folder. A value outside 1 to 3 gives an empty path, so files resolve
+        ' compileExchange picks the folder. A value outside 1 to 3 gives an empty path, so files resolve
         ' relative to the drive root.
-        Select Case TPT
+        Select Case compileExchange
             Case 1
                 ap = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Raldador Software\Betting Assistant"
             Case 2
@@ -148,7 +147,7 @@ Public Class PortableSettingsProvider
             Dim node As Xml.XmlNode = i_SettingsXML.CreateNode(Xml.XmlNodeType.Element, SETTINGSROOT, "")
             i_SettingsXML.AppendChild(node)
 
-            Select Case TPT
+            Select Case compileExchange
                 Case 1
                     i_SettingsXML.Save(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Raldador Software\Betting Assistant\user_" & profileName & ".config")
                 Case 2

@@ -536,11 +536,9 @@ endOfLookup:
     Public Function getBet(betId As String, comInterface As Boolean, getSelecName As Boolean) As GetBetResp
 
         Dim b As GetBetResp
-        ' With this constant set to 2 the Select always calls getBetBetdaq, and the other branches
-        ' run only if the constant is changed.
-        Const exchangeOption As Integer = 2
-
-        Select Case exchangeOption
+        ' With compileExchange at 2 the Select always calls getBetBetdaq, and the other branches
+        ' run only in the other builds.
+        Select Case compileExchange
             Case 1
                 ' betfair option
                 b = getBetBetfair(betId, False, getSelecName)

@@ -433,10 +433,8 @@ Partial Public Class exchAPI
             exchResultCode = "Success"
             setFavEventTypes(eventTypes)
 
-            ' The constant fixes the source to Betdaq. The branches for 1 and 3 are never reached.
-            Const exchange As Integer = 2
-
-            Select Case exchange
+            ' compileExchange (2) fixes the source to Betdaq. The branches for 1 and 3 are never reached.
+            Select Case compileExchange
                 Case 1
                     stopWatch.Reset()
                     stopWatch.Start()
