@@ -248,7 +248,7 @@ Public Class ProgramFixture
         File.Delete(data)
     End Sub
 
-    Private Shared Function freePort() As Integer
+    Friend Shared Function freePort() As Integer
         Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         listener.Start()
         Dim port = CType(listener.LocalEndpoint, Net.IPEndPoint).Port

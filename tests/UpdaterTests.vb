@@ -38,10 +38,7 @@ Friend Module PartsRun
     End Function
 
     Friend Function StartVendor(ByVal filesFolder As String, ByVal version As String) As VendorRun
-        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
-        listener.Stop()
+        Dim port = ProgramFixture.freePort()
         Dim server As New VendorStub.VendorServer(New VendorStub.VendorOptions With {.Port = port, .FilesFolder = filesFolder, .Version = version})
         server.Start()
         Return New VendorRun(server)
