@@ -8,8 +8,8 @@ Partial Public Class Excel
     ''' block or adding one in the middle shifts every later column.
     ''' </summary>
     Private Sub updateSupplementaryData(wCellsT1 As Object, r As Int32, id As Int32, ByRef ref As String, ByRef offsetMatchedFlag As String)
-        ' The flag is set True only in the Catch, and the loop repeats while
-        ' it is True. Any exception waits 10 ms and rewrites the whole row from column 6, for at
+        ' The flag is set True only in the Catch, and the loop repeats while it is True. Any
+        ' exception waits 10 ms and rewrites the whole row from column 6, for at
         ' most 100 passes. The method returns after a pass with no exception, or once the passes
         ' are used up.
         Dim retry As Boolean

@@ -231,9 +231,8 @@ Partial Public Class Excel
                                 If retryErrorMsg <> "" Then
                                     Throw New Exception("Writing ref, bet time, matched odds, matched stake and P&L columns." & vbCrLf & retryErrorMsg)
                                 End If
-                                ' placeBetsAllowed only allows the
-                                ' Finally block to place newBets once the trigger columns were
-                                ' written and no trigger raised an error.
+                                ' placeBetsAllowed only allows the Finally block to place newBets once
+                                ' the trigger columns were written and no trigger raised an error.
                                 If triggerError = False Then
                                     placeBetsAllowed = True
                                 End If
