@@ -47,7 +47,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://www.silks-service.example/SilksService.asmx")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.silks-service.example/SilksService.asmx")>  _
         Public ReadOnly Property BA_Betdaq_Launcher_raldador_Service1() As String
             Get
                 Return CType(Me("BA_Betdaq_Launcher_raldador_Service1"),String)
