@@ -220,7 +220,7 @@ Public Class BetfairWeb
 
     Try
 
-      t = getPage("http://uk.site.sports.betfair.com/Menu.do?timeZone=Europe/London&region=GBR_IRL&locale=en&brand=betfair", False)
+      t = getPage("https://uk.site.sports.betfair.com/Menu.do?timeZone=Europe/London&region=GBR_IRL&locale=en&brand=betfair", False)
 
       s = InStr(t, "skeletonString")
       If Not s = Nothing Then
@@ -266,7 +266,7 @@ Public Class BetfairWeb
 
     Try
 
-      t = getPage("http://uk.site.sports.betfair.com/Menu.do?timeZone=Europe/London&region=GBR_IRL&locale=en&brand=betfair", False)
+      t = getPage("https://uk.site.sports.betfair.com/Menu.do?timeZone=Europe/London&region=GBR_IRL&locale=en&brand=betfair", False)
 
       s = InStr(t, "skeletonString")
       If Not s = Nothing Then
@@ -358,7 +358,7 @@ Public Class BetfairWeb
     Try
       Me.marketItems = Nothing
       Me.eventItems = Nothing
-      t = getPage("http://uk.site.sports.betfair.com/menu/LoadMenuNodesAction.do?sReturnPath=parent.frames['menu']&method=getMenuEvents&menuNodeId=" & eventType & "&strArrayName=allSkeletonArray&iParentID=" & eventType & "&layerName=allMarketsTreeContainer&strMenuPathArrayName=allPathArray&menuPathLayer=menuParents1&locale=en", False)
+      t = getPage("https://uk.site.sports.betfair.com/menu/LoadMenuNodesAction.do?sReturnPath=parent.frames['menu']&method=getMenuEvents&menuNodeId=" & eventType & "&strArrayName=allSkeletonArray&iParentID=" & eventType & "&layerName=allMarketsTreeContainer&strMenuPathArrayName=allPathArray&menuPathLayer=menuParents1&locale=en", False)
 
       s = InStr(t, "meatArray =") + 13
       e = InStr(s, t, "'")
@@ -398,7 +398,7 @@ Public Class BetfairWeb
         End If
       Next n
 
-      t = getPage("http://uk.site.sports.betfair.com/Menu.do?timeZone=Europe/London&region=GBR_IRL&locale=en&brand=betfair", False)
+      t = getPage("https://uk.site.sports.betfair.com/Menu.do?timeZone=Europe/London&region=GBR_IRL&locale=en&brand=betfair", False)
 
       s = InStr(t, "skeletonString")
       If Not s = Nothing Then
@@ -460,7 +460,7 @@ Public Class BetfairWeb
 
     handicaps = New Hashtable()
 
-    t = getPage("http://uk.site.sports.betfair.com/betting/InitialMarketDataAction.do?mi=" & marketId & "&origin=LHM", False)
+    t = getPage("https://uk.site.sports.betfair.com/betting/InitialMarketDataAction.do?mi=" & marketId & "&origin=LHM", False)
 
     s = InStr(t, "p.m_M(")
     If Not s = Nothing Then
@@ -622,7 +622,7 @@ Public Class BetfairWeb
       lastMarketId = marketId
 
       t1 = Now
-      t = getPage("http://uk.site.sports.betfair.com/betting/api/json/getPartialMarketData.do?mi=" & marketId & "&prevcache=" & unix_time(), False, My.Settings.pricesTimeout)
+      t = getPage("https://uk.site.sports.betfair.com/betting/api/json/getPartialMarketData.do?mi=" & marketId & "&prevcache=" & unix_time(), False, My.Settings.pricesTimeout)
       t2 = Now
       If t = "" Then
         marketPrices = ""
@@ -735,7 +735,7 @@ Public Class BetfairWeb
 
     Try
       t1 = Now
-      t = getPage("http://uk.site.sports.betfair.com/betting/LoadMarketDataAction.do?mi=" & marketId, False, My.Settings.pricesTimeout)
+      t = getPage("https://uk.site.sports.betfair.com/betting/LoadMarketDataAction.do?mi=" & marketId, False, My.Settings.pricesTimeout)
       If t = "" Then
         getMarketPricesCompressedOld = -1
         marketPrices = ""
@@ -999,7 +999,7 @@ Public Class BetfairWeb
 
     Try
 
-      s = getPage("http://" & My.Settings.betfairWebServer & "/reporting/bethistory/LoadBetBreakdownAction.do?" & "betId=" & ref, False)
+      s = getPage("https://" & My.Settings.betfairWebServer & "/reporting/bethistory/LoadBetBreakdownAction.do?" & "betId=" & ref, False)
 
       If Not s = "" Then
 
@@ -1132,7 +1132,7 @@ Public Class BetfairWeb
            "&iCard=" & _
            "&placeBets_OddsLayProfitLiability=Liability"
 
-        response = doPostData("http://" & betServer & "/betting/BetsManipulationAction.do", params)
+        response = doPostData("https://" & betServer & "/betting/BetsManipulationAction.do", params)
         backResponse = getMultiBetResponse(CByte(placeBets.Length), response)
 
         Dim betIds, matchedMode, selectionIds, prices, stakes, layIds As String
@@ -1160,7 +1160,7 @@ Public Class BetfairWeb
        "&iCard=" & _
        "&placeBets_OddsLayProfitLiability=Liability"
 
-        response = doPostData("http://" & betServer & "/betting/BetsManipulationAction.do", params)
+        response = doPostData("https://" & betServer & "/betting/BetsManipulationAction.do", params)
         backResponse = getMultiBetResponse(CByte(placeBets.Length), response)
 
         layIds = ""
@@ -1194,7 +1194,7 @@ Public Class BetfairWeb
         "&iCard=" & _
         "&placeBets_OddsLayProfitLiability=Liability"
 
-        response = doPostData("http://" & betServer & "/betting/BetsManipulationAction.do", params)
+        response = doPostData("https://" & betServer & "/betting/BetsManipulationAction.do", params)
         layResponse = getMultiBetResponse(CByte(placeBets.Length), response)
 
 
@@ -1218,7 +1218,7 @@ Public Class BetfairWeb
           "&iCard=" & _
           "&placeBets_OddsLayProfitLiability=Liability"
 
-        response = doPostData("http://" & betServer & "/betting/BetsManipulationAction.do", params)
+        response = doPostData("https://" & betServer & "/betting/BetsManipulationAction.do", params)
         backResponse = getMultiBetResponse(CByte(placeBets.Length), response)
 
       End If
@@ -1357,7 +1357,7 @@ Public Class BetfairWeb
        "&myBets_unmatched_oddsLayProfitLiability=Liability" & _
         "&myBets_matched_oddsLayProfitLiability=Liability"
 
-    response = doPostData("http://" & My.Settings.betfairWebServer & "/betting/BetsManipulationAction.do", params)
+    response = doPostData("https://" & My.Settings.betfairWebServer & "/betting/BetsManipulationAction.do", params)
 
     p = 1
     For i = 0 To bets.Length - 1
@@ -1424,7 +1424,7 @@ Public Class BetfairWeb
         "&myBets_unmatched_oddsLayProfitLiability=Liability" & _
         "&myBets_matched_oddsLayProfitLiability=Liability"
 
-      response = doPostData("http://" & server & "/betting/BetsManipulationAction.do", params)
+      response = doPostData("https://" & server & "/betting/BetsManipulationAction.do", params)
       Dim Rupdate2() As String
 
       Dim bUIs(0) As Object
@@ -1478,7 +1478,7 @@ Public Class BetfairWeb
       Dim i As Integer
       Dim items As Object()
 
-      t = getPage("http://" & My.Settings.betfairWebServer & "/betting/api/json/retrieveBets.do?mi=" & marketId & "&prevcache=" & unix_time(), False, My.Settings.betsTimeout)
+      t = getPage("https://" & My.Settings.betfairWebServer & "/betting/api/json/retrieveBets.do?mi=" & marketId & "&prevcache=" & unix_time(), False, My.Settings.betsTimeout)
       items = Nothing
       If t = "" Then
         Return Nothing
@@ -1588,7 +1588,7 @@ Public Class BetfairWeb
     Dim t As String
     Dim items As Object() = Nothing
 
-    t = getPage("http://" & server & "/betting/LoadBetsDataAction.do?mi=" & marketId & "&SO=BL&MB=on&AR=off&MBV=S&BI=on", False, 20000)
+    t = getPage("https://" & server & "/betting/LoadBetsDataAction.do?mi=" & marketId & "&SO=BL&MB=on&AR=off&MBV=S&BI=on", False, 20000)
 
     Try
 

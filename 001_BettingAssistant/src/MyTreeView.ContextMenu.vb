@@ -282,9 +282,9 @@ Partial Public Class MyTreeView
         Try
             Dim res As String
             If Not ausMarket Then
-                res = MainForm.bfWeb.getPage("http://uk.site.sports.betfair.com/betting/LoadCouponDataAction.do?ci=" & couponId, False, 60000)
+                res = MainForm.bfWeb.getPage("https://uk.site.sports.betfair.com/betting/LoadCouponDataAction.do?ci=" & couponId, False, 60000)
             Else
-                res = MainForm.bfWeb.getPage("http://au.site.sports.betfair.com/betting/LoadCouponDataAction.do?ci=" & couponId, False, 60000)
+                res = MainForm.bfWeb.getPage("https://au.site.sports.betfair.com/betting/LoadCouponDataAction.do?ci=" & couponId, False, 60000)
             End If
 
             Dim nde As eventTreeNode

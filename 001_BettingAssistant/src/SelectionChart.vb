@@ -835,9 +835,9 @@ Public Class SelectionChart
         Dim l As String
         Dim s As String = ""
         If tb.ausMarket Then
-          l = "http://au.site.sports.betfair.com"
+          l = "https://au.site.sports.betfair.com"
         Else
-          l = "http://uk.site.sports.betfair.com"
+          l = "https://uk.site.sports.betfair.com"
         End If
 
         SyncLock reqCounter
