@@ -356,9 +356,10 @@ Public Class BetfairOrderStream
                     sb.Append(Encoding.ASCII.GetString(bytes, 0, bytesRead))
                     Dim msg As String = sb.ToString
                     If simulatedStreamData <> "" Then
-                        ' Injected data is processed as if received, but only after the next Read
-                        ' returns data.
-                        msg = msg & simulatedStreamData & vbCrLf
+                        ' Injected data is put in the buffer ahead of the lines read and is
+                        ' processed as if received, but only after the next Read returns data.
+                        sb.Insert(0, simulatedStreamData & vbCrLf)
+                        msg = sb.ToString
                         simulatedStreamData = ""
                     End If
                     Do While InStr(msg, vbCrLf) > 0
