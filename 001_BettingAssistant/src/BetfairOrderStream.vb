@@ -488,7 +488,7 @@ Public Class BetfairOrderStream
         Dim testCacheUpdate As String
         SyncLock orderCacheSync
             ' The market id gets a "1." prefix because processOcm strips the first two characters.
-            testCacheUpdate = "{""op"" : ""ocm"",""id"":2,""clk"":""AK0CAJACALsC"",""pt"":1467219376611,""oc"":[{""id"":""1.$marketId$"",""orc"":[{""id"":$selecId$,""uo"":[{""id"":""$betRef$"",""p"":12,""s"":2,""side"":""B"",""status"":""EC"",""pt"":""L"",""ot"":""L"",""pd"":1467219304000,""md"":1467219316000,""avp"":9.47,""sm"":2,""sr"":0,""sl"":0,""sc"":0,""sv"":0}],""mb"":[[9.47,2],[12,0]]}]}]}"""
+            testCacheUpdate = "{""op"" : ""ocm"",""id"":2,""clk"":""AK0CAJACALsC"",""pt"":1467219376611,""oc"":[{""id"":""1.$marketId$"",""orc"":[{""id"":$selecId$,""uo"":[{""id"":""$betRef$"",""p"":12,""s"":2,""side"":""B"",""status"":""EC"",""pt"":""L"",""ot"":""L"",""pd"":1467219304000,""md"":1467219316000,""avp"":9.47,""sm"":2,""sr"":0,""sl"":0,""sc"":0,""sv"":0}],""mb"":[[9.47,2],[12,0]]}]}]}"
             testCacheUpdate = Replace(testCacheUpdate, "$marketId$", marketId)
             testCacheUpdate = Replace(testCacheUpdate, "$selecId$", selecId)
             testCacheUpdate = Replace(testCacheUpdate, "$betRef$", betRef)
