@@ -724,9 +724,11 @@ Public Class BetfairOrderStream
             Dim reqStatus As String = ""
             Dim initialMatchedBets() As MUBet = bfExch.getCurrentBets(marketId, Nothing, Nothing, False, Nothing, 30000, reqStatus, False, True)
             Dim marketCacheSelecIds As New ArrayList
+            ' A failed request (a status other than OK, or NO_RESULTS for no bets) leaves the
+            ' matched tables and initialMatchedPolled as they were, so a failed first poll is made
+            ' again at the next order message.
+            If reqStatus <> "OK" And reqStatus <> "NO_RESULTS" Then Exit Sub
             ' With "0", every "M" table is removed. Otherwise only that market's table is removed.
-            ' This happens before checking reqStatus, so a failed request leaves matched tables
-            ' empty while initialMatchedPolled still becomes True.
             If marketId <> "0" Then
                 If marketCache.ContainsKey(marketId & "M") Then marketCache.Remove(marketId & "M")
             Else
