@@ -980,11 +980,11 @@ Public Class BetdaqStream
 								errorString = "PunterIsBanned"
 							Case "701"
 								errorString = "AAPINotSupported"
+							Case Else
+								errorString = "Error code " & splits(1)
 						End Select
-						' A listed error code clears the credentials so the next logon prompts
-						' again. Closing the socket ends the read loop, which reconnects. An
-						' unlisted non-zero code leaves errorString empty and takes none of these
-						' steps.
+						' Any error code clears the credentials so the next logon prompts again.
+						' Closing the socket ends the read loop, which reconnects.
 						If errorString <> "" Then
 							userName = ""
 							password = ""
@@ -1022,6 +1022,12 @@ Public Class BetdaqStream
 					message = addRecordToBetdaqMessage(message, 9, System.Guid.NewGuid.ToString)
 					message = addRecordToBetdaqMessage(message, 10, "6")
 					sendRequest(message)
+				Else
+					' The logon dialog was cancelled. The socket is closed as after a failed logon
+					' but with no reconnect: the read loop's end resets connecting, so the next
+					' subscribe connects again and prompts once more.
+					userClosedStream = True
+					betdaqSocket.CloseAsync(WebSocketCloseStatus.NormalClosure, "", CancellationToken.None)
 				End If
 			End SyncLock
 
