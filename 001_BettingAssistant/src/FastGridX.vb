@@ -226,7 +226,7 @@ Public Class FastGridX
             End If
             totalWidth += columns(i).colWidth
         Next
-        If colName <> "" And row < rows.Count Then
+        If colName <> "" And row >= 0 And row < rows.Count Then
             cell = rows(row).cells(colName)
             If cell.cellType = columnType.numericUpDownColumn Then
                 If e.X >= cell.incBounds.Left And e.X <= cell.incBounds.Right And e.Y >= cell.incBounds.Top And e.Y <= cell.incBounds.Bottom Then
