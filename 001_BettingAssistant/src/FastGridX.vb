@@ -364,9 +364,9 @@ Public Class FastGridX
     End Sub
 
     Private Sub drawCell(ByVal cell As FastGridXCell, ByVal g As Graphics, ByVal bounds As Rectangle)
-        ' When Panel2 scrolls, GridPanel.Top goes negative, so Abs gives the scrolled distance.
-        ' This rectangle is the part of the grid currently visible inside Panel2.
-        Dim visibleRect As New Rectangle(GridPanel.Left, Abs(GridPanel.Top), GridPanel.Width, Panel2.Height)
+        ' When Panel2 scrolls, GridPanel.Left and Top go negative, so Abs gives the scrolled
+        ' distance. This rectangle is the part of the grid currently visible inside Panel2.
+        Dim visibleRect As New Rectangle(Abs(GridPanel.Left), Abs(GridPanel.Top), GridPanel.Width, Panel2.Height)
         If visibleRect.IntersectsWith(bounds) Then
             Select Case cell.cellType
                 Case columnType.stringColumn
