@@ -245,12 +245,15 @@ Public Class FastGridX
     Private Sub GridPanel_Paint(sender As Object, e As PaintEventArgs) Handles GridPanel.Paint
         Dim bounds As Rectangle
         ' The native helper draws onto this panel's device context between beginDraw and endDraw.
-        ' The context is released only after endDraw has finished.
+        ' The context is released only after endDraw has finished. While it is held e.Graphics
+        ' cannot draw, so the image and numeric cells draw through a Graphics on that context.
         Dim hdc As IntPtr = e.Graphics.GetHdc()
         bounds = GridPanel.ClientRectangle()
         bindDC(GridPanel.Handle(), hdc, bounds.X(), bounds.Y(), bounds.Width(), bounds.Height())
         beginDraw(GridPanel.Handle())
-        paintCells(e.Graphics, e.ClipRectangle)
+        Using hdcGraphics As Graphics = Graphics.FromHdc(hdc)
+            paintCells(hdcGraphics, e.ClipRectangle)
+        End Using
         endDraw(GridPanel.Handle())
         e.Graphics.ReleaseHdc(hdc)
     End Sub
