@@ -506,4 +506,20 @@ Public Class MenusTests
 
 #End Region
 
+    ' A click on a dashboard grid that lists nothing yet (columns, no rows: its grid panel is the
+    ' one pixel line at the top) finds no cell and raises no error.
+    <Fact>
+    Public Sub ClickOnAnEmptyDashboardGridFindsNoCell()
+        Dim clicked As Integer = 0
+        w.OnUi(Sub()
+                   Using grid As New FastGrid
+                       grid.addColumn("unmatched", "Unmatched", 150, 1)
+                       grid.addRows(0)
+                       AddHandler grid.cellClicked, Sub(cell) clicked += 1
+                       GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid.GridPanel, {New MouseEventArgs(MouseButtons.Left, 1, 10, 0, 0)})
+                   End Using
+               End Sub)
+        Assert.Equal(0, clicked)
+    End Sub
+
 End Class

@@ -265,7 +265,7 @@ Public Class FastGrid
             left += columns(i).colWidth
         Next
 
-        If colName <> "" And r < rows.Count Then
+        If colName <> "" And r >= 0 And r < rows.Count Then
             Dim cell As FastGridCell = rows(r).cells(colName)
             If cell.cellType = columnType.numericUpDownColumn Then
                 ' The increment area is checked first, so a click on the shared edge of the two
