@@ -525,6 +525,7 @@ jmp:
 
     Public ReadOnly Property tabPageCount As Integer
         Get
+            Init()
             Return server.getTabCount()
         End Get
     End Property
