@@ -130,7 +130,7 @@ Public Class SoccerScores
             ' on the whole payload.
             index = InStr(j, Chr(34) & "Message" & Chr(34))
             If index <> 0 Then
-                index = index + 10
+                index = index + 12
                 Dim endInd As Integer = InStr(index, j, Chr(34))
                 If endInd <> 0 Then
                     j = Mid(j, index, endInd - index)
