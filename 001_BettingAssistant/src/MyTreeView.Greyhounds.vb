@@ -162,8 +162,8 @@ Partial Public Class MyTreeView
         ' uppercased event name exactly.
         If forecastMarket = True Then marketType = "FORECAST MARKET"
 
-        ' The window runs from midnight today to midnight tomorrow, inclusive at both ends. An
-        ' event at exactly 00:00:00 tomorrow is kept.
+        ' The window runs from midnight today to midnight tomorrow, inclusive at both ends, and has
+        ' no upper end for "T". An event at exactly 00:00:00 tomorrow is kept.
         Dim todayDate As New DateTime(Now.Year, Now.Month, Now.Day, 0, 0, 0)
         Dim tomorrowDate As Date = DateAdd(DateInterval.Day, 1, todayDate)
 
@@ -225,8 +225,7 @@ Partial Public Class MyTreeView
                 End If
 
                 ' As above, "T" overwrites the earlier steps and keeps only events after 23:59:59
-                ' today. Inside this function's window, that leaves only an event at exactly
-                ' midnight tomorrow.
+                ' today, that is tomorrow's and later ones.
                 If options = "T" Then
                     Dim todayAt2359pm As New DateTime(Now.Year, Now.Month, Now.Day, 23, 59, 59)
 
