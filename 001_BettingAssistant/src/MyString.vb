@@ -3,8 +3,8 @@ Public Class MyString
     Implements IComparable
 
     ''' <summary>
-    ''' Sorts by the numeric value of the text. A value that fails to convert counts as equal
-    ''' instead of throwing.
+    ''' Sorts by the numeric value of the text, as getVal reads it: blank or non-numeric text
+    ''' such as "SP" counts as 0. An object without a Value counts as equal instead of throwing.
     ''' </summary>
     Public Function CompareTo(obj As Object) As Integer Implements IComparable.CompareTo
         Try
