@@ -522,4 +522,30 @@ Public Class MenusTests
         Assert.Equal(0, clicked)
     End Sub
 
+    ' A coupon whose market fetch fails closes its progress form and says so. Here the search adds
+    ' the market the tab shows once more, and the exchange call leaves that second copy empty.
+    <Fact>
+    Public Sub FailedCouponLoadClosesItsProgressForm()
+        Dim tb = w.OpenMarket(3000113)
+        Dim frm = w.ClickForDialog(Of SearchAddMarkets)(w.Window.searchAddMarketsMenuItem)
+        w.OnUi(Sub()
+                   frm.FromTime.Value = Now.Date
+                   frm.ToTime.Value = Now.Date.AddDays(2).AddSeconds(-1)
+                   frm.SearchKey.Text = "Total Goals"
+                   frm.Button1.PerformClick()
+               End Sub)
+        w.OnUi(Sub() frm.OKButton.PerformClick())
+        Dim box As Form = Nothing
+        w.WaitUntil(Function()
+                        box = w.OnUi(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"))
+                        Return box IsNot Nothing
+                    End Function)
+        ' Mono's message box paints its text itself and keeps it in a field
+        Dim text = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+        box.Invoke(New Action(Sub() box.Controls.OfType(Of Button)().First().PerformClick()))
+        Assert.False(w.OnUi(Function() Application.OpenForms.OfType(Of Progress)().Any(Function(f) f.Visible)), "the progress form stayed open")
+        Assert.False(w.OnUi(Function() tb.couponIsLoading))
+        Assert.Contains("Error loading coupon", text)
+    End Sub
+
 End Class

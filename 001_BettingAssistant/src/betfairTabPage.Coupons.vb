@@ -442,7 +442,12 @@ Partial Public Class betfairTabPage
 
         Catch ex As Exception
 
+            MainForm.Invoke(New MethodInvoker(AddressOf loadCouponProgFrm.Close))
             couponIsLoading = False
+
+            MsgBox("Error loading coupon, please try again.")
+
+            logDiagnostic(Me, "Error loading coupon:" + ex.ToString, Nothing)
 
         End Try
 
