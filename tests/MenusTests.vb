@@ -522,10 +522,9 @@ Public Class MenusTests
         Assert.Equal(0, clicked)
     End Sub
 
-    ' A coupon whose market fetch fails closes its progress form and says so. Here the search adds
-    ' the market the tab shows once more, and the exchange call leaves that second copy empty.
+    ' Find and add markets on a tab that shows one of the markets found opens that market once.
     <Fact>
-    Public Sub FailedCouponLoadClosesItsProgressForm()
+    Public Sub SearchAddMarketsOpensTheMarketShownOnce()
         Dim tb = w.OpenMarket(3000113)
         Dim frm = w.ClickForDialog(Of SearchAddMarkets)(w.Window.searchAddMarketsMenuItem)
         w.OnUi(Sub()
@@ -535,6 +534,15 @@ Public Class MenusTests
                    frm.Button1.PerformClick()
                End Sub)
         w.OnUi(Sub() frm.OKButton.PerformClick())
+        w.WaitUntil(Function() w.OnUi(Function() tb.TabControl2.TabCount = 1 AndAlso Not tb.couponIsLoading))
+        Assert.Equal("3000115", w.OnUi(Function() CType(tb.TabControl2.TabPages(0), betfairTabPage).currentMarketId))
+    End Sub
+
+    ' A coupon whose market fetch fails (the same market twice) closes its progress form and says so.
+    <Fact>
+    Public Sub FailedCouponLoadClosesItsProgressForm()
+        Dim tb = w.OpenMarket(3000113)
+        w.OnUi(Sub() tb.openCustomCoupon({tb.currentMarketNode, tb.currentMarketNode}))
         Dim box As Form = Nothing
         w.WaitUntil(Function()
                         box = w.OnUi(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"))

@@ -137,7 +137,8 @@ Partial Public Class Main
 #Region "Markets"
 
     ''' <summary>
-    ''' The ticked markets are added to the selected tab's coupon, after the markets it shows.
+    ''' The ticked markets are added to the selected tab's coupon, after the markets it shows. A
+    ''' market that the tab already shows is not asked for twice.
     ''' </summary>
     Private Sub searchAddMarketsMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles searchAddMarketsMenuItem.Click
         Dim tb As betfairTabPage = selectedTab()
@@ -153,7 +154,9 @@ Partial Public Class Main
                     If Not IsNothing(child.currentMarketNode) Then nodes.Add(child.currentMarketNode)
                 Next
             End If
-            nodes.AddRange(found)
+            For Each node As eventTreeNode In found
+                If Not nodes.Exists(Function(n) n.bfEvent.eventId = node.bfEvent.eventId) Then nodes.Add(node)
+            Next
             tb.openCustomCoupon(nodes.ToArray())
         End Using
     End Sub
