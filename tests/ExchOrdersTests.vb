@@ -106,4 +106,23 @@ Public Class ExchOrdersTests
         Assert.Equal("J Doyle", win.runners(0).metaData("JOCKEY_NAME"))
     End Sub
 
+    ' An order lookup (getBet as the COM server asks it) that cannot reach the exchange gives no bet,
+    ' not one with only its id and a default status (the bets poll is held off meanwhile).
+    <Fact>
+    Public Sub OrderLookupGivesNoBetOnAFailedRequest()
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim secure = CType(GetType(exchAPI).GetField("betdaqExchSecure", flags).GetValue(Nothing), betdaq.SecureService)
+        Dim url = secure.Url
+        Dim resp As GetBetResp
+        SyncLock GetType(exchAPI).GetField("betsRefreshSync", flags).GetValue(Nothing)
+            secure.Url = "http://127.0.0.1:1/stand-in"
+            Try
+                resp = New exchAPI().getBet("555000557", True, False)
+            Finally
+                secure.Url = url
+            End Try
+        End SyncLock
+        Assert.Null(resp.bet)
+    End Sub
+
 End Class

@@ -32,7 +32,7 @@ Partial Public Class exchAPI
 
             Catch ex As Exception
                 ' Any failure of the call, timeout or not, is rethrown under this message. The
-                ' outer Catch then swallows it, and the Bet keeps only its betId.
+                ' outer Catch then returns Nothing, as for any other failure.
                 Throw New Exception("GetOrderDetails timeout")
 
             Finally
@@ -154,7 +154,7 @@ Partial Public Class exchAPI
             End Select
 
         Catch ex As Exception
-
+            Return Nothing
         End Try
 
         Return orderBet
@@ -186,7 +186,7 @@ Partial Public Class exchAPI
 
             Catch ex As Exception
                 ' Any failure of the call, timeout or not, is rethrown under this message. The
-                ' outer Catch then swallows it, and the Bet keeps only its betId.
+                ' outer Catch then returns Nothing, as for any other failure.
                 Throw New Exception("GetOrderDetails timeout")
 
             Finally
@@ -306,7 +306,7 @@ Partial Public Class exchAPI
             End Select
 
         Catch ex As Exception
-
+            Return Nothing
         End Try
 
         Return orderBet
