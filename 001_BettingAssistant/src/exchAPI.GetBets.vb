@@ -385,7 +385,7 @@ Partial Public Class exchAPI
 
     Public Function getBets(ByVal betIds() As String, ByVal ausMarket As Boolean, Optional ByVal logJson As Boolean = False) As GetBetResp()
 
-        Select Case exchId.betdaq
+        Select Case compileExchange
             Case exchId.betfair
                 Return getBetsBetfair(betIds, ausMarket, logJson, False)
             Case exchId.betdaq
