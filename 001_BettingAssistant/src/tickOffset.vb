@@ -90,6 +90,8 @@ Public Class TickOffset
             AddHandler tb.marketLoaded, AddressOf marketLoaded
             AddHandler PlaceBets.betCancelled, AddressOf betCancelled
             AddHandler Excel.betCancelled, AddressOf excelBetCancelled
+            AddHandler Excel.updateBetBegin, AddressOf updateBetBegin
+            AddHandler Excel.updateBetEnd, AddressOf updateBetEnd
             AddHandler FillOrKill.betFillOrKilled, AddressOf betFillOrKilled
             AddHandler ManualStopLoss.manualStopLossFired, AddressOf manualStopLossFired
             AddHandler LadderPanel.newLadderCreated, AddressOf newLadderCreated
@@ -141,8 +143,10 @@ Public Class TickOffset
         End Try
     End Sub
     Private Sub updateBetEndMainThread(ByVal oldRef As Long, ByVal newRef As Long, ByVal newRefselecName As String, ByVal stakeIncreased As Boolean, ByVal persistenceChanged As Boolean)
+        ' An update that keeps the bet's ref (as Betdaq's does) only ends the wait; a new ref gets
+        ' a monitor of its own.
         If oldRef = betRef Then
-            If newRef <> 0 Then
+            If newRef <> 0 And newRef <> oldRef Then
                 updateInProgress = False
                 'Update bet reasserted - create another tick offset instance to monitor the new bet
                 Dim t As New TickOffset(newRef, 0, newRefselecName, betType, offset, offsetIfWinPerc, offsetIfLosePerc, offsetDelay, fillPerc, asPerc, keepInPlay, allowInPlay, allowStopLossInPlay, fixedOdds, levelProfit, stopLoss, levelLoss, slidingStopLoss, stopLossTicksAsPerc, fixedStopLossOdds, chaseStopLoss, chaseStopLossDelay, tb)
@@ -159,7 +163,7 @@ Public Class TickOffset
         Else
             Dim i As Integer
             Dim mS As Decimal, mO As Decimal, uS As Decimal, uO As Decimal
-            If newRef <> 0 Then
+            If newRef <> 0 And newRef <> oldRef Then
                 'Check whether tick offset bet is being updated
                 For i = 0 To offsetBetIds.Count - 1
                     If offsetBetIds(i) = oldRef Then
@@ -430,6 +434,8 @@ Public Class TickOffset
                 RemoveHandler tb.marketLoaded, AddressOf marketLoaded
                 RemoveHandler PlaceBets.betCancelled, AddressOf betCancelled
                 RemoveHandler Excel.betCancelled, AddressOf excelBetCancelled
+                RemoveHandler Excel.updateBetBegin, AddressOf updateBetBegin
+                RemoveHandler Excel.updateBetEnd, AddressOf updateBetEnd
                 RemoveHandler FillOrKill.betFillOrKilled, AddressOf betFillOrKilled
                 RemoveHandler ManualStopLoss.manualStopLossFired, AddressOf manualStopLossFired
                 RemoveHandler LadderPanel.newLadderCreated, AddressOf newLadderCreated
