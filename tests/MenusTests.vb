@@ -506,4 +506,54 @@ Public Class MenusTests
 
 #End Region
 
+    ' A click on a dashboard grid that lists nothing yet (columns, no rows: its grid panel is the
+    ' one pixel line at the top) finds no cell and raises no error.
+    <Fact>
+    Public Sub ClickOnAnEmptyDashboardGridFindsNoCell()
+        Dim clicked As Integer = 0
+        w.OnUi(Sub()
+                   Using grid As New FastGrid
+                       grid.addColumn("unmatched", "Unmatched", 150, 1)
+                       grid.addRows(0)
+                       AddHandler grid.cellClicked, Sub(cell) clicked += 1
+                       GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid.GridPanel, {New MouseEventArgs(MouseButtons.Left, 1, 10, 0, 0)})
+                   End Using
+               End Sub)
+        Assert.Equal(0, clicked)
+    End Sub
+
+    ' Find and add markets on a tab that shows one of the markets found opens that market once.
+    <Fact>
+    Public Sub SearchAddMarketsOpensTheMarketShownOnce()
+        Dim tb = w.OpenMarket(3000113)
+        Dim frm = w.ClickForDialog(Of SearchAddMarkets)(w.Window.searchAddMarketsMenuItem)
+        w.OnUi(Sub()
+                   frm.FromTime.Value = Now.Date
+                   frm.ToTime.Value = Now.Date.AddDays(2).AddSeconds(-1)
+                   frm.SearchKey.Text = "Total Goals"
+                   frm.Button1.PerformClick()
+               End Sub)
+        w.OnUi(Sub() frm.OKButton.PerformClick())
+        w.WaitUntil(Function() w.OnUi(Function() tb.TabControl2.TabCount = 1 AndAlso Not tb.couponIsLoading))
+        Assert.Equal("3000115", w.OnUi(Function() CType(tb.TabControl2.TabPages(0), betfairTabPage).currentMarketId))
+    End Sub
+
+    ' A coupon whose market fetch fails (the same market twice) closes its progress form and says so.
+    <Fact>
+    Public Sub FailedCouponLoadClosesItsProgressForm()
+        Dim tb = w.OpenMarket(3000113)
+        w.OnUi(Sub() tb.openCustomCoupon({tb.currentMarketNode, tb.currentMarketNode}))
+        Dim box As Form = Nothing
+        w.WaitUntil(Function()
+                        box = w.OnUi(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"))
+                        Return box IsNot Nothing
+                    End Function)
+        ' Mono's message box paints its text itself and keeps it in a field
+        Dim text = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+        box.Invoke(New Action(Sub() box.Controls.OfType(Of Button)().First().PerformClick()))
+        Assert.False(w.OnUi(Function() Application.OpenForms.OfType(Of Progress)().Any(Function(f) f.Visible)), "the progress form stayed open")
+        Assert.False(w.OnUi(Function() tb.couponIsLoading))
+        Assert.Contains("Error loading coupon", text)
+    End Sub
+
 End Class

@@ -356,9 +356,10 @@ Public Class BetfairOrderStream
                     sb.Append(Encoding.ASCII.GetString(bytes, 0, bytesRead))
                     Dim msg As String = sb.ToString
                     If simulatedStreamData <> "" Then
-                        ' Injected data is processed as if received, but only after the next Read
-                        ' returns data.
-                        msg = msg & simulatedStreamData & vbCrLf
+                        ' Injected data is put in the buffer ahead of the lines read and is
+                        ' processed as if received, but only after the next Read returns data.
+                        sb.Insert(0, simulatedStreamData & vbCrLf)
+                        msg = sb.ToString
                         simulatedStreamData = ""
                     End If
                     Do While InStr(msg, vbCrLf) > 0
@@ -487,7 +488,7 @@ Public Class BetfairOrderStream
         Dim testCacheUpdate As String
         SyncLock orderCacheSync
             ' The market id gets a "1." prefix because processOcm strips the first two characters.
-            testCacheUpdate = "{""op"" : ""ocm"",""id"":2,""clk"":""AK0CAJACALsC"",""pt"":1467219376611,""oc"":[{""id"":""1.$marketId$"",""orc"":[{""id"":$selecId$,""uo"":[{""id"":""$betRef$"",""p"":12,""s"":2,""side"":""B"",""status"":""EC"",""pt"":""L"",""ot"":""L"",""pd"":1467219304000,""md"":1467219316000,""avp"":9.47,""sm"":2,""sr"":0,""sl"":0,""sc"":0,""sv"":0}],""mb"":[[9.47,2],[12,0]]}]}]}"""
+            testCacheUpdate = "{""op"" : ""ocm"",""id"":2,""clk"":""AK0CAJACALsC"",""pt"":1467219376611,""oc"":[{""id"":""1.$marketId$"",""orc"":[{""id"":$selecId$,""uo"":[{""id"":""$betRef$"",""p"":12,""s"":2,""side"":""B"",""status"":""EC"",""pt"":""L"",""ot"":""L"",""pd"":1467219304000,""md"":1467219316000,""avp"":9.47,""sm"":2,""sr"":0,""sl"":0,""sc"":0,""sv"":0}],""mb"":[[9.47,2],[12,0]]}]}]}"
             testCacheUpdate = Replace(testCacheUpdate, "$marketId$", marketId)
             testCacheUpdate = Replace(testCacheUpdate, "$selecId$", selecId)
             testCacheUpdate = Replace(testCacheUpdate, "$betRef$", betRef)
@@ -723,9 +724,11 @@ Public Class BetfairOrderStream
             Dim reqStatus As String = ""
             Dim initialMatchedBets() As MUBet = bfExch.getCurrentBets(marketId, Nothing, Nothing, False, Nothing, 30000, reqStatus, False, True)
             Dim marketCacheSelecIds As New ArrayList
+            ' A failed request (a status other than OK, or NO_RESULTS for no bets) leaves the
+            ' matched tables and initialMatchedPolled as they were, so a failed first poll is made
+            ' again at the next order message.
+            If reqStatus <> "OK" And reqStatus <> "NO_RESULTS" Then Exit Sub
             ' With "0", every "M" table is removed. Otherwise only that market's table is removed.
-            ' This happens before checking reqStatus, so a failed request leaves matched tables
-            ' empty while initialMatchedPolled still becomes True.
             If marketId <> "0" Then
                 If marketCache.ContainsKey(marketId & "M") Then marketCache.Remove(marketId & "M")
             Else

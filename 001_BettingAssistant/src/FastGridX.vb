@@ -226,7 +226,7 @@ Public Class FastGridX
             End If
             totalWidth += columns(i).colWidth
         Next
-        If colName <> "" And row < rows.Count Then
+        If colName <> "" And row >= 0 And row < rows.Count Then
             cell = rows(row).cells(colName)
             If cell.cellType = columnType.numericUpDownColumn Then
                 If e.X >= cell.incBounds.Left And e.X <= cell.incBounds.Right And e.Y >= cell.incBounds.Top And e.Y <= cell.incBounds.Bottom Then
@@ -245,12 +245,15 @@ Public Class FastGridX
     Private Sub GridPanel_Paint(sender As Object, e As PaintEventArgs) Handles GridPanel.Paint
         Dim bounds As Rectangle
         ' The native helper draws onto this panel's device context between beginDraw and endDraw.
-        ' The context is released only after endDraw has finished.
+        ' The context is released only after endDraw has finished. While it is held e.Graphics
+        ' cannot draw, so the image and numeric cells draw through a Graphics on that context.
         Dim hdc As IntPtr = e.Graphics.GetHdc()
         bounds = GridPanel.ClientRectangle()
         bindDC(GridPanel.Handle(), hdc, bounds.X(), bounds.Y(), bounds.Width(), bounds.Height())
         beginDraw(GridPanel.Handle())
-        paintCells(e.Graphics, e.ClipRectangle)
+        Using hdcGraphics As Graphics = Graphics.FromHdc(hdc)
+            paintCells(hdcGraphics, e.ClipRectangle)
+        End Using
         endDraw(GridPanel.Handle())
         e.Graphics.ReleaseHdc(hdc)
     End Sub
@@ -364,9 +367,9 @@ Public Class FastGridX
     End Sub
 
     Private Sub drawCell(ByVal cell As FastGridXCell, ByVal g As Graphics, ByVal bounds As Rectangle)
-        ' When Panel2 scrolls, GridPanel.Top goes negative, so Abs gives the scrolled distance.
-        ' This rectangle is the part of the grid currently visible inside Panel2.
-        Dim visibleRect As New Rectangle(GridPanel.Left, Abs(GridPanel.Top), GridPanel.Width, Panel2.Height)
+        ' When Panel2 scrolls, GridPanel.Left and Top go negative, so Abs gives the scrolled
+        ' distance. This rectangle is the part of the grid currently visible inside Panel2.
+        Dim visibleRect As New Rectangle(Abs(GridPanel.Left), Abs(GridPanel.Top), GridPanel.Width, Panel2.Height)
         If visibleRect.IntersectsWith(bounds) Then
             Select Case cell.cellType
                 Case columnType.stringColumn
