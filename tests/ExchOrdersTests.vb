@@ -65,18 +65,7 @@ Public Class ExchOrdersTests
     ' bets poll, which shares the connection, is held off meanwhile).
     <Fact>
     Public Sub AccountFundsReportAFailedRequest()
-        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
-        Dim secure = CType(GetType(exchAPI).GetField("betdaqExchSecure", flags).GetValue(Nothing), betdaq.SecureService)
-        Dim url = secure.Url
-        Dim resp As GetAccountFundsResp
-        SyncLock GetType(exchAPI).GetField("betsRefreshSync", flags).GetValue(Nothing)
-            secure.Url = "http://127.0.0.1:1/stand-in"
-            Try
-                resp = New exchAPI().getAccountFunds(False)
-            Finally
-                secure.Url = url
-            End Try
-        End SyncLock
+        Dim resp = WithTheExchangeUnreachable(Function() New exchAPI().getAccountFunds(False))
         Assert.Equal(GetAccountFundsErrorEnum.API_ERROR, resp.errorCode)
     End Sub
 
@@ -110,19 +99,24 @@ Public Class ExchOrdersTests
     ' not one with only its id and a default status (the bets poll is held off meanwhile).
     <Fact>
     Public Sub OrderLookupGivesNoBetOnAFailedRequest()
+        Dim resp = WithTheExchangeUnreachable(Function() New exchAPI().getBet("555000557", True, False))
+        Assert.Null(resp.bet)
+    End Sub
+
+    ' Runs an exchange call with the exchange's address pointed at a closed port, while the bets
+    ' poll, which shares the connection, is held off.
+    Private Shared Function WithTheExchangeUnreachable(Of T)(exchangeCall As Func(Of T)) As T
         Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
         Dim secure = CType(GetType(exchAPI).GetField("betdaqExchSecure", flags).GetValue(Nothing), betdaq.SecureService)
         Dim url = secure.Url
-        Dim resp As GetBetResp
         SyncLock GetType(exchAPI).GetField("betsRefreshSync", flags).GetValue(Nothing)
             secure.Url = "http://127.0.0.1:1/stand-in"
             Try
-                resp = New exchAPI().getBet("555000557", True, False)
+                Return exchangeCall()
             Finally
                 secure.Url = url
             End Try
         End SyncLock
-        Assert.Null(resp.bet)
-    End Sub
+    End Function
 
 End Class
