@@ -70,8 +70,6 @@ Public Class FillOrKill
             Dim bStart As DateTime = Now
             Dim cBetsResp As CancelBetsResp = bf.cancelBets(betsToCancel, marketId, mirrorBet, mirrorId, ausMarket, 10000)
             Dim bEnd As DateTime = Now
-            ' An error response with no per-bet results is logged and retried by the catch.
-            If IsNothing(cBetsResp.betResults) Then Throw New Exception("cancelOrders error code: " + cBetsResp.errorCode.ToString)
             If Not IsNothing(cBetsResp.betResults) Then
                 If Not cBetsResp.betResults(0).success Then
                     ' Only BET_NOT_CANCELLED is retried; other failures are logged and treated as
@@ -118,6 +116,9 @@ Public Class FillOrKill
                     removeAutoBet(ref.ToString, True)
                     RaiseEvent betFillOrKilled(ref)
                 End If
+            Else
+                ' An error response with no per-bet results is logged and retried by the catch.
+                Throw New Exception("cancelOrders error code: " + cBetsResp.errorCode.ToString)
             End If
 
             ' The timer is dropped only after an attempt completes; the catch keeps it for the
