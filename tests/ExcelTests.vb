@@ -157,11 +157,7 @@ Public Class ExcelTests
                    frm.ResultsWorksheetList.SelectedIndex = frm.workSheetList.SelectedIndex
                End Sub)
         w.Window.BeginInvoke(New Action(Sub() frm.Button1.PerformClick()))
-        Dim box As Windows.Forms.Form = Nothing
-        w.WaitUntil(Function()
-                        box = w.OnUi(Function() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"))
-                        Return box IsNot Nothing
-                    End Function)
+        Dim box = w.WaitForMessageBox()
         w.OnUi(Sub() box.Controls.OfType(Of Windows.Forms.Button)().First().PerformClick())
         Assert.True(w.OnUi(Function() frm.Visible), "the dialog closed")
         w.OnUi(Sub() frm.Button2.PerformClick())

@@ -357,16 +357,7 @@ Public Class MenusTests
     <Fact>
     Public Sub SearchAddMarketsOpensTheTickedMarketsInTheTab()
         Dim tb = w.NewEmptyTab()
-        Dim frm = w.ClickForDialog(Of SearchAddMarkets)(w.Window.searchAddMarketsMenuItem)
-        Dim found = w.OnUi(Function()
-                               frm.FromTime.Value = Now.Date
-                               frm.ToTime.Value = Now.Date.AddDays(2).AddSeconds(-1)
-                               frm.SearchKey.Text = "Total Goals"
-                               frm.Button1.PerformClick()
-                               Return frm.SearchResults.Items.Count
-                           End Function)
-        w.OnUi(Sub() frm.OKButton.PerformClick())
-        Assert.Equal(2, found)
+        Assert.Equal(2, AddTotalGoalsMarkets())
         w.WaitUntil(Function() w.OnUi(Function() tb.TabControl2.TabCount = 1 AndAlso Not tb.couponIsLoading))
         Dim ids = w.OnUi(Function() {tb.currentMarketId, CType(tb.TabControl2.TabPages(0), betfairTabPage).currentMarketId})
         Assert.Contains("3000113", ids)
@@ -526,28 +517,32 @@ Public Class MenusTests
     <Fact>
     Public Sub SearchAddMarketsOpensTheMarketShownOnce()
         Dim tb = w.OpenMarket(3000113)
-        Dim frm = w.ClickForDialog(Of SearchAddMarkets)(w.Window.searchAddMarketsMenuItem)
-        w.OnUi(Sub()
-                   frm.FromTime.Value = Now.Date
-                   frm.ToTime.Value = Now.Date.AddDays(2).AddSeconds(-1)
-                   frm.SearchKey.Text = "Total Goals"
-                   frm.Button1.PerformClick()
-               End Sub)
-        w.OnUi(Sub() frm.OKButton.PerformClick())
+        AddTotalGoalsMarkets()
         w.WaitUntil(Function() w.OnUi(Function() tb.TabControl2.TabCount = 1 AndAlso Not tb.couponIsLoading))
         Assert.Equal("3000115", w.OnUi(Function() CType(tb.TabControl2.TabPages(0), betfairTabPage).currentMarketId))
     End Sub
+
+    ' Find and add markets: searches today's and tomorrow's "Total Goals" markets, presses OK with all
+    ' of them ticked and gives the number found.
+    Private Function AddTotalGoalsMarkets() As Integer
+        Dim frm = w.ClickForDialog(Of SearchAddMarkets)(w.Window.searchAddMarketsMenuItem)
+        Dim found = w.OnUi(Function()
+                               frm.FromTime.Value = Now.Date
+                               frm.ToTime.Value = Now.Date.AddDays(2).AddSeconds(-1)
+                               frm.SearchKey.Text = "Total Goals"
+                               frm.Button1.PerformClick()
+                               Return frm.SearchResults.Items.Count
+                           End Function)
+        w.OnUi(Sub() frm.OKButton.PerformClick())
+        Return found
+    End Function
 
     ' A coupon whose market fetch fails (the same market twice) closes its progress form and says so.
     <Fact>
     Public Sub FailedCouponLoadClosesItsProgressForm()
         Dim tb = w.OpenMarket(3000113)
         w.OnUi(Sub() tb.openCustomCoupon({tb.currentMarketNode, tb.currentMarketNode}))
-        Dim box As Form = Nothing
-        w.WaitUntil(Function()
-                        box = w.OnUi(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"))
-                        Return box IsNot Nothing
-                    End Function)
+        Dim box = w.WaitForMessageBox()
         ' Mono's message box paints its text itself and keeps it in a field
         Dim text = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
         box.Invoke(New Action(Sub() box.Controls.OfType(Of Button)().First().PerformClick()))

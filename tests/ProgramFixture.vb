@@ -186,6 +186,16 @@ Public Class ProgramFixture
         Return found
     End Function
 
+    ''' <summary>The message box shown (Mono's MessageBoxForm, a type of its own), once one shows.</summary>
+    Public Function WaitForMessageBox() As Form
+        Dim box As Form = Nothing
+        WaitUntil(Function()
+                      box = OnUi(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"))
+                      Return box IsNot Nothing
+                  End Function)
+        Return box
+    End Function
+
     ''' <summary>Clicks a menu item whose handler shows a modal dialog, and returns the dialog.</summary>
     Public Function ClickForDialog(Of TForm As Form)(ByVal item As MenuItem) As TForm
         invoker.BeginInvoke(New Action(Sub() item.PerformClick()))
